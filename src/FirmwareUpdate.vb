@@ -1,0 +1,309 @@
+Partial Public Class FirmwareUpdate
+    Friend MAXFILEBYTES As Integer
+    Friend FileNameToLoad As String
+    Friend DirectoryName As String
+    Friend FirmExention As String
+    Friend BinaryData() As Byte
+    Friend ByteCount As Integer
+    Friend TargetBootMethod As BOOTLOADERS
+    Friend TargetFirmwareVer As String
+
+
+    Friend BytesTransferred As Integer
+    Friend CancelUpload As Boolean
+    Friend MyXmodem As Xmodem
+    Enum BootStates
+        IDLE
+        STARTBOOTLOAD     ' User clicked button to start
+        START_RESETRADIO
+        RESETRADIO
+        PAUSE_TO_WAKE
+        WAKEBOOTLOADER
+        PUTINCOMMANDMODE
+        WAITCOMMANDMODE
+        HEARDBOOTLOADER
+        STARTSENDING
+        SENDINGFILE
+        DONESENDING
+        FAILEDWAKUP
+        BOOTCANCELLED
+        GOTO_IDLE
+    End Enum
+    Friend BootloaderState As BootStates
+    Friend HearTheBootloader As Boolean
+    Friend UploadInProgress As Boolean
+    Friend OperationalBaud As Integer
+    Friend Operationalbits As Integer
+    Friend Operationalstop As Integer
+    Friend OperationalParity As String
+
+    Friend Function UpdateStatusInfo() As Boolean
+        Try
+            BytesSentBox.Text = MyXmodem.TotalBytesOut
+            StateBox.Text = MyXmodem.ProtocolText
+            BlockErrBox.Text = MyXmodem.TotalBlockErrors.ToString
+            BlockCountBox.Text = MyXmodem.TotalBlocksSent.ToString
+            TransferStatusText.Text = MyXmodem.StatusText
+            FileSizeTxt.Text = ByteCount.ToString & "(bytes)"
+            ' ProgressBar.Value throws outside Minimum..Maximum (0..100 by default). The catch
+            ' would then skip the visibility lines below.
+            ProgressBar1.Value = MyXmodem.PersentDone
+            ' Whenever no transfer is running, each call hides the bar and calls StopThread.
+            If MyXmodem.TransferInProgress Then
+                ProgressBar1.Visible = True
+            Else
+                ProgressBar1.Visible = False
+                MyXmodem.StopThread()
+            End If
+
+        Catch ex As Exception
+
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' Closing only hides the form and cancels the close, so this instance and its fields stay
+    ''' alive for reuse. Any bootload sequence is sent to GOTO_IDLE.
+    ''' </summary>
+    Private Sub FirmwareUpdate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        Try
+            Me.Hide()
+            BootloaderState = BootStates.GOTO_IDLE
+            e.Cancel = True
+        Catch ex As Exception
+
+        End Try
+        
+    End Sub
+
+    Private Sub FirmwareUpdate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            FileNameToLoad = ""
+            CancelUpload = False
+
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Public Sub InitializeForms()
+        Try
+            OpenFileDialog1.DefaultExt = ".txt"
+            ByteCount = 0
+            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExention & ")| *." & FirmExention
+            OpenFileDialog1.Title = "Select File to Update Firmware"
+            CurrentRev.Text = TargetFirmwareVer
+            BootloadTypeBox.Text = TargetBootMethod.ToString
+            FileNameBox.Text = FileNameToLoad
+            ' StateCounter is reset each time the form is set up.
+            MyXmodem.StateCounter = 0
+            CancelUpload = False
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Public Sub ReadBinFromFile()
+        Try
+            ' String.Count counts characters, so a name of one character is treated like no file.
+            If FileNameToLoad.Count > 1 Then
+                FileNameBox.Text = FileNameToLoad
+                GetBinaryFile(FileNameToLoad)
+            Else
+                ByteCount = 0
+                FileNameBox.Text = ""
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Public Sub GetBinaryFile(ByVal fname As String)
+        Try
+            Dim bytes() As Byte
+            ' ByteCount is zeroed first, so a failed read leaves 0 and the send button will not
+            ' start.
+            ByteCount = 0
+            bytes = My.Computer.FileSystem.ReadAllBytes(fname)
+            BinaryData = bytes
+            ByteCount = bytes.Count
+        Catch ex As Exception
+            MsgBox("Error. Could not read firmware file " & fname)
+
+        End Try
+    End Sub
+    Public Sub GetFileName()
+        'GetFileName
+        Try
+            Dim goodfile As Boolean
+            goodfile = False
+
+            ' If the directory cannot be created, fall back to My Documents.
+            If Not System.IO.Directory.Exists(DirectoryName) Then
+                System.IO.Directory.CreateDirectory(DirectoryName)
+            End If
+            If Not System.IO.Directory.Exists(DirectoryName) Then
+                DirectoryName = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"
+            End If
+
+            ' Yes accepts the file, No shows the dialog again, and Cancel clears the name and
+            ' leaves. A cancelled dialog returns an empty name, which fails the model check and
+            ' brings up the prompt.
+            While Not goodfile
+                OpenFileDialog1.InitialDirectory = DirectoryName
+                OpenFileDialog1.FileName = ""
+                OpenFileDialog1.DefaultExt = FirmExention
+                ' This replaces the filter set in InitializeForms.
+                OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
+                OpenFileDialog1.ShowDialog()
+                FileNameToLoad = OpenFileDialog1.FileName
+
+                ' An empty FirmwareFile on the radio turns off the model check and accepts any
+                ' file.
+                If CurrentRadio.FirmwareFile.Count > 0 Then
+                    ' The match is a substring anywhere in the full path, so a folder name can
+                    ' satisfy it too.
+                    If FileNameToLoad.Contains(CurrentRadio.FirmwareFile) Then
+                        goodfile = True
+                    Else
+
+                        Dim yesno As Integer
+                        yesno = MsgBox("This file appears to be for a different model radio. Do you wish to proceed?", MsgBoxStyle.YesNoCancel)
+                        If yesno = vbYes Then
+                            goodfile = True
+
+                        End If
+                        If yesno = vbCancel Then
+                            FileNameToLoad = ""
+                            Exit Sub
+                        End If
+                    End If
+                Else
+                    goodfile = True
+                End If
+            End While                                   ' Not goodfile
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+    Public Sub UpdateFormInformation()
+        Try
+            BootloadTypeBox.Text = TargetBootMethod.ToString
+            FileNameBox.Text = FileNameToLoad
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
+        Try
+            FileNameToLoad = OpenFileDialog1.FileName
+
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Private Sub CurrentRev_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentRev.TextChanged
+
+    End Sub
+
+    ''' <summary>
+    ''' Stop sets both cancel flags and also disables the transfer timer.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+        Try
+            CancelUpload = True
+            MyXmodem.CancelTransfer = True
+            MyXmodem.TransferTimer.Enabled = False
+            
+        Catch ex As Exception
+
+        End Try
+        
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Try
+            If MyXmodem.TransferInProgress Then
+                MsgBox("Wait.  Transfer is already in progress.")
+            Else
+                ' The click only asks for a start. It is ignored unless a file with at least one
+                ' byte is loaded and the sequence is idle.
+                If ByteCount > 0 AndAlso BootloaderState = BootStates.IDLE Then
+                    BootloaderState = BootStates.STARTBOOTLOAD
+                End If
+            End If
+        Catch ex As Exception
+
+        End Try
+        
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Try
+            GetFileName()
+            UpdateFormInformation()
+            ReadBinFromFile()
+        Catch ex As Exception
+
+        End Try
+        
+    End Sub
+
+    Private Sub Label5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label5.Click
+
+    End Sub
+    ''' <summary>
+    ''' Only BOOT_2012 over a COM port is handled; every other method or link leaves the port as it
+    ''' is. BootSpeed True selects the fixed bootloader settings 38400 8N1, and False restores the
+    ''' Operational* values.
+    ''' </summary>
+    Public Sub ConfigureCommSettings(ByVal BootSpeed As Boolean)
+        Try
+            Select Case TargetBootMethod
+                Case BOOTLOADERS.BOOT_2012
+
+                    If Manager.MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport Then
+                        If BootSpeed = False Then                                    ' False is Operational speed
+                            ' The port is closed and reopened only when a setting differs, so
+                            ' repeated calls with matching settings leave the open connection
+                            ' alone.
+                            If Manager.MyCommPipe.COMbaud <> Me.OperationalBaud Or _
+                            Manager.MyCommPipe.COMbits <> Me.Operationalbits Or _
+                            Manager.MyCommPipe.COMstop <> Me.Operationalstop Or _
+                            Manager.MyCommPipe.COMparity <> Me.OperationalParity Then
+                                ' Close before changing settings; ConnectPipe then reopens with
+                                ' the new values, and the baud combo is moved to match.
+                                Manager.MyCommPipe.Close()          ' disconnect comm connection
+                                Manager.MyCommPipe.COMbaud = OperationalBaud
+                                Manager.MyCommPipe.COMbits = Operationalbits
+                                Manager.MyCommPipe.COMstop = Operationalstop
+                                Manager.MyCommPipe.COMparity = OperationalParity
+                                Manager.MyCommPipe.ConnectPipe()
+                                PositionCombo(Manager.COMBaudBox, Manager.MyCommPipe.COMbaud.ToString)
+                            End If
+                        Else                       'bootloading
+                            If Manager.MyCommPipe.COMbaud <> 38400 Or _
+                           Manager.MyCommPipe.COMbits <> 8 Or _
+                           Manager.MyCommPipe.COMstop <> 1 Or _
+                           Manager.MyCommPipe.COMparity <> "N" Then
+                                Manager.MyCommPipe.Close()          ' disconnect comm connection
+                                Manager.MyCommPipe.COMbaud = 38400
+                                Manager.MyCommPipe.COMbits = 8
+                                Manager.MyCommPipe.COMstop = 1
+                                Manager.MyCommPipe.COMparity = "N"
+                                Manager.MyCommPipe.ConnectPipe()
+                                PositionCombo(Manager.COMBaudBox, Manager.MyCommPipe.COMbaud.ToString)
+                            End If
+                        End If
+                    End If                      ' Is Commpape connected to com port
+            End Select
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub FirmwareUpdate_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    End Sub
+End Class

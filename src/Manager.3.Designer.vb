@@ -1,0 +1,56 @@
+Partial Class Manager
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents AdvancedGroup1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents StatusTextTop As System.Windows.Forms.Label
+    Friend WithEvents POlabel As System.Windows.Forms.Label
+    Friend WithEvents PowerOutputSetting As System.Windows.Forms.NumericUpDown
+    Friend WithEvents SerTimeout As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RemoteAccessLabel As System.Windows.Forms.CheckBox
+    Friend WithEvents MaxPacket As System.Windows.Forms.NumericUpDown
+    Friend WithEvents SerTimeoutLabel As System.Windows.Forms.Label
+    Friend WithEvents ProgressBar2 As System.Windows.Forms.ProgressBar
+    Friend WithEvents CompileDate As System.Windows.Forms.Label
+    Friend WithEvents TDMAsettings As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents SlotTimeBox As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TDMAtimeLabel As System.Windows.Forms.Label
+    Friend WithEvents FrameTime As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TXrateUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents AddrMaskLabel As System.Windows.Forms.Label
+    Friend WithEvents AddrMask As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents Update4 As System.Windows.Forms.CheckBox
+    Friend WithEvents Update6 As System.Windows.Forms.CheckBox
+    Friend WithEvents StoreAllBut As System.Windows.Forms.Button
+    Friend WithEvents IOModeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents PositionGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents IdleRate As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Update8 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TrigSpeedUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TrigDXbox As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents ProxTrigger As System.Windows.Forms.NumericUpDown
+    Friend WithEvents DigInBox As System.Windows.Forms.GroupBox
+    Friend WithEvents In0List As System.Windows.Forms.CheckedListBox
+    Friend WithEvents TrigBitLbl As System.Windows.Forms.Label
+    Friend WithEvents NumDataBits As System.Windows.Forms.NumericUpDown
+    Friend WithEvents COMbits As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents SaveRadioSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents LoadRadioSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OTABaudList As System.Windows.Forms.ComboBox
+    Friend WithEvents SlotQtyCaption As System.Windows.Forms.Label
+    Friend WithEvents SlotQty As System.Windows.Forms.NumericUpDown
+    Friend WithEvents GroupLabel As System.Windows.Forms.Label
+    Friend WithEvents GroupNum As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RepeaterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents RepeatEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents DataMuteCheck As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,60 @@
+Partial Class Manager
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RepeaterGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents InteractionTab As System.Windows.Forms.TabPage
+    Friend WithEvents RetrieveGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents SerTimeoutUnits As System.Windows.Forms.Label
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Update9 As System.Windows.Forms.CheckBox
+    Friend WithEvents StopBitsUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents AutoDetect As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioStatus As System.Windows.Forms.Label
+    Friend WithEvents AdvancedLabel As System.Windows.Forms.Label
+    Friend WithEvents ClearUpdates As System.Windows.Forms.Button
+    Friend WithEvents RepeatCaption As System.Windows.Forms.Label
+    Friend WithEvents SourceID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DestinationID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents BandLabel As System.Windows.Forms.Label
+    Friend WithEvents BandBox As System.Windows.Forms.TextBox
+    Friend WithEvents FactoryBox As System.Windows.Forms.GroupBox
+    Friend WithEvents TXsquarebutton As System.Windows.Forms.Button
+    Friend WithEvents CWbutton As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents UnkeyButton As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents TXfreq As System.Windows.Forms.Label
+    Friend WithEvents TestChannel As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RXfreq As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents LowBalance As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents HighBalance As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Balance As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents modulation As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents FreqOffset As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents CarrierDetectThreshold As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents RSSIval As System.Windows.Forms.TextBox
+    Friend WithEvents BandScopeButton As System.Windows.Forms.Button
+    Friend WithEvents GPSmodeGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents GPSmode As System.Windows.Forms.ComboBox
+    Friend WithEvents Update10 As System.Windows.Forms.CheckBox
+    Friend WithEvents WMXToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PLtab As System.Windows.Forms.TabPage
+    Friend WithEvents ManDownGroup As System.Windows.Forms.GroupBox
+
+End Class

@@ -1,0 +1,60 @@
+Partial Class Manager
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents EncryptionGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents Update7 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents KeyPhrase As System.Windows.Forms.TextBox
+    Friend WithEvents NMEAListBox As System.Windows.Forms.CheckedListBox
+    Friend WithEvents SleepModeListBox As System.Windows.Forms.ComboBox
+    Friend WithEvents LEDcombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ListenIDlabel As System.Windows.Forms.Label
+    Friend WithEvents ListenAddr As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents MaxPacketLabel As System.Windows.Forms.Label
+    Friend WithEvents OTAlabel As System.Windows.Forms.Label
+    Friend WithEvents LEDlabel As System.Windows.Forms.Label
+    Friend WithEvents SleepModeLabel As System.Windows.Forms.Label
+    Friend WithEvents IOModeLabel As System.Windows.Forms.Label
+    Friend WithEvents CarrDetectLevel As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CarrDetLabel As System.Windows.Forms.Label
+    Friend WithEvents CharEcho As System.Windows.Forms.CheckBox
+    Friend WithEvents SingleHopCB As System.Windows.Forms.CheckBox
+    Friend WithEvents CDoperationCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents CDoperationLabel As System.Windows.Forms.Label
+    Friend WithEvents RepeaterDelayUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents RptDelayLabel As System.Windows.Forms.Label
+    Friend WithEvents MenuStrip2 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OFFbutton As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents StopUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ParityCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents Trig1CLB As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Trig2CLB As System.Windows.Forms.CheckedListBox
+    Friend WithEvents In2Text As System.Windows.Forms.Label
+    Friend WithEvents In1text As System.Windows.Forms.Label
+    Friend WithEvents EncryptionLabel As System.Windows.Forms.Label
+    Friend WithEvents EncryptionDD As System.Windows.Forms.ComboBox
+    Friend WithEvents CTSthrLabel As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents CTSthresholdUD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TimeLabel As System.Windows.Forms.Label
+    Friend WithEvents RepeaterWarningBox As System.Windows.Forms.TextBox
+    Dim WithEvents TCPportNumBox As System.Windows.Forms.NumericUpDown
+
+End Class
