@@ -1,4 +1,4 @@
-Module Declarations
+Public Module Declarations
 
     ''' <summary>
     ''' One radio setting with flags for where its value came from.
@@ -59,12 +59,45 @@ Module Declarations
         Dim ParameterToSend As String 'text Parameter
         Dim Status As RadioResponses
     End Structure
-    Enum TrigBitsOperation
-        Unused
+    Enum BITFUNCTION
+        NOTUSED
         ActiveHigh
         ActiveLow
         Exception
         UnknownOperation
+    End Enum
+    Enum ConnectionMachinestates
+        NoRadioOffline
+        StartConnection
+        CheckForCTS
+        OnlineNot_CM
+        BeginSearchCommandMode
+        BeginSearchCMSearchCommandModeNoK
+        SearchCMSearchCommandModeNoOK
+        BeginPWsub
+        GetATOKreplyFromCom
+        GotPASSofTIMEOUT
+        SearchCMGotPASSofTIMEOUTatCM
+        DoSearchCMCommandModeFound
+        RadioCommandQueue1_2
+        RadioCommandQueue1_PING
+        RadioCommandQueue1_GotERR
+        COM_ERROR
+        RadioCommandQueue1_GetOK
+        DoFW_Updates_AtCommandMode
+        DisconnectAttempt
+    End Enum
+    Enum CurrentOperations
+        None
+        Reading
+        Writing
+        Writing_then_Resetting
+        Connecting
+        Disconnecting
+    End Enum
+    Enum BOOTLOADERS
+        BOOT_NONE
+        BOOT_2012
     End Enum
     Enum viewMODES
         BASIC

@@ -280,10 +280,10 @@ Partial Public Class Manager
             ' The button toggles. From OFFLINE it starts the power-on sequence, and from any other
             ' state it drops back to FIND_RADIO. The queue is flushed on both paths so commands
             ' from the previous run are not sent.
-            If ComState = State.OFFLINE Then
+            If ComState = ConnectionMachinestates.NoRadioOffline Then
                 DiscoverButton.Text = "Stop Searching"
                 TerminalWindow.Clear()
-                ComState = State.TURNING_ON
+                ComState = ConnectionMachinestates.StartConnection
                 FlushQueue()
                 CurrentOperation = 4
 
@@ -292,7 +292,7 @@ Partial Public Class Manager
                 DiscoverButton.Text = "Discover Radio"
                 TerminalWindow.Clear()
                 FlushQueue()
-                ComState = State.FIND_RADIO
+                ComState = ConnectionMachinestates.DisconnectAttempt
                 StatusTextTop.Text = "Off-Line"
 
             End If

@@ -477,23 +477,23 @@ Partial Public Class Manager
             'DISCONNECT
             PutInCommandQueue("EXIT", "")
             ConnectedInCommandMode = False
-            CurrentOperation = OPERATION.DISCONNECT
+            CurrentOperation = CurrentOperations.Disconnecting
         Else 'we want to connect
             'CHECK FOR SERVER WAITING FOR CONNECTION
             Try
                 Select Case MyCommPipe.MyCommMethod
                     Case CommunicationPipe.CommunicationMethod.COMport
-                        ComState = COMS.CONNECT
+                        ComState = ConnectionMachinestates.StartConnection
                     Case CommunicationPipe.CommunicationMethod.TCPclient
-                        ComState = COMS.CONNECT
+                        ComState = ConnectionMachinestates.StartConnection
                     Case CommunicationPipe.CommunicationMethod.TCPserver
                         ' The button caption is the only record of whether the TCP server is
                         ' running. The compared text must match the caption exactly.
                         If OnLineButton.Text = "Stop Server" Then
-                            ComState = COMS.DISCONNECT
+                            ComState = ConnectionMachinestates.NoRadioOffline
                             MyCommPipe.Close()
                         Else
-                            ComState = COMS.CONNECT
+                            ComState = ConnectionMachinestates.StartConnection
                         End If
                 End Select
             Catch ex As Exception
@@ -521,10 +521,10 @@ Partial Public Class Manager
         TerminalWindow.Clear()
 
         Successful = True
-        CurrentOperation = OPERATION.UPDATE
+        CurrentOperation = CurrentOperations.Writing
 
         If Update1.Checked Then
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             ' The frequency tree is read into the radio before the frequencies are stored from it.
             ReadFreqTree()
             StoreFrequencies(False)
@@ -535,7 +535,7 @@ Partial Public Class Manager
         If Update2.Checked Then 'miscellaneous parameters
             Update2.Checked = False
             StoreRadioSettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
             ' Firmware older than B16 needs ATSV after groups 2, 3 or 4. ATSV is queued last so it
             ' follows all the stored settings.
@@ -545,7 +545,7 @@ Partial Public Class Manager
             Update3.Checked = False
             ReadFreqTree()
             StoreSerialSettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
             If Not VersionIsAtLeast("B16") Then NeedsReboot = True
         End If
@@ -554,7 +554,7 @@ Partial Public Class Manager
 
             Update4.Checked = False
             StoreAdvancedSettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
             If Not VersionIsAtLeast("B16") Then NeedsReboot = True
         End If
@@ -562,56 +562,56 @@ Partial Public Class Manager
         If Update10.Checked And Update10.Enabled Then
             Update10.Checked = False
             StoreGPSmodeSetting()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Update5.Checked And Update5.Enabled Then
             Update5.Checked = False
             StoreGPSsettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Update6.Checked And Update6.Enabled Then
             Update6.Checked = False
             StoreTDMAsettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Update7.Checked And Update7.Enabled Then 'keyphrase
             Update7.Checked = False
             StoreKeyphrase()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Update8.Checked And Update8.Enabled Then
             Update8.Checked = False
             StoreTrigSettings(CurrentRadio)
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Update9.Checked Then
             Update9.Checked = False
             StoreRepeaterSettings()
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If UpdatePL1.Checked And UpdatePL1.Enabled Then
             StoreManDown()
             UpdatePL1.Checked = False
-            CurrentOperation = OPERATION.UPDATE
+            CurrentOperation = CurrentOperations.Writing
             DoUpdate = True
         End If
 
         If Not DoUpdate Then
             MsgBox("Nothing was selected for update. Click the UPDATE box or edit a parameter.")
             ' When nothing is ticked, the operation returns to IDLE and nothing is queued.
-            CurrentOperation = OPERATION.IDLE
+            CurrentOperation = CurrentOperations.None
         ElseIf NeedsReboot Then
             PutInCommandQueue("ATSV", "")
         End If

@@ -601,7 +601,7 @@ Partial Public Class Manager
         ' Values are sent only while the user has focus on the control. Setting it from code
         ' elsewhere, or disabling it, does not send anything to the radio. The radio must be
         ' connected, in command mode and idle in standby.
-        If (Balance.Enabled And Balance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = COMMANDPROC.STANDBYstate)) Then
+        If (Balance.Enabled And Balance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)) Then
             PutInCommandQueue("ATR9", Balance.Value)
             ' Stays False until the values are stored with ATSV.
             ChangesSaved = False
@@ -610,14 +610,14 @@ Partial Public Class Manager
 
     Private Sub HighBalance_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HighBalance.ValueChanged
         TerminalWindow.Text = ""
-        If (HighBalance.Enabled And HighBalance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = COMMANDPROC.STANDBYstate)) Then
+        If (HighBalance.Enabled And HighBalance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)) Then
             PutInCommandQueue("ATRH", HighBalance.Value)
             ChangesSaved = False
         End If
     End Sub
     Private Sub LowBalance_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LowBalance.ValueChanged
         TerminalWindow.Text = ""
-        If (LowBalance.Enabled And LowBalance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = COMMANDPROC.STANDBYstate)) Then
+        If (LowBalance.Enabled And LowBalance.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)) Then
             PutInCommandQueue("ATRl", LowBalance.Value)
             ChangesSaved = False
         End If
@@ -626,14 +626,14 @@ Partial Public Class Manager
 
     Private Sub FreqOffset_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FreqOffset.ValueChanged
         TerminalWindow.Text = ""
-        If (FreqOffset.Enabled And FreqOffset.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = COMMANDPROC.STANDBYstate)) Then
+        If (FreqOffset.Enabled And FreqOffset.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)) Then
             PutInCommandQueue("ATR8", FreqOffset.Value)
             ChangesSaved = False
         End If
     End Sub
     Private Sub modulation_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles modulation.ValueChanged
         TerminalWindow.Text = ""
-        If (modulation.Enabled And modulation.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = COMMANDPROC.STANDBYstate)) Then
+        If (modulation.Enabled And modulation.Focused And MyCommPipe.Connected And ConnectedInCommandMode And (ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)) Then
             PutInCommandQueue("ATR0", modulation.Value)
             ChangesSaved = False
         End If

@@ -607,6 +607,73 @@ Module Subs
         End Try
     End Function
 
+    ''' <summary>
+    ''' Lists the setting's FeatureList in order and selects the item whose Value matches. The
+    ''' previous setting's handler is taken off first and the new one is attached after the
+    ''' selection, so a rebuild neither doubles it nor lets the rebind change Value.
+    ''' </summary>
+    Public Function InitializeDropCombo(ByRef cb As ComboBox, ByRef fs As FeatureSetting) As Boolean
+        Try
+            If TypeOf cb.Tag Is FeatureSetting Then
+                RemoveHandler cb.SelectedIndexChanged, AddressOf CType(cb.Tag, FeatureSetting).ComboBox_SelectedIndexChanged
+            End If
+            cb.Tag = fs
+            If fs Is Nothing OrElse fs.FeatureList Is Nothing OrElse fs.FeatureList.Count = 0 Then
+                cb.Visible = False
+                Return False
+            End If
+
+            Dim v As String = fs.Value
+            cb.DisplayMember = "ListedText"
+            cb.DataSource = New List(Of Setting)(fs.FeatureList) ' a copy, so combos sharing a list don't share a selection
+            cb.SelectedIndex = fs.FeatureList.FindIndex(Function(s) s.Value.ToUpper.Trim = v.ToUpper.Trim)
+            AddHandler cb.SelectedIndexChanged, AddressOf fs.ComboBox_SelectedIndexChanged
+
+            If fs.MinVersion.Trim.Length > 0 Then
+                cb.Enabled = VersionIsAtLeast(fs.MinVersion)
+            Else
+                cb.Enabled = True
+            End If
+
+            cb.Visible = Not fs.Expert Or (ProgramOperation = viewMODES.EXPERT)
+            Return cb.Visible
+        Catch ex As Exception
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Lists the BitList items ticked by their values, and ties the list to the setting both ways.
+    ''' </summary>
+    Public Sub InitializeCheckedListFeatures(ByRef clb As CheckedListBox, ByRef bm As BinMaskedSetting)
+        Try
+            If TypeOf clb.Tag Is BinMaskedSetting Then
+                RemoveHandler clb.SelectedValueChanged, AddressOf CType(clb.Tag, BinMaskedSetting).SelectedValueChanged
+            End If
+            clb.Tag = bm
+            clb.Items.Clear()
+            If bm Is Nothing Then
+                clb.Visible = False
+                Exit Sub
+            End If
+
+            clb.DisplayMember = "ListedText"
+            For Each b As BinaryFeature In bm.BitList
+                clb.Items.Add(b, b.Value)
+            Next
+            bm.MyCheckListbox = clb
+            AddHandler clb.SelectedValueChanged, AddressOf bm.SelectedValueChanged
+
+            If bm.MinVersion.Trim.Length > 0 Then
+                clb.Enabled = VersionIsAtLeast(bm.MinVersion)
+            Else
+                clb.Enabled = True
+            End If
+            clb.Visible = Not bm.Expert Or (ProgramOperation = viewMODES.EXPERT)
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
         Dim MTBbinding As Binding
 

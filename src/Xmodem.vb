@@ -396,7 +396,7 @@ Public Class Xmodem
     Private Function check(ByVal isCRC As Boolean, ByVal buf As Byte(), ByVal index As Integer, ByVal sz As Integer) As Boolean
         If isCRC Then
             Dim crc As UShort
-            crc = CRC16.CRC16_ccitt(buf, index, sz)
+            crc = CRC16A(buf, index, sz)
             Dim tcrc As UShort
             tcrc = (CUShort(buf((sz + index))) << 8) + buf((sz + index + 1))
             If crc = tcrc Then
@@ -534,7 +534,7 @@ Public Class Xmodem
                     End If
                 End If
                 If UseCRC = 1 Then
-                    ccrc = CRC16.CRC16_ccitt(xbuff, 3, bufsz)
+                    ccrc = CRC16A(xbuff, 3, bufsz)
 
                     xbuff(bufsz + 3) = CByte(ccrc >> 8 And &HFF)
                     xbuff(bufsz + 4) = CByte(ccrc And &HFF)

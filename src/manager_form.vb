@@ -11,7 +11,7 @@ Partial Public Class Manager
 
         ' Runs after the read, so a completed read leaves no group marked as changed.
         ClearUpdateChecks()
-        CurrentOperation = MANAGER_OPERATION.READFLASH
+        CurrentOperation = CurrentOperations.Reading
     End Sub
 
     Private Sub ChannelNumber_ValueChanged(sender As System.Object, e As System.EventArgs) Handles ChannelNumber.ValueChanged

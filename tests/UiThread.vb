@@ -1,0 +1,63 @@
+Imports System.IO
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms on one thread with its own message loop, as the program does, so the
+''' timers tick while a test waits. USERPROFILE points at a folder that holds a manager.ini.
+''' </summary>
+Public Module UiThread
+    Private Marker As Control
+    Public Folder As String = Path.Combine(Path.GetTempPath(), "rmtests" & Process.GetCurrentProcess.Id)
+
+    Private Sub Start()
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                Marker = New Control
+                                Marker.CreateControl()
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    Public Function OnUi(Of T)(f As Func(Of T)) As T
+        If Marker Is Nothing Then Start()
+        Return Marker.Invoke(f)
+    End Function
+
+    Public Sub OnUi(a As Action)
+        OnUi(Function()
+                 a()
+                 Return True
+             End Function)
+    End Sub
+
+    ''' <summary>The program's main window, loaded and shown once.</summary>
+    Public Function MainWindow() As Manager
+        Return OnUi(Function()
+                        Dim m = WindowsApplication1.My.MyProject.Forms.Manager
+                        If Not m.Visible Then
+                            Environment.SetEnvironmentVariable("USERPROFILE", Folder)
+                            Dim ini = Folder & "\My Documents\" & m.CompanyName & "\" & Application.ProductName & "\manager.ini"
+                            Directory.CreateDirectory(Path.GetDirectoryName(ini))
+                            File.WriteAllText(ini, "MANAGER Configuration file" & vbCrLf & "END" & vbCrLf)
+                            m.Show()
+                        End If
+                        Return m
+                    End Function)
+    End Function
+
+    ''' <summary>Waits, with the message loop running, until the condition holds.</summary>
+    Public Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Double = 10)
+        Dim until = Now.AddSeconds(seconds)
+        Do Until OnUi(cond)
+            If Now > until Then Assert.Fail("timed out waiting")
+            Thread.Sleep(20)
+        Loop
+    End Sub
+End Module
