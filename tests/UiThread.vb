@@ -61,3 +61,46 @@ Public Module UiThread
         Loop
     End Sub
 End Module
+
+''' <summary>
+''' The stand-in radio on a free 127.0.0.1 port, and the main window brought on-line to it in
+''' command mode through its own TCP Client and Discover Radio.
+''' </summary>
+Public Module Link
+    Public Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    Public Function StartRadio(Optional model As String = "RV-M7", Optional password As String = "") As RadioStub.Radio
+        Dim r As New RadioStub.Radio With {.Model = model, .Password = password}
+        Dim port = FreePort()
+        r.Listen(port)
+        Dim m = MainWindow()
+        OnUi(Sub()
+                 HostIPaddress = "127.0.0.1"
+                 HostPortNumber = port
+                 m.ComPortList.SelectedIndex = -1
+                 m.ComPortList.SelectedItem = TCPCLIENT_TXT
+             End Sub)
+        Return r
+    End Function
+
+    Public Function ConnectToRadio(Optional model As String = "RV-M7", Optional password As String = "") As RadioStub.Radio
+        Dim r = StartRadio(model, password)
+        Dim m = MainWindow()
+        OnUi(Sub() m.DiscoverButton.PerformClick())
+        WaitFor(Function() ComState = ConnectionMachinestates.DoSearchCMCommandModeFound And CommandQueue(1).EntryInQueue = False, 20)
+        Return r
+    End Function
+
+    ''' <summary>Drops the link and waits until the window is off-line again.</summary>
+    Public Sub Disconnect(r As RadioStub.Radio)
+        Dim m = MainWindow()
+        OnUi(Sub() If ComState <> ConnectionMachinestates.NoRadioOffline Then ComState = ConnectionMachinestates.DisconnectAttempt)
+        WaitFor(Function() ComState = ConnectionMachinestates.NoRadioOffline And Not m.MyCommPipe.Connected)
+        r.Close()
+    End Sub
+End Module
