@@ -11,7 +11,7 @@ Partial Public Class FirmwareUpdate
 
     Friend BytesTransferred As Integer
     Friend CancelUpload As Boolean
-    Friend MyXmodem As Xmodem
+    Friend MyXmodem As New Xmodem
     Enum BootStates
         IDLE
         STARTBOOTLOAD     ' User clicked button to start
@@ -81,6 +81,7 @@ Partial Public Class FirmwareUpdate
         Try
             FileNameToLoad = ""
             CancelUpload = False
+            Timer1.Enabled = True
 
         Catch ex As Exception
 
@@ -238,6 +239,73 @@ Partial Public Class FirmwareUpdate
 
         End Try
         
+    End Sub
+
+    ''' <summary>
+    ''' Steps the bootload sequence every 10 ms. The code names no command that resets a radio, so
+    ''' the user is asked to reset it and the sequence waits for the bootloader's prompt; Skip
+    ''' Initialization (radio already in its bootloader) goes straight to sending.
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Try
+            Select Case BootloaderState
+                Case BootStates.STARTBOOTLOAD
+                    UploadInProgress = True
+                    CancelUpload = False
+                    HearTheBootloader = False
+                    ConfigureCommSettings(True)
+                    If SkipInitBox.Checked Then
+                        BootloaderState = BootStates.STARTSENDING
+                    Else
+                        BootloaderState = BootStates.START_RESETRADIO
+                    End If
+                Case BootStates.START_RESETRADIO
+                    BootStateText.Text = "Reset the radio."
+                    MyXmodem.StateCounter = 0
+                    BootloaderState = BootStates.RESETRADIO
+                Case BootStates.RESETRADIO
+                    ' About a minute (6000 ticks) for the user to reset the radio.
+                    MyXmodem.IncrementStateCounter()
+                    If CancelUpload Then
+                        BootloaderState = BootStates.BOOTCANCELLED
+                    ElseIf HearTheBootloader Then
+                        BootloaderState = BootStates.HEARDBOOTLOADER
+                    ElseIf MyXmodem.StateCounter > 6000 Then
+                        BootloaderState = BootStates.FAILEDWAKUP
+                    End If
+                Case BootStates.HEARDBOOTLOADER
+                    BootStateText.Text = "Heard bootloader"
+                    BootloaderState = BootStates.STARTSENDING
+                Case BootStates.STARTSENDING
+                    BootStateText.Text = "Sending file."
+                    MyXmodem.ByteArrayWriteFunction = AddressOf Manager.MyCommPipe.WriteByteArray
+                    MyXmodem.SendBytes(BinaryData, ByteCount, AddressOf Manager.MyCommPipe.Write, AddressOf Manager.MyCommPipe.Write)
+                    BootloaderState = BootStates.SENDINGFILE
+                Case BootStates.SENDINGFILE
+                    ' Checked before the update, so the last update shows the final status.
+                    If Not MyXmodem.TransferInProgress Then
+                        BootloaderState = If(CancelUpload, BootStates.BOOTCANCELLED, BootStates.DONESENDING)
+                    End If
+                    UpdateStatusInfo()
+                Case BootStates.DONESENDING
+                    BootStateText.Text = "Done."
+                    BootloaderState = BootStates.GOTO_IDLE
+                Case BootStates.FAILEDWAKUP
+                    BootStateText.Text = "No bootloader."
+                    BootloaderState = BootStates.GOTO_IDLE
+                Case BootStates.BOOTCANCELLED
+                    BootStateText.Text = "Cancelled."
+                    BootloaderState = BootStates.GOTO_IDLE
+                Case BootStates.GOTO_IDLE
+                    ' Also reached when the form closes: a send still running is cancelled.
+                    MyXmodem.CancelTransfer = True
+                    ConfigureCommSettings(False)
+                    UploadInProgress = False
+                    BootloaderState = BootStates.IDLE
+            End Select
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

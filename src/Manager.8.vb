@@ -201,6 +201,7 @@ Partial Public Class Manager
                 MyFirmwareUpdate.TargetBootMethod = CurrentRadio.BootLoader
                 MyFirmwareUpdate.TargetFirmwareVer = CurrentRadio.FirmwareVersion.Value
                 MyFirmwareUpdate.DirectoryName = ManagerDataDir
+                MyFirmwareUpdate.InitializeForms()
                 MyFirmwareUpdate.GetFileName()
 
                 MyFirmwareUpdate.ReadBinFromFile()

@@ -115,6 +115,8 @@ Public Class Xmodem
             TotalBytesOut = 0
             BytestoSend = BytesSend
             ByteCountToSend = Len
+            Me.ChWriteFunction = ChWriteFunction
+            Me.StrWriteFunction = StrWriteFunction
             PersentDone = 0
             TransferInProgress = True
             If OneK Then
@@ -416,9 +418,9 @@ Public Class Xmodem
     End Function
 
     ''' <summary>
-    ''' Returns bytes sent on success, -1 if the remote cancels, -2 on local cancel or handshake
-    ''' timeout, -4 when a block is never acknowledged, -5 when EOT is never acknowledged. The
-    ''' handshake allows 16 one-second waits.
+    ''' Returns bytes sent on success, -1 if the remote cancels, -2 on local cancel or timeout in the
+    ''' handshake, -4 when a block is never acknowledged or the send is cancelled, -5 when EOT is
+    ''' never acknowledged. The handshake allows 16 one-second waits.
     ''' </summary>
     Public Function XmodemTransmitThreadSub() As Integer
         Dim starttime As DateTime = Now
@@ -493,7 +495,8 @@ Public Class Xmodem
         packetno = 1
         ' Starts at 1 so the status text shows the number of the block being sent.
         TotalBlocksSent = 1
-        Do While (Not CancelTransfer)
+        ' A cancel skips the next block's sends and ends as a failed block, with CAN CAN CAN.
+        Do
             If OneK Then
                 bufsz = 1024
                 xbuff(0) = STX
@@ -569,14 +572,14 @@ Public Class Xmodem
                     If c >= 0 Then
                         If c = ACK Then
                             TotalBlocksSent = TotalBlocksSent + 1
+                            ' Advances by the full block size, padding included.
+                            BytesTransferred += bufsz
                             RaiseEvent PacketSent(bufsz)
                             If packetno = 255 Then
                                 packetno = 0
                             Else
                                 packetno += 1
                             End If
-                            ' Advances by the full block size, padding included.
-                            BytesTransferred += bufsz
                             acked = True
                         End If
                         If c = CAN Then
@@ -610,7 +613,6 @@ Public Class Xmodem
                 ' EOT is sent up to 10 times, 500 ms apart, until an ACK is seen.
                 Do
                     writeByte(EOT)
-                    StatusText = "Transfer SUCCESSFUL."
                     Thread.Sleep(500)
 
                     c = GetIntCharIn()
@@ -621,9 +623,11 @@ Public Class Xmodem
                 Loop While (retry <= 9)
                 DiscardInBuffer()
                 If c <> ACK Then
+                    StatusText = "Transfer Failed."
                     Return (-5)
                 End If
 
+                StatusText = "Transfer SUCCESSFUL."
                 Return (BytesTransferred)    'ok!
             End If
 
