@@ -139,8 +139,12 @@ Public Class Radio
         Send(Encoding.GetEncoding(28591).GetBytes(text))
     End Sub
 
+    ''' <summary>Set while a command's reply is taken down instead of sent (a WMX command packet).</summary>
+    Private Captured As StringBuilder
+
     Private Sub Reply(ByVal ParamArray lines As String())
-        Send(String.Join("", lines.Select(Function(l) l & vbCrLf)))
+        Dim text = String.Join("", lines.Select(Function(l) l & vbCrLf))
+        If Captured IsNot Nothing Then Captured.Append(text) Else Send(text)
     End Sub
 #End Region
 
