@@ -74,7 +74,7 @@ Public Module Communications
                     NewChar = Convert.ToChar(SomeNewBytes(i))
                     WMX.InputWMXchars(NewByte)
 
-                    NewInt = Asc(NewChar)
+                    NewInt = AscW(NewChar)
                     NewComms.TotalBytes += 1
                     If SerialViewer.Visible Then
                         SerialViewer.UpdateRXviewer(NewChar, NewInt)

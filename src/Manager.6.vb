@@ -436,7 +436,7 @@ Partial Public Class Manager
             End If
         End If
 
-        WMXToolStripMenuItem.Visible = ProgramOperation = viewMODES.EXPERT
+        ToolStripMenuItem4.Visible = ProgramOperation = viewMODES.EXPERT
         RepeatCaption.Visible = ProgramOperation = viewMODES.EXPERT
         ' In EXPERT view the grid is shown even with zero table entries. Outside EXPERT it is
         ' hidden even when entries exist.

@@ -15,6 +15,7 @@ Public Class SerialViewer
         Loop Until Index > MAX_COLS
         DataGridViewTX.Rows.Add()
         DataGridViewTX.Rows.Add()
+        DataGridViewTX.Rows.Add()
         DataGridViewTX.ColumnHeadersVisible = False
         DataGridViewTX.RowHeadersVisible = False
         Index = 0
@@ -29,6 +30,7 @@ Public Class SerialViewer
             DataGridViewRX.Columns.Add(Index.ToString, Index.ToString)
             Index += 1
         Loop Until Index > MAX_COLS
+        DataGridViewRX.Rows.Add()
         DataGridViewRX.Rows.Add()
         DataGridViewRX.Rows.Add()
         DataGridViewRX.ColumnHeadersVisible = False
@@ -59,9 +61,9 @@ Public Class SerialViewer
                 Index = 0
                 Do
                     DataGridViewRX.Rows(0).Cells(Index).Value = DataGridViewRX.Rows(0).Cells(Index + 1).Value
-                    ' The style is moved along with the hex value so a highlight stays with its
+                    ' The colour is copied along with the hex value so a highlight stays with its
                     ' byte as the row scrolls.
-                    DataGridViewRX.Rows(1).Cells(Index).Style = DataGridViewRX.Rows(1).Cells(Index + 1).Style
+                    DataGridViewRX.Rows(1).Cells(Index).Style.BackColor = DataGridViewRX.Rows(1).Cells(Index + 1).Style.BackColor
                     DataGridViewRX.Rows(1).Cells(Index).Value = DataGridViewRX.Rows(1).Cells(Index + 1).Value
                     DataGridViewRX.Rows(2).Cells(Index).Value = DataGridViewRX.Rows(2).Cells(Index + 1).Value
                     Index += 1

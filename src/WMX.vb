@@ -96,7 +96,6 @@ Public Class WMX
         End If
         If (Me.Visible) Then
             BytesInText.Text = Str(CharCount)
-            WMXcounttext.Text = Str(WMXmessagesReceived)
         End If
         Select Case WMX_RXstate
             Case WMXrxing.NO_CHARS_YET
@@ -278,9 +277,10 @@ Public Class WMX
         Next
         WMXpkt.RSSI = Val(S) * -1
         WMXpkt.ControlByte = RxControlByte
+        WMXpkt.ByteCount = RxDataLength
 
         S = ""
-        For I = 0 To RxDataLength
+        For I = 0 To RxDataLength - 1
             S &= Convert.ToChar(RXdataBytes(I))
         Next
         WMXpkt.DataBytes = S.ToCharArray
@@ -315,7 +315,6 @@ Public Class WMX
 
         B_PKT_STUFF2 = Date.Now.ToString
         RxMessageView.Rows().Item(0).Cells("Time").Value = B_PKT_STUFF2
-        RxMessageView.Rows().Item(0).Cells("Count").Value = 1
         If (RxMessageView.Rows.Count >= MAX_MESSAGE_ROWS) Then
             'Too many rows!
             RxMessageView.Rows.RemoveAt(RxMessageView.Rows.Count - 2)
@@ -333,6 +332,7 @@ Public Class WMX
             SourceID(I) = 0
             DestinationID(I) = 0
             TheChecksum(I) = 0
+            TheRSSI(I) = 0
         Next
         GroupNum(0) = 0
         GroupNum(1) = 0
@@ -341,7 +341,7 @@ Public Class WMX
         TheIndex = 0
     End Sub
     Private Sub WMX_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        InitRXView()
+        If RxMessageView.Columns.Count = 0 Then InitRXView()
         CommandList.Items.Add("Text from Box Above")
         CommandList.Items.Add("ATVR     ,  Retreive firmware version")
         CommandList.Items.Add("ATSL     ,  Retreive serial number")
@@ -569,7 +569,7 @@ Public Class WMX
                 IL = False
 
                 While (Not IL And n < MAX_WMX_LEN)
-                    SerialViewer.UpdateTXviewer(Wstr(n), Asc(Wstr(n)))
+                    SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
                     If (Asc(Wstr(n)) = 4) Then
                         IL = True
                     End If
@@ -577,7 +577,7 @@ Public Class WMX
                 End While
                 SerialViewer.Refresh()
 
-                Manager.MyCommPipe.Write(Wstr)
+                Manager.MyCommPipe.WriteByteArray(System.Text.Encoding.GetEncoding(28591).GetBytes(Wstr, 0, n), n)
             End If
 
         Catch ex As Exception
@@ -612,6 +612,7 @@ Public Class WMX
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         RxMessageTimer += Timer1.Interval
         ErrCount.Text = WMX_msg_errorcount.ToString
+        WMXcounttext.Text = Str(WMXmessagesReceived)
 
         If (WMX_RXstate > 0) Then
             'WMX is in process of receiving
@@ -761,7 +762,7 @@ Public Class WMX
                     IL = False
 
                     While (Not IL And n < MAX_WMX_LEN)
-                        SerialViewer.UpdateTXviewer(Wstr(n), Asc(Wstr(n)))
+                        SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
                         If (Asc(Wstr(n)) = 4) Then
                             IL = True
                         End If
@@ -769,7 +770,7 @@ Public Class WMX
                     End While
                     SerialViewer.Refresh()
 
-                    Manager.MyCommPipe.Write(Wstr)
+                    Manager.MyCommPipe.WriteByteArray(System.Text.Encoding.GetEncoding(28591).GetBytes(Wstr, 0, n), n)
 
                     AutoSendStatus.Text = "WMX to " & CurrentAutoID
                 Else
@@ -787,10 +788,10 @@ Public Class WMX
             Dim NextID As Integer = CLng("&H" & Trim(CurrentAutoID)) + 1
             Dim Last As Integer = CLng("&H" & Trim(LastID.Text))
             If (NextID > Last) Then
-                NextID = FirstID.Text
+                NextID = CLng("&H" & Trim(FirstID.Text))
 
             End If
-            CurrentAutoID = Hex(NextID)
+            CurrentAutoID = NextID.ToString("X4")
 
         Catch ex2 As Exception
             CurrentAutoID = FirstID.Text
