@@ -752,7 +752,7 @@ Public Class DigitalBit
 End Class
 
 Public Class GPSparamters
-    Friend GPSmodes As FeatureSetting
+    Public GPSmodes As FeatureSetting
     Public WPTprefix As Feature
     Public NMEAout As Feature
     Public NMEArate As Feature
@@ -784,6 +784,7 @@ Public Class GPSparamters
             If Not NMEAout Is Nothing Then NMEAout.Copy(inf.NMEAout)
             If Not GPSmodes Is Nothing Then GPSmodes.Copy(inf.GPSmodes)
             If Not NMEArate Is Nothing Then NMEArate.Copy(inf.NMEArate)
+            If Not NMEAmask Is Nothing And Not inf.NMEAmask Is Nothing Then NMEAmask.ChangeValue(inf.NMEAmask.Value)
             If Not TXrate Is Nothing Then TXrate.Copy(inf.TXrate)
             If Not IDLErate Is Nothing Then IDLErate.Copy(inf.IDLErate)
             If Not ProxTrigger Is Nothing Then ProxTrigger.Copy(inf.ProxTrigger)
@@ -885,9 +886,10 @@ Public Class TDMAparameters
     Public SlotNumber As Feature
     Public Sub Copy(ByRef tdp As TDMAparameters)
         Try
-            If EpochTime IsNot Nothing Then EpochTime = tdp.EpochTime
-            If SlotQuantity IsNot Nothing Then SlotQuantity = tdp.SlotQuantity
-            If SlotNumber IsNot Nothing Then SlotNumber = tdp.SlotNumber
+            If SlotTime IsNot Nothing Then SlotTime.Copy(tdp.SlotTime)
+            If EpochTime IsNot Nothing Then EpochTime.Copy(tdp.EpochTime)
+            If SlotQuantity IsNot Nothing Then SlotQuantity.Copy(tdp.SlotQuantity)
+            If SlotNumber IsNot Nothing Then SlotNumber.Copy(tdp.SlotNumber)
         Catch ex As Exception
 
         End Try

@@ -75,6 +75,7 @@ Public Module INIsubs
             Case UCase("SerPortNum")
                 ManagerIOport = GetCSWord(AL, 2)
             Case UCase("SerBaud")
+                Manager.MyCommPipe.COMbaud = GetCSInt(AL, 2)
                 PositionCombo(Manager.COMBaudBox, GetCSInt(AL, 2))
             Case UCase("AutoDetectRadio")
                 Manager.AutoDetect.Checked = IsOne(GetCSInt(AL, 2))

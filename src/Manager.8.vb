@@ -15,7 +15,7 @@ Partial Public Class Manager
         OpenFileDialog1.DefaultExt = "rdax"
         OpenFileDialog1.Title = "Load Radio Setup Information"
         OpenFileDialog1.FileName = ""  'clear out bad filename
-        OpenFileDialog1.Filter = "Radio Congif (RDAT,RDAX)|*.RDAT;*.RDAX| All Files (*.*)|*.*"
+        OpenFileDialog1.Filter = "Radio Congif (RDAT,RDAX)|*.rdat;*.rdax;*.RDAT;*.RDAX| All Files (*.*)|*.*"
         OpenFileDialog1.InitialDirectory = ManagerDataDir
         If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' CheckFileExists is the dialog's own option, not a test of the chosen file; while it is

@@ -20,7 +20,7 @@ Public Class TornetoModel
     Public OTAbaud As FeatureSetting ' over the air data rate if radio supports variable data rate.
     Public Repeater As RepeaterSetting  ' cls class has a repeater table with entries
     Public Channel As IntegerFeature
-    Friend Crypto As FeatureSetting
+    Public Crypto As FeatureSetting
     Public SleepModes As FeatureSetting
     Public LEDmodes As FeatureSetting
     Public CDthreshold As IntegerFeature
@@ -60,7 +60,7 @@ Public Class TornetoModel
     End Sub
     ''' <summary>
     ''' Values are copied into this model's existing objects only where both models have the member,
-    ''' so anything missing on either side keeps its current state. ModelNumber, Repeater, Crypto,
+    ''' so anything missing on either side keeps its current state. ModelNumber, Repeater,
     ''' FirmwareVersion, UpperBandFreq, LowerBandFreq and RepeterEnabled are assigned by reference
     ''' instead, so both models share those objects afterwards.
     ''' </summary>
@@ -99,10 +99,8 @@ Public Class TornetoModel
             ' The repeater table is taken only when this model already has one.
             Repeater = rm.Repeater
         End If
-        If Not rm.Crypto Is Nothing Then
-            ' Unlike Repeater, Crypto is taken whenever the file has one, even if this model had
-            ' none.
-            Crypto = rm.Crypto
+        If Not rm.Crypto Is Nothing And Not Crypto Is Nothing Then
+            Crypto.Copy(rm.Crypto)
         End If
         If Not rm.MaxPacketSize Is Nothing And Not MaxPacketSize Is Nothing Then
             MaxPacketSize.Copy(rm.MaxPacketSize)
@@ -195,8 +193,6 @@ Public Class TornetoModel
         End If
         ' Replaced outright, even when the file's value is Nothing.
         RepeterEnabled = rm.RepeterEnabled
-        IFprogrammable = rm.IFprogrammable
-        MinBootRev = rm.MinBootRev
         If Not rm.SingleHop Is Nothing And Not SingleHop Is Nothing Then
             SingleHop.Copy(rm.SingleHop)
         End If
