@@ -784,7 +784,12 @@ Public Class GPSparamters
             If Not NMEAout Is Nothing Then NMEAout.Copy(inf.NMEAout)
             If Not GPSmodes Is Nothing Then GPSmodes.Copy(inf.GPSmodes)
             If Not NMEArate Is Nothing Then NMEArate.Copy(inf.NMEArate)
-            If Not NMEAmask Is Nothing And Not inf.NMEAmask Is Nothing Then NMEAmask.ChangeValue(inf.NMEAmask.Value)
+            If Not NMEAmask Is Nothing And Not inf.NMEAmask Is Nothing Then
+                NMEAmask.Copy(inf.NMEAmask)
+                For Each b As BinaryFeature In NMEAmask.BitList
+                    b.Copy(inf.NMEAmask.BitList.Find(Function(x) x.BitNum = b.BitNum))
+                Next
+            End If
             If Not TXrate Is Nothing Then TXrate.Copy(inf.TXrate)
             If Not IDLErate Is Nothing Then IDLErate.Copy(inf.IDLErate)
             If Not ProxTrigger Is Nothing Then ProxTrigger.Copy(inf.ProxTrigger)

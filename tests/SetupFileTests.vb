@@ -45,7 +45,7 @@ Public Class SetupFileTests
             ElseIf TypeOf o Is BinaryFeature Then
                 o.Value = Not o.Value
             ElseIf TypeOf o Is BinMaskedSetting Then
-                o.ChangeValue(o.Value Xor &H181)
+                o.BitList(0).Value = Not o.BitList(0).Value
             End If
         Next
         r.SerialNumber.Value = "SN42"
