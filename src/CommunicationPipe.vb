@@ -491,7 +491,7 @@ Public Class CommunicationPipe
 
 
     ''' <summary>
-    ''' An existing server is reused. Only its DesiredServerIP is refreshed before listening again.
+    ''' An existing server is reused. Its DesiredServerIP and port are refreshed before listening again.
     ''' </summary>
     Public Function StartTheServer() As Boolean
         Try
@@ -499,6 +499,7 @@ Public Class CommunicationPipe
                 MyTelnetServer = New TelnetServer(ServerAddrHint, HostPortNumber)
             Else
                 MyTelnetServer.DesiredServerIP = ServerAddrHint
+                MyTelnetServer.MyServerPort = HostPortNumber
             End If
             MyTelnetServer.StartListen()
         Catch ex As Exception
@@ -598,12 +599,9 @@ Public Class CommunicationPipe
                         '* Get data stream from serial port
                         'read data until buffer is empty
                         While RS232Port.BytesToRead > 0
-                            ' The array is always Count + 2 long, with the two bytes after the
-                            ' data left at zero. For example, after 3 bytes it is 5 long. Callers
-                            ' must use Count, not the array length.
-                            ReDim Preserve badata(Count + 2)
+                            ' The array grows by one per byte read, so it is always Count long.
+                            ReDim Preserve badata(Count)
                             badata(Count) = CByte(RS232Port.ReadByte)
-                            badata(Count + 1) = &H0
                             Count = Count + 1
                         End While
                     Catch ex As Exception

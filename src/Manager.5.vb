@@ -165,6 +165,7 @@ Partial Public Class Manager
     Private Sub ComPortList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComPortList.SelectedIndexChanged
         'this could be a serial or TCP connection
         If MyCommPipe Is Nothing Then Exit Sub
+        ManagerIOport = ComPortList.SelectedItem
         ' The list mixes port names with the two TCP entries. Anything not matching these exact
         ' strings is treated as a COM port name.
         If ComPortList.SelectedItem = "TCP Client" Then
@@ -189,7 +190,6 @@ Partial Public Class Manager
             ' COMportMode positions the baud box from the pipe's current baud before
             ' COMBaudBox.Text is read back below.
             COMportMode()
-            ManagerIOport = ComPortList.SelectedItem
 
             'code to set the com port 
             MyCommPipe.COMbaud = StringToInt(COMBaudBox.Text)
@@ -197,8 +197,9 @@ Partial Public Class Manager
             MyCommPipe.COMbaud = StringToInt(COMBaudBox.Text)
             MyCommPipe.COMstop = StopUD.Value
             MyCommPipe.COMport = ComPortList.SelectedItem
-            MyCommPipe.COMparity = ParityCombo.SelectedText
+            MyCommPipe.COMparity = ParityCombo.Text
         End If
+        ManagerCommMode = MyCommPipe.MyCommMethod.ToString
     End Sub
 
     Sub COMportMode()

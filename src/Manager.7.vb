@@ -52,9 +52,9 @@ Partial Public Class Manager
                 ConnectedInCommandMode = False
                 Timer1.Interval = 200
 
-                ' Closing is skipped if already closed, so re-entering this state each tick does
-                ' no harm.
-                If MyCommPipe.Connected Then
+                ' Closing waits until what was written (such as EXIT) has gone out, and is skipped
+                ' if already closed, so re-entering this state each tick does no harm.
+                If MyCommPipe.Connected And MyCommPipe.OutputCount = 0 Then
                     MyCommPipe.Close()
                 End If
 
@@ -250,8 +250,8 @@ Partial Public Class Manager
                     End Try
                 End If
 
-            ' Every failed try ends here. The pipe is closed first, so each retry starts from a
-            ' fresh connection.
+            ' Every failed try ends here. The pipe is closed first, and each retry opens it again
+            ' through StartConnection, so it starts from a fresh connection.
             Case ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
                 MyCommPipe.Close()
                 CommandModeTries += 1
@@ -259,7 +259,7 @@ Partial Public Class Manager
                 ' Without AutoDetect, tries 1 and 2 retry and the third failure gives up.
                 If CommandModeTries < 3 Then
                     Cursor = Cursors.WaitCursor
-                    ComState = ConnectionMachinestates.BeginSearchCommandMode
+                    ComState = ConnectionMachinestates.StartConnection
                     ' With AutoDetect on a COM port, CommandModeTries is reset on every failure
                     ' and never reaches 3. Instead each failure moves to the next baud rate.
                     If AutoDetect.Checked And MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport Then

@@ -162,6 +162,7 @@ Public Class TelnetClient
             ' take effect on the next connect attempt.
             If ClientSub Is Nothing Then
                 ClientSub = New System.Threading.Thread(AddressOf TelnetClientTask)
+                ClientSub.IsBackground = True
                 ClientSub.Start()
             End If
         Catch ex As Exception

@@ -213,6 +213,7 @@ Public Class TelnetServer
             ' OKtoConnect, which the running thread watches.
             If (ClientSub Is Nothing) Then
                 ClientSub = New Thread(AddressOf TelnetServerTask)
+                ClientSub.IsBackground = True
                 ClientSub.Start()
             End If
         Catch ex As Exception
@@ -261,9 +262,10 @@ Public Class TelnetServer
     Sub Close()
         Try
 
-            ' Only drops the client and the listener. The thread keeps running until OKtoRun is
-            ' False.
+            ' Drops the client and the listener. Stopping the listener releases a thread blocked in
+            ' AcceptTcpClient and frees the port. The thread keeps running until OKtoRun is False.
             OKtoConnect = False
+            If ServerSocket IsNot Nothing Then ServerSocket.Stop()
         Catch ex As Exception
         End Try
     End Sub
