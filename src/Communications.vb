@@ -127,7 +127,8 @@ Public Module Communications
                                 NewComms.GotEOL = True
                             End If
                         End If
-                        Manager.TerminalWindow.AppendText(NewChar)
+                        ' The pane shows each CR as a line break.
+                        Manager.TerminalWindow.AppendText(vbCrLf)
                     Case 58 'this is a :, 
                         ANSIstreamthing &= NewChar
                         NewComms.GotEOL = False

@@ -104,8 +104,8 @@ Public Class LinkTests
         WaitFor(Function() r.Received.Count = 4)
         Assert.Equal("hi" & vbCrLf, Text.Encoding.ASCII.GetString(r.Received.ToArray))
         OnUi(Sub() Raise(m.TerminalWindow, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
-        r.Send("hello" & vbCrLf)
-        WaitFor(Function() m.TerminalWindow.Text.Contains("hello") And MyTerminal.RichTextBox1.Text.Contains("hello"))
+        r.Send("hello" & vbCrLf & "there")
+        WaitFor(Function() m.TerminalWindow.Text = "hello" & vbCrLf & "there" And MyTerminal.RichTextBox1.Text.Contains("there"))
         Assert.True(OnUi(Function() MyTerminal.Visible))
         OnUi(Sub() MyTerminal.Hide())
         Disconnect(r)
@@ -148,6 +148,22 @@ Public Class LinkTests
         Dim text = CloseMessageBox()
         Dim ips = Net.Dns.GetHostEntry(Net.Dns.GetHostName).AddressList.Where(Function(a) a.AddressFamily = Net.Sockets.AddressFamily.InterNetwork)
         Assert.Equal("Interface count:" & ips.Count & vbNewLine & String.Concat(ips.Select(Function(a) a.ToString & vbNewLine)), text)
+    End Sub
+
+    <Fact>
+    Public Sub RepliesAreReadLineByLine()
+        MainWindow()
+        Dim feed = Function(reply As String) OnUi(Function()
+                                                     ClearMyComData()
+                                                     ProcessNewData(Text.Encoding.ASCII.GetBytes(reply))
+                                                     Return NewComms
+                                                 End Function)
+        Dim ok = feed("D45" & vbCrLf & "OK" & vbCrLf)
+        Assert.Equal({"D45", "OK"}, {Lines(1), Lines(2)})
+        Assert.Equal({RadioResponses.GotOK, RadioResponses.NothingYet, RadioResponses.GotError, RadioResponses.GotTIMEOUT, RadioResponses.GotEndRPR},
+                     {ok.Response, feed("NOT OK" & vbCr).Response, feed("ATZZ error" & vbCr).Response, feed("TIMEOUT" & vbCr).Response,
+                      feed("<RPR>" & vbCr & "FROM=12" & vbCr & "-87</RPR>" & vbCr).Response})
+        Assert.True(feed("RV-M7" & vbCrLf & "OK" & vbCrLf & "Password:").GotPASSprompt)
     End Sub
 
     ''' <summary>Waits for the password form, types the password and presses OK.</summary>
