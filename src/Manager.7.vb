@@ -570,7 +570,7 @@ Partial Public Class Manager
         StoreAllBut.Enabled = ConnectedInCommandMode
         OnLineButton.Enabled = True
         Select Case MyCommPipe.MyCommMethod
-            Case CommunicationPipe.CommunicationMethod.TCPclient
+            Case CommunicationPipe.CommunicationMethod.TCPclient, CommunicationPipe.CommunicationMethod.TCPserver
                 If ConnectedInCommandMode = False Then
 
                     BandBox.Visible = False
@@ -610,8 +610,6 @@ Partial Public Class Manager
                 CDindicator.Enabled = MyCommPipe.Connected
                 CTSindicator.Enabled = MyCommPipe.Connected
                 CarrierDetect.Enabled = MyCommPipe.Connected
-
-            Case CommunicationPipe.CommunicationMethod.TCPserver
 
         End Select
 
