@@ -127,7 +127,8 @@ Public Module Communications
                                 NewComms.GotEOL = True
                             End If
                         End If
-                        ' The pane shows each CR as a line break.
+                        ' Each CR goes into the pane as CR LF, which every RichTextBox shows as
+                        ' one line break (Mono's ignores a lone CR).
                         Manager.TerminalWindow.AppendText(vbCrLf)
                     Case 58 'this is a :, 
                         ANSIstreamthing &= NewChar
