@@ -189,6 +189,7 @@ Public Class LinkTests
         WaitFor(Function() m.RadioStatus.Text = status And m.MyCommPipe.Connected = (status <> "Radio: Off-Line"))
     End Sub
 
+    ''' <summary>True when nothing holds the address and port (a bind only; nothing is sent).</summary>
     Private Function CanBind(ip As Net.IPAddress, port As Integer) As Boolean
         Dim l As New Net.Sockets.TcpListener(ip, port)
         Try
