@@ -127,7 +127,9 @@ Public Module Communications
                                 NewComms.GotEOL = True
                             End If
                         End If
-                        Manager.TerminalWindow.AppendText(NewChar)
+                        ' Each CR goes into the pane as CR LF, which every RichTextBox shows as
+                        ' one line break (Mono's ignores a lone CR).
+                        Manager.TerminalWindow.AppendText(vbCrLf)
                     Case 58 'this is a :, 
                         ANSIstreamthing &= NewChar
                         NewComms.GotEOL = False
