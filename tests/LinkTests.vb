@@ -75,7 +75,8 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub TcpServerListensAndStopServerFreesThePort()
+    Public Sub TcpServerTakesTheRadiosCallAndStopServerFreesThePort()
+        ' The tests run in a network namespace of their own, where this machine's address is 127.0.0.1.
         Dim m = MainWindow()
         For Each port In {FreePort(), FreePort()}
             OnUi(Sub()
@@ -86,7 +87,11 @@ Public Class LinkTests
                  End Sub)
             WaitFor(Function() m.OnLineButton.Text = STOP_SERVER)
             Dim ip = OnUi(Function() m.MyCommPipe.MyTelnetServer.MyServerIP)
-            WaitFor(Function() Not CanBind(ip, port))
+            Assert.Equal("127.0.0.1", ip.ToString)
+            Dim r As New RadioStub.Radio
+            r.Dial(port)
+            WaitFor(Function() m.RadioStatus.Text = "Radio: Operational, not command mode.")
+            r.Close()
             OnUi(Sub() m.OnLineButton.PerformClick())
             WaitFor(Function() m.OnLineButton.Text = "Listen")
             Assert.True(CanBind(ip, port))
