@@ -235,19 +235,16 @@ Partial Public Class Manager
 
             Case "ATXR"
                 If Size > 0 Then
-                    If CurrentRadio.Repeater IsNot Nothing Then
-                        CurrentRadio.Repeater.Enabled = CmdValue
+                    If CurrentRadio.RepeterEnabled IsNot Nothing Then
+                        CurrentRadio.RepeterEnabled.Value = CmdValue
                     End If
                 End If
 
 
-            ' ATL and +++ are matched here so they do nothing and never reach the generic lookup
-            ' in Case Else.
-            Case "ATL"
-
             Case "ATPO"
                 If Size > 0 And TheValue >= PowerOutputSetting.Minimum And TheValue <= PowerOutputSetting.Maximum Then
                     PowerOutputSetting.Value = TheValue
+                    CurrentRadio.RFpowerSetting.Value = TheValue
                 End If
 
             Case "ATR3"
@@ -338,7 +335,7 @@ Partial Public Class Manager
                 End If
             Case "TRIGEX"
                 If Size > 0 Then
-                    For D = 0 To CurrentRadio.GPSfeatures.TrigBits.Count
+                    For D = 0 To CurrentRadio.GPSfeatures.TrigBits.Count - 1
                         If (2 ^ D And TheValue) > 0 Then
                             CurrentRadio.GPSfeatures.TrigBits.Item(D).value = BITFUNCTION.EXCEPTION
                         End If
@@ -412,6 +409,8 @@ Partial Public Class Manager
                     RSSIval.Enabled = True
                 End If
 
+            ' +++ is matched here so it does nothing and never reaches the generic lookup in Case
+            ' Else.
             Case "+++"
 
             Case "CALVALUE"

@@ -95,11 +95,11 @@ Partial Public Class Manager
             If CurrentRadio IsNot Nothing Then
                 CurrentRadio.MergeSettings(R)
             End If
-            ' Clears the pending-update marks after loading, so the loaded values are not flagged
-            ' as user changes. All errors are swallowed, and a failed load leaves the current
-            ' setup as it was.
-            ClearUpdateChecks()
+            ' Clears the pending-update marks after the tabs are rebuilt from the loaded values,
+            ' so they are not flagged as user changes. All errors are swallowed, and a failed load
+            ' leaves the current setup as it was.
             BuildFeatureTabs(CurrentRadio)
+            ClearUpdateChecks()
         Catch ex As Exception
         End Try
     End Function
@@ -184,20 +184,23 @@ Partial Public Class Manager
             RepeaterWarningBox.Visible = False
             RepeaterGrid.Enabled = False
             RepeatCaption.Enabled = False
-            RepeaterGrid.CurrentCell.Selected = False
+            ' A hidden grid (basic view) has no current cell.
+            If RepeaterGrid.CurrentCell IsNot Nothing Then RepeaterGrid.CurrentCell.Selected = False
         End If
         Update9.Checked = True
     End Sub
     Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Try
-            ' Loads the defaults for the chosen model. If the model is not found, the current
+            ' Loads the defaults for the chosen model. The list entry is the object already
+            ' edited, so the list is built again first. If the model is not found, the current
             ' radio is kept, and the tabs are still rebuilt.
+            InitializeRadioList()
             Dim Rnumber As TornetoModel = FindRadioModel(ModelNumBox.SelectedItem.ToString)
             If Rnumber IsNot Nothing Then
                 CurrentRadio = Rnumber
             End If
-            ClearUpdateChecks()
             BuildFeatureTabs(CurrentRadio)
+            ClearUpdateChecks()
         Catch ex As Exception
         End Try
     End Sub
@@ -356,8 +359,8 @@ Partial Public Class Manager
             FreqCMS.Enabled = True
             FreqTree.CausesValidation = True
 
-            BandwidthCMS.Items.Add("Wide (12.5kHz)")
-            BandwidthCMS.Items.Add("Narrow (25kHz)")
+            BandwidthCMS.Items.Add("Wide (25kHz)")
+            BandwidthCMS.Items.Add("Narrow (12.5kHz)")
             BandwidthCMS.Enabled = True
         Catch ex As Exception
         End Try

@@ -9,6 +9,7 @@ Partial Public Class Manager
     Public Sub BuildFeatureTabs(ByVal Rad As TornetoModel)
         Dim CompPort As SerialComPort
         Dim KeepTab As Integer
+        Dim Shown As Boolean
 
         ' This remembers the open tab so it can be restored at the end, after the tab control has
         ' been forced to tab 0 and redrawn.
@@ -29,19 +30,15 @@ Partial Public Class Manager
         ' GENERIC RAD
         '##########################################################################################################################################################
 
-        InitializeHexTextBox(MyIDBox, Rad.MyID)
-        ' This is read after the initializer runs, so the label follows whatever visibility the
-        ' initializer left on the box.
-        MYIDlabel.Visible = MyIDBox.Visible
+        ' Each label follows its initializer's result. A control's Visible reads False while its
+        ' tab is not shown, so it cannot be copied into the label.
+        MYIDlabel.Visible = InitializeHexTextBox(MyIDBox, Rad.MyID)
 
-        InitializeHexTextBox(TOIDbox, Rad.TOID)
-        TOIDlabel.Visible = TOIDbox.Visible
+        TOIDlabel.Visible = InitializeHexTextBox(TOIDbox, Rad.TOID)
 
-        InitializeHexTextBox(AddrMask, Rad.IDMask)
-        AddrMaskLabel.Visible = AddrMask.Visible
+        AddrMaskLabel.Visible = InitializeHexTextBox(AddrMask, Rad.IDMask)
 
-        InitializeHexTextBox(ListenAddr, Rad.ListenID)
-        ListenIDlabel.Visible = ListenAddr.Visible
+        ListenIDlabel.Visible = InitializeHexTextBox(ListenAddr, Rad.ListenID)
 
         InitializeCheckboxFeature(BCLcheck, Rad.GetFeature("ATBC"), False)
         InitializeCheckboxFeature(HW_Flow_Control, Rad.GetFeature("ATCH"), False)
@@ -79,15 +76,17 @@ Partial Public Class Manager
                 ' HardwareFlowControl setting wins.
                 InitializeCheckboxFeature(HW_Flow_Control, CompPort.HardwareFlowControl, False)
                 InitializeCheckboxFeature(CharEcho, CompPort.Echo, False)
-                SerTimeoutLabel.Visible = InitializeUpDnIntFeature(SerTimeout, CompPort.Timeout)
-                SerTimeoutUnits.Visible = SerTimeoutLabel.Visible
+                Shown = InitializeUpDnIntFeature(SerTimeout, CompPort.Timeout)
+                SerTimeoutLabel.Visible = Shown
+                SerTimeoutUnits.Visible = Shown
                 DataBitsLabel.Visible = InitializeUpDnIntFeature(NumDataBits, CompPort.NumDataBits)
                 StopBitsLabel.Visible = InitializeUpDnIntFeature(StopBitsUD, CompPort.StopBits)
 
                 CDoperationLabel.Visible = InitializeDropCombo(CDoperationCombo, Rad.ComPorts(0).CDOperation)
 
-                Label13.Visible = InitializeUpDnIntFeature(CTSthresholdUD, Rad.ComPorts(0).CTSthreshold)
-                CTSthrLabel.Visible = Label13.Visible
+                Shown = InitializeUpDnIntFeature(CTSthresholdUD, Rad.ComPorts(0).CTSthreshold)
+                Label13.Visible = Shown
+                CTSthrLabel.Visible = Shown
 
                 IOModeLabel.Visible = InitializeDropCombo(IOModeCombo, Rad.ComPorts(0).IOmode)
             Else
@@ -112,9 +111,6 @@ Partial Public Class Manager
         ' OTA
         '#########################################################################################################################################################################        
         OTAlabel.Visible = InitializeDropCombo(OTABaudList, Rad.OTAbaud)
-        ' This overwrites the value just assigned. The label ends up following the combo's
-        ' visibility, not the initializer's return value.
-        OTAlabel.Visible = OTABaudList.Visible
 
         '#########################################################################################################################################################################
         ' crypto
@@ -205,8 +201,7 @@ Partial Public Class Manager
 
         If Rad.Repeater IsNot Nothing Then
             If Rad.Repeater.TableEntries IsNot Nothing Then
-                ' This overrides the state that SetCheckboxBinFeature gave RepeatEnable above.
-                RepeatEnable.Checked = CBool(Rad.Repeater.Enabled)
+                RepeatEnable.Checked = Rad.RepeterEnabled.Value
                 RepeatEnable.Visible = True
                 RepeatEnable.Enabled = True
                 RepeaterGrid.Enabled = True
@@ -304,14 +299,11 @@ Partial Public Class Manager
             InitializeUpDown(NMEArateUD, Rad.GPSfeatures.NMEArate)
             InitializeUpDown(TXrateUD, Rad.GPSfeatures.TXrate)
             InitializeUpDown(IdleRate, Rad.GPSfeatures.IDLErate)
-            InitializeUpDown(ProxTrigger, Rad.GPSfeatures.ProxTrigger)
-            Label26.Visible = ProxTrigger.Visible
+            Label26.Visible = InitializeUpDown(ProxTrigger, Rad.GPSfeatures.ProxTrigger)
 
-            InitializeUpDown(TrigDXbox, Rad.GPSfeatures.TrigDx)
-            Label24.Visible = TrigDXbox.Visible
+            Label24.Visible = InitializeUpDown(TrigDXbox, Rad.GPSfeatures.TrigDx)
 
-            InitializeUpDown(TrigSpeedUD, Rad.GPSfeatures.TrigSpeed)
-            Label25.Visible = TrigSpeedUD.Visible
+            Label25.Visible = InitializeUpDown(TrigSpeedUD, Rad.GPSfeatures.TrigSpeed)
 
             'Initialize the list of names for each trigger variable
             In0List.Items.Clear()

@@ -754,12 +754,15 @@ Partial Public Class Manager
             Dim MyTree As TreeView = FreqTree
             Dim ParentContextMenu As ContextMenuStrip = DirectCast(e.ClickedItem.GetCurrentParent(), ContextMenuStrip)
             Dim myString As String = e.ClickedItem.Text()
-            ' Any selected node takes the first letter of the clicked item, upper-cased.
+            ' Any selected node takes the first letter of the clicked item, upper-cased. As with a
+            ' typed frequency, the channel is marked and Update1 ticked, so Store sends it.
             If CurrentChannelNodeClicked >= 0 And myString.Count > 0 Then
                 If CurrentChannelBranchClicked < MyTree.Nodes.Count() Then
                     If CurrentChannelNodeClicked < MyTree.Nodes(CurrentChannelBranchClicked).Nodes.Count Then
                         Dim thechar As Char = Strings.Left(myString, 1).ToUpper()
                         MyTree.Nodes(CurrentChannelBranchClicked).Nodes(CurrentChannelNodeClicked).Text = thechar
+                        MyTree.Nodes(CurrentChannelBranchClicked).Nodes(0).Checked = True
+                        Update1.Checked = True
                     End If
                 End If
             End If

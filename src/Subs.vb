@@ -55,6 +55,13 @@ Module Subs
                 PutInCommandQueue(DoNextString, "")
             End If
         Next
+        ' The trigger masks are not in the command list. TRIGBITS goes first, because its reply
+        ' rewrites every bit and TRIGPOL and TRIGEX then mark theirs.
+        If Not CurrentRadio.GPSfeatures Is Nothing Then
+            PutInCommandQueue("TRIGBITS", "")
+            PutInCommandQueue("TRIGPOL", "")
+            PutInCommandQueue("TRIGEX", "")
+        End If
     End Sub
 
 
@@ -674,7 +681,11 @@ Module Subs
         End Try
     End Sub
 
-    Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
+    ''' <summary>
+    ''' Returns True only when the box is shown, so its label can follow it even while its tab is
+    ''' not on screen.
+    ''' </summary>
+    Public Function InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting) As Boolean
         Dim MTBbinding As Binding
 
         Try
@@ -682,10 +693,12 @@ Module Subs
 
             If Not fl Is Nothing Then
                 MTBbinding = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
-                mtb.DataBindings.Add(MTBbinding)
                 ' In a MaskedTextBox mask, "a" is an optional letter or digit, so the box takes up
-                ' to four alphanumeric characters.
-                mtb.Mask = "aaaa"
+                ' to four alphanumeric characters. Under Mono setting a Mask, even the same one,
+                ' blanks the text to "____", so it is set only when it differs and before the
+                ' binding, and the blank never reaches the setting.
+                If mtb.Mask <> "aaaa" Then mtb.Mask = "aaaa"
+                mtb.DataBindings.Add(MTBbinding)
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then
                         mtb.Visible = True
@@ -699,10 +712,10 @@ Module Subs
 
                 If Not fl.Expert Then
                     mtb.Visible = True
-                    Exit Sub
+                    Return True
                 Else
                     mtb.Visible = (ProgramOperation = viewMODES.EXPERT)
-                    Exit Sub
+                    Return (ProgramOperation = viewMODES.EXPERT)
                 End If
 
             Else
@@ -711,8 +724,8 @@ Module Subs
 
         Catch ex As Exception
         End Try
-
-    End Sub
+        Return False
+    End Function
     Public Sub InitializeTextBox(ByRef mtb As TextBox, ByRef fl As Feature)
         Dim MTBbinding As Binding
 

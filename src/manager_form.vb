@@ -495,7 +495,7 @@ Partial Public Class Manager
 
 
     ''' <summary>
-    ''' Marks every group except UpdatePL1, and both children of every channel node.
+    ''' Marks every group, and both children of every channel node.
     ''' </summary>
     Private Sub StoreAllBut_Click(sender As System.Object, e As System.EventArgs) Handles StoreAllBut.Click
         Update1.Checked = True
@@ -508,6 +508,7 @@ Partial Public Class Manager
         Update8.Checked = True
         Update9.Checked = True
         Update10.Checked = True
+        UpdatePL1.Checked = True
 
         For x As Int32 = 0 To (FreqTree.Nodes.Count - 1)
             FreqTree.Nodes(x).Nodes(0).Checked = True

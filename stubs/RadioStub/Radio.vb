@@ -41,7 +41,7 @@ Public Class Radio
                         "ATMK=FFFF", "ATLA=0001", "ATCT=60000", "ATNS=1", "ATND=8", "ATR3=20", "ATCH=0", "ATE=0",
                         "ATJF=3800", "ATIO=0", "ATNB=0", "ATR1=0", "ATBD=4", "ATPO=100", "ATTT=400", "ATCD=-110",
                         "ATGP=0", "ATL=0", "ATSM=0", "ATR2=5", "ATXR=0", "ATHX=0", "ATXT=0", "ATEN=0",
-                        "BAND=VHF 150.000 174.000", "DATAMUTE=0", "GPS=2", "IDLERATE=0", "NMEAMASK=2", "NMEAOUT=1",
+                        "BAND=VHF 150.000 174.000", "DATAMUTE=0", "GPS=2", "IDLERATE=30", "NMEAMASK=2", "NMEAOUT=1",
                         "NMEARATE=5", "PROX=0", "TRIGDX=0", "TRIGSPEED=0", "TXRATE=10", "PREFIX=0", "TDMATIME=10",
                         "SLOTNUM=1", "SLOTQTY=1", "SLOTTIME=100", "MANDOWN=0", "TRIGBITS=0", "TRIGPOL=0", "TRIGEX=0",
                         "KEYPHRASE=", "ATR9=0", "ATRH=0", "ATRL=0", "ATR8=0", "ATR0=0", "AT$P=0", "ATRA=0"}
