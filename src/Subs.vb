@@ -642,8 +642,9 @@ Module Subs
                 cb.Enabled = True
             End If
 
+            ' The result is returned, not cb.Visible, which reads False while the tab is not shown.
             cb.Visible = Not fs.Expert Or (ProgramOperation = viewMODES.EXPERT)
-            Return cb.Visible
+            Return Not fs.Expert Or (ProgramOperation = viewMODES.EXPERT)
         Catch ex As Exception
         End Try
         Return False

@@ -598,7 +598,8 @@ Partial Public Class Manager
         Dim i As Integer
 
         Try
-            For Each i In p.CheckedIndices 'clears all checkboxes
+            ' A copy is walked, because unchecking changes CheckedIndices (Mono throws on that).
+            For Each i In p.CheckedIndices.Cast(Of Integer).ToArray 'clears all checkboxes
                 p.SetItemCheckState(i, CheckState.Unchecked)
             Next 'i
 
