@@ -10,7 +10,10 @@ Public Class SettingsTests
         WaitFor(Function() CurrentOperation = CurrentOperations.None And m.StatusTextTop.Text.StartsWith(status), 240)
     End Sub
 
-    ''' <summary>Brings the window on-line to a stand-in holding the given settings, and off-line after.</summary>
+    ''' <summary>
+    ''' Brings the window on-line to a stand-in holding the given settings, and off-line after with
+    ''' the first model selected again, as the window starts.
+    ''' </summary>
     Private Shared Sub WithRadio(model As String, settings As String(), body As Action(Of RadioStub.Radio, Manager))
         Dim r = ConnectToRadio(model)
         Try
@@ -20,6 +23,7 @@ Public Class SettingsTests
             body(r, MainWindow())
         Finally
             Disconnect(r)
+            OnUi(Sub() MainWindow().ModelNumBox.SelectedItem = "RV-M7")
         End Try
     End Sub
 
