@@ -404,6 +404,9 @@ Partial Public Class Manager
                     FreqOffset.Value = TheValue
                 End If
                 FreqOffset.Enabled = True
+            Case "ATFR"
+                ' The RX frequency in MHz; the band scope's channel sweep shows it (LastRXfreq is in Hz).
+                If Size > 0 Then LastRXfreq = StringToDouble(ParmS) * 1000000.0
             Case "ATRQ"
                 If Size > 0 Then
                     RSSIval.Text = ParmS

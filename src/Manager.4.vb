@@ -710,8 +710,10 @@ Partial Public Class Manager
         Dim chan As Integer = Convert.ToInt32(ChannelNumber.Value)
         If (ConnectedInCommandMode = True) Then
             Try
-                ' Sends the selected channel's RX frequency back to the radio after a band scan.
+                ' Sends the selected channel's RX frequency back to the radio after a band scan,
+                ' on that channel, which a channel sweep leaves elsewhere.
                 ' The frequency text is trimmed and ends with a carriage return.
+                PutInCommandQueue("ATHP", chan.ToString)
                 PutInCommandQueue("ATFR ", Trim(FreqTree.Nodes(chan - 1).Nodes.Item(0).Text) + vbCr)
             Catch ex As Exception
                 MsgBox("Error. Could not restore radio's receive frequency. Please check it.")

@@ -217,12 +217,14 @@ Public Class Spectrum
 
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfFreq.ValueChanged
         Display.Refresh()   ' New sample size, so update the display
 
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' The step left waiting by a stop or an exit is requested afresh in the next sweep.
+        SAdisplay(CurrentReadingIndex).Requesed = False
         CurrentReadingIndex = 0
         ' Clears any pending answer so it is not stored against step 0.
         Manager.RSSIval.Tag = False
@@ -358,6 +360,8 @@ Public Class Spectrum
     Public Sub ExitSA()
         Manager.RestoreFrequency()
         SAtimer.Enabled = False
+        Running = False
+        Button1.Text = "Start"
         Me.Hide()
     End Sub
 
