@@ -83,7 +83,10 @@ Public Class BandScopeTests
         Assert.Equal("Stop", OnUi(Function() s.Button1.Text))
         WaitFor(Function() Count(r, "ATRQ") >= before + 6, 60)
         Assert.Equal(Enumerable.Range(1, 6).SelectMany(Function(n) {"ATHP " & n, "ATFR", "ATRQ"}), r.Commands.ToArray.Skip(n0).Take(18))
-        OnUi(Sub() s.ExitButton.PerformClick())
+        ' Closing the form puts the frequency back too.
+        n0 = r.Commands.Count
+        OnUi(Sub() s.Close())
+        WaitFor(Function() r.Commands.Count >= n0 + 2 AndAlso r.Commands.ToArray.Last = "ATFR  " & rx)
         Idle()
         Disconnect(r)
     End Sub
