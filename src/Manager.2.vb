@@ -106,6 +106,7 @@ Partial Public Class Manager
             UpdateTestSettings()
 
             TestChannel.Value = 1
+            SetupFactoryObjects()
             NoFactorySettings()
 
             LoadComPortBox(ComPortList, 24)

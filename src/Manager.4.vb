@@ -451,7 +451,7 @@ Partial Public Class Manager
         TestChannel.Minimum = ChannelNumber.Minimum
         TestChannel.Maximum = ChannelNumber.Maximum
         chan = Convert.ToInt32(TestChannel.Value)
-        If (chan >= FreqTree.Nodes.Count) Then
+        If (chan > FreqTree.Nodes.Count) Then
             Exit Sub
         End If
 

@@ -21,11 +21,6 @@ Public Class BandScopeTests
         Return s.MarkerLabel.Text
     End Function
 
-    ''' <summary>Waits until every queued command has had its answer.</summary>
-    Private Shared Sub Idle()
-        WaitFor(Function() CommandQueue(1).EntryInQueue = False And ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)
-    End Sub
-
     Private Shared Function Count(r As RadioStub.Radio, cmd As String) As Integer
         Return r.Commands.ToArray.Where(Function(c) c.StartsWith(cmd)).Count
     End Function
@@ -91,3 +86,10 @@ Public Class BandScopeTests
         Disconnect(r)
     End Sub
 End Class
+
+Public Module Queue
+    ''' <summary>Waits until every queued command has had its answer.</summary>
+    Public Sub Idle()
+        WaitFor(Function() CommandQueue(1).EntryInQueue = False And ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)
+    End Sub
+End Module

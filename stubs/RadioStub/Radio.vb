@@ -30,6 +30,8 @@ Public Class Radio
     End Enum
     Private Mode As Modes = Modes.Data
     Private Plusses As Integer
+    Private ReadOnly CalNames As String() = {"ATR9", "ATRH", "ATRL", "ATR8", "ATR0", "AT$P", "ATRA"}
+    Private CalNext As Integer
     Private LineIn As New StringBuilder
     Private Listener As TcpListener
     Private Stream As NetworkStream
@@ -258,6 +260,11 @@ Public Class Radio
                 Reply("Stat " & parm, "Commands=" & Commands.Count, "DataBytes=" & Received.Count, "OK")
             Case "OFF", "ATTD", "AT$A", "AT$B", "ATRT"
                 Reply("OK")
+            Case "CALVALUE"
+                ' One calibration setting per query, in turn, as "<command> <value>" (the Tech Table's row).
+                Dim name = CalNames(CalNext Mod CalNames.Length)
+                CalNext += 1
+                Reply(name & " " & Table(name), "OK")
             Case Else
                 If parm <> "" Then
                     Table(cmd) = parm
