@@ -49,7 +49,7 @@ Public Class Setting
         End Get
         Set(ByVal value As String)
             If value IsNot Nothing Then
-                Me.Value = value
+                Me.Description = value
             End If
         End Set
     End Property
@@ -330,8 +330,9 @@ Public Class Feature
         Get
             Try
                 ' Unlike BinaryValue, this searches for the whole Value inside "1TtYyOo". "1" or
-                ' "T" matches, but a longer word such as "Yes" does not, and so reads as False.
-                If InStr("1TtYyOo", Value) Then
+                ' "T" matches, but a longer word such as "Yes" does not, and so reads as False. An
+                ' empty Value, which InStr would find at 1, reads as False too.
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Value) Then
                     Return True
                 End If
                 Return False
@@ -352,7 +353,7 @@ Public Class Feature
         Get
             Try
                 ' This is the inverse reading of BinaryOneProperty: a match gives False.
-                If InStr("1TtYyOo", Value) Then
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Value) Then
                     Return False
                 End If
                 Return True
@@ -519,14 +520,16 @@ Public Class BinMaskedSetting
     End Sub
 
     ''' <summary>
-    ''' This returns True as soon as the matching bit is set, so UpdateCLB runs only when no bit
-    ''' matched. Value is not recomputed in this overload.
+    ''' This returns True as soon as the matching bit is set, after Value is recomputed and the
+    ''' checked list refreshed.
     ''' </summary>
     Function ChangeValue(ByRef bt As Integer, ByRef V As Boolean) As Boolean
         Try
             For Each b As BinaryFeature In BitList
                 If b.BitNum = bt Then
                     b.Value = V
+                    ComputeMask()
+                    UpdateCLB()
                     Return True
                 End If
             Next
@@ -691,6 +694,17 @@ Public Class BinaryFeature
         End Get
         Set(ByVal value As Boolean)
             Me.Value = value
+        End Set
+    End Property
+
+    ''' <summary>The inverse of ValueProp, for a check box that shows the feature inverted.</summary>
+    <Xml.Serialization.XmlIgnore()>
+    Public Property InvertedProp() As Boolean
+        Get
+            Return Not Value
+        End Get
+        Set(ByVal value As Boolean)
+            Me.Value = Not value
         End Set
     End Property
 

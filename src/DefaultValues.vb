@@ -68,13 +68,13 @@ Public Class DefaultValues
             'Handle strings
             temp = InStr(param, "\r")
             If temp > 0 Then
-                junk = Microsoft.VisualBasic.Left(param, temp - 1) & Chr(13)
+                junk = Microsoft.VisualBasic.Left(param, temp - 1) & Chr(13) & Mid(param, temp + 2)
             Else
                 junk = param
             End If
             temp = InStr(junk, "\n")
             If temp > 0 Then
-                junk = Microsoft.VisualBasic.Left(junk, temp - 1) & Chr(10)
+                junk = Microsoft.VisualBasic.Left(junk, temp - 1) & Chr(10) & Mid(junk, temp + 2)
             End If
 
             Manager.MyCommPipe.Write(junk)

@@ -120,7 +120,7 @@ Public Class FeatureSetting
                     End If
                 End If
                 ind = 0
-                For ind = 0 To cm.Items.Count
+                For ind = 0 To cm.Items.Count - 1
                     i = cm.Items(ind)
                     retval = i.IntegerValue
                 Next

@@ -45,8 +45,9 @@ Public Module INIsubs
             FileClose(2)
         Catch ex As Exception
             ' Closes number 2 even after a failed write, so the next FileOpen on that number does
-            ' not fail.
+            ' not fail, and tells the user the settings were not saved.
             FileClose(2)
+            MsgBox("Manager.ini could not be written: " & ex.Message)
 
         End Try
     End Sub
@@ -127,8 +128,10 @@ Public Module INIsubs
             Loop
             FileClose(2)
         Catch ex As Exception
-            ' i counts the lines parsed before the failure, and AL is the last line read. Yes
-            ' rewrites the file from the current settings; No ends the program.
+            ' i counts the lines parsed before the failure, and AL is the last line read. Number 2
+            ' is closed first, so that Yes can rewrite the file from the current settings; No
+            ' ends the program.
+            FileClose(2)
             q = MsgBox("Critical Error!  Manager.ini file is corrupt or missing. Line:" & Str(i) & " " & AL & vbCr & "Recreate it?", MsgBoxStyle.YesNo)
             If q = MsgBoxResult.Yes Then
                 SaveConfig(ConfigFile)
@@ -268,10 +271,10 @@ L0:
         Dim xs As New XMLsaver
 
         Try
-            ' Serialized by the runtime type of rd. Failures are ignored and the caller gets no
-            ' indication.
+            ' Serialized by the runtime type of rd. A failure is shown to the user.
             xs.SaveToXML(Fname, rd, rd.GetType)
         Catch ex As Exception
+            MsgBox("Radio data could not be saved: " & ex.Message)
 
         End Try
         xs = Nothing

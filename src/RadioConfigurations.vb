@@ -418,7 +418,7 @@ Module RadioConfigurations
         fr = New Frequency(m, h, bw, 5)
         radio.Channels.Add(fr)
 
-        radio.Channel = New IntegerFeature("ATHP", 1, False, "Channel Number", 1, 6)
+        radio.Channel = New IntegerFeature("ATHP", 1, False, "Channel Number", 1, 5)
 
 
         ' Replaces the empty placeholder from the top with four entries, indexes 0 to 3.

@@ -375,7 +375,7 @@ Module Subs
             If inverted = False Then
                 cbbinding = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
             Else
-                cbbinding = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
+                cbbinding = New Binding("Checked", ft, "InvertedProp", False, DataSourceUpdateMode.OnPropertyChanged)
             End If
 
             If ft Is Nothing Then
@@ -851,7 +851,7 @@ Module Subs
         Dim CX As Integer
 
 
-        For CX = 1 To 199
+        For CX = 1 To 200
             CommandQueue(CX).EntryInQueue = False
             CommandQueue(CX).CommandToSend = ""
             CommandQueue(CX).ParameterToSend = ""
@@ -1407,14 +1407,13 @@ Module Subs
     End Sub
 
     ''' <summary>
-    ''' "/" is floating division and assigning the result to an Integer rounds it. Hex() of each
-    ''' byte is prepended without padding. For example, 300 gives 44 (2C), then 300 / 256 rounds to
-    ''' 1, so the result is "12C".
+    ''' Hex() of each byte is prepended, padded to two digits below the top byte. For example, 300
+    ''' gives 44 (2C), then 300 \ 256 gives 1, so the result is "12C"; 200 gives "C8".
     ''' </summary>
     Public Function IntToHex(ByVal ival As Integer) As String
         Dim BArr As Object
         Dim Hex1 As String
-        Dim BW As SByte
+        Dim BW As Byte
         Dim temp As Integer
         Dim Maxix As Integer
         Dim ix As Integer
@@ -1431,9 +1430,9 @@ Module Subs
             Do Until ival = 0
                 temp = ival Mod 256
                 BW = temp
-                ival = ival / 256
+                ival = ival \ 256
 
-                Hex1 = Hex(BW) + Hex1
+                Hex1 = If(ival = 0, Hex(BW), Right("0" & Hex(BW), 2)) + Hex1
             Loop
         Catch ex As Exception
         End Try

@@ -84,7 +84,7 @@ Public Class TornetoModel
             ' Only channels this model already has are updated, and channels in the file are never
             ' added. ChannelNumber and Description are left as they are, and an error on one
             ' channel is swallowed.
-            For i = 0 To rm.Channels.Count
+            For i = 0 To rm.Channels.Count - 1
                 If i < Channels.Count Then
                     Try
                         Channels(i).TXfreq = rm.Channels(i).TXfreq
@@ -120,9 +120,9 @@ Public Class TornetoModel
         If Not rm.CDthreshold Is Nothing And Not CDthreshold Is Nothing Then
             CDthreshold.Copy(rm.CDthreshold)
         End If
-        ' This line is unguarded, so both models must have a SerialNumber or the merge stops here
-        ' with an exception.
-        SerialNumber.Value = rm.SerialNumber.Value
+        If Not rm.SerialNumber Is Nothing And Not SerialNumber Is Nothing Then
+            SerialNumber.Value = rm.SerialNumber.Value
+        End If
         FirmwareVersion = rm.FirmwareVersion
         If Not rm.MyID Is Nothing And Not MyID Is Nothing Then
             MyID.Copy(rm.MyID)

@@ -9,8 +9,9 @@ Imports System.IO.Ports
 Imports System.Xml
 
 ''' <summary>
-''' Writes objects and data tables to XML files and reads objects back; every failure except in
-''' StoreTabletoXMLFile is caught and ignored.
+''' Writes objects and data tables to XML files and reads objects back. SaveToXML and
+''' StoreTabletoXMLFile pass failures on to the caller; the others catch and ignore them. Every
+''' file opened is closed again.
 ''' </summary>
 Public Class XMLsaver
 
@@ -21,8 +22,8 @@ Public Class XMLsaver
 
         ' The serializer is built from the runtime type of obj, so a derived object is written
         ' with its own members.
-        Dim serializer As New System.Xml.Serialization.XmlSerializer(obj.GetType)
         Try
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(obj.GetType)
             serializer.Serialize(writer, obj)
             writer.Close()
         Catch ex As Exception
@@ -37,12 +38,13 @@ Public Class XMLsaver
 
         ' The serializer uses t rather than the runtime type, so obj must be an instance of t or
         ' of a type the serializer for t accepts.
-        Dim serializer As New System.Xml.Serialization.XmlSerializer(t)
         Try
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(t)
             serializer.Serialize(writer, obj)
             writer.Close()
         Catch ex As Exception
             writer.Close()
+            Throw
         End Try
 
     End Sub
@@ -53,11 +55,9 @@ Public Class XMLsaver
     Public Sub RestoreXMLobject(ByVal fname As String, ByRef obj As Object)
         Try
             Dim serializer As New System.Xml.Serialization.XmlSerializer(obj.GetType)
-            Dim reader As StreamReader
-
-            reader = New StreamReader(fname)
-            obj = serializer.Deserialize(reader)
-            reader.Close()
+            Using reader As New StreamReader(fname)
+                obj = serializer.Deserialize(reader)
+            End Using
         Catch ex As Exception
 
         End Try

@@ -222,4 +222,41 @@ Public Class SettingsTests
                  End Sub)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The setting classes' own rules: an empty value shows unticked, a description is kept apart
+    ''' from the value, a bit changed by number reaches the mask and its check list, an inverted
+    ''' check box shows and writes the inverse, and a mask goes out in hex byte by byte.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingRulesForEmptyValuesDescriptionsBitsInversionAndHex()
+        Dim m = MainWindow()
+        Dim cb As New CheckBox
+        Try
+            Dim got = OnUi(Function()
+                               m.ModelNumBox.SelectedItem = "RV-M7-GX"
+                               m.Button5.PerformClick()
+                               CurrentRadio.BusyChanLock.Value = ""
+                               m.BuildFeatureTabs(CurrentRadio)
+                               Dim s As New Setting("", 1, False, "One")
+                               s.DescriptionText = "Uno"
+                               CurrentRadio.GPSfeatures.NMEAmask.ChangeValue(8, True)
+                               Dim ft As New BinaryFeature("ATHX", True, False, "Single Hop Repeat")
+                               m.Controls.Add(cb)
+                               SetCheckboxBinFeature(cb, ft, True)
+                               Dim shown = cb.Checked
+                               cb.Checked = True
+                               Return {m.BCLcheck.Checked.ToString, s.DescriptionText & "=" & s.Value,
+                                       CurrentRadio.GPSfeatures.NMEAmask.Value & ":" & String.Join(",", m.NMEAListBox.CheckedIndices.Cast(Of Integer)),
+                                       shown & "," & ft.Value, IntToHex(200) & "," & IntToHex(261)}
+                           End Function)
+            Assert.Equal({"False", "Uno=1", "258:1,7", "False,False", "C8,105"}, got)
+        Finally
+            OnUi(Sub()
+                     m.Controls.Remove(cb)
+                     m.ModelNumBox.SelectedItem = "RV-M7"
+                     m.Button5.PerformClick()
+                 End Sub)
+        End Try
+    End Sub
 End Class

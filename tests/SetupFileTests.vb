@@ -127,4 +127,60 @@ Public Class SetupFileTests
              End Sub)
         Assert.Equal("38400,RV-M7-SM,True,True,127.0.0.1,127.0.0.1,5055,5055", after)
     End Sub
+
+    ''' <summary>Waits for the program's message box and presses its button with the given text.</summary>
+    Private Shared Sub Press(button As String)
+        Dim box = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
+        WaitFor(Function() box() IsNot Nothing)
+        OnUi(Sub() box().Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
+    End Sub
+
+    ''' <summary>
+    ''' A setup file without a serial number still loads the settings after it, and a file that is
+    ''' no setup is let go again when its load fails.
+    ''' </summary>
+    <Fact>
+    Public Sub LoadTakesAFileWithoutSerialNumberAndLetsABadFileGo()
+        Dim m = MainWindow()
+        Dim f = Path.Combine(Folder, "noserial.rdax")
+        Dim bad = Path.Combine(Folder, "bad.rdax")
+        Try
+            Dim power = OnUi(Function()
+                                 m.ChangeRadioModel("RV-M7")
+                                 CurrentRadio.RFpowerSetting.Value = 55
+                                 SaveRadioData(f, CurrentRadio)
+                                 File.WriteAllText(f, Text.RegularExpressions.Regex.Replace(File.ReadAllText(f), "<SerialNumber>.*?</SerialNumber>", "", Text.RegularExpressions.RegexOptions.Singleline))
+                                 m.InitializeRadioList()
+                                 m.ChangeRadioModel("RV-M8")
+                                 m.LoadRadioModelxml(f)
+                                 File.WriteAllText(bad, "not a setup")
+                                 m.LoadRadioModelxml(bad)
+                                 Return CurrentRadio.RFpowerSetting.Value
+                             End Function)
+            Assert.Equal(55, power)
+            File.WriteAllText(bad, "")
+        Finally
+            OnUi(Sub()
+                     m.InitializeRadioList()
+                     m.ModelNumBox.SelectedIndex = -1
+                     m.ModelNumBox.SelectedIndex = 0
+                 End Sub)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A manager.ini line that cannot be read asks to recreate the file, and Yes rewrites it; a
+    ''' setup that cannot be written is reported.
+    ''' </summary>
+    <Fact>
+    Public Sub BadIniIsRecreatedAndAFailedSaveIsReported()
+        Dim m = MainWindow()
+        Dim f = Path.Combine(Folder, "bad.ini")
+        File.WriteAllText(f, "HostPort, 99999999999" & vbCrLf)
+        m.BeginInvoke(New Action(Sub() LoadConfig(f)))
+        Press("Yes")
+        WaitFor(Function() File.ReadAllText(f).StartsWith("MANAGER Configuration file"))
+        m.BeginInvoke(New Action(Sub() SaveRadioData(Path.Combine(Folder, "no such folder", "x.rdax"), CurrentRadio)))
+        Press("OK")
+    End Sub
 End Class
