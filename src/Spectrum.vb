@@ -150,7 +150,7 @@ Public Class Spectrum
             ScreenCoord.Y = Display.Height - 1
             Try
                 If Channelized.Checked Then
-                    ScreenCoord.X = (n / NumberOfFreq.Value) * (Display.Width / 2)
+                    ScreenCoord.X = (n / NumberOfFreq.Value) * Display.Width
                 Else
                     ' The MHz offset times 1000 gives kHz, and dividing by kHz per pixel gives
                     ' pixels from the middle. With span 100 and width 259, 459.950 lands near x 4
@@ -191,7 +191,7 @@ Public Class Spectrum
             ScreenCoord.Y = Display.Height - 1
             Try
                 If Channelized.Checked Then
-                    ScreenCoord.X = (n / NumberOfFreq.Value) * (Display.Width / 2)
+                    ScreenCoord.X = (n / NumberOfFreq.Value) * Display.Width
                 Else
                     ScreenCoord.X = Int((SAdisplay(n).Frequency - Val(CenterFreq.Text)) * 1000 / FreqBarWidth) + Display.Width / 2
                 End If
@@ -212,8 +212,9 @@ Public Class Spectrum
             KHZperFreq.Text = "Channels"
         Else
             KHZperDiv.Text = Format(Span.Value / 10, "##0.#") + "kHz/div"
-            KHZperFreq.Text = Format(Span.Value / NumberOfFreq.Value, "##0.#") + "kHz per freq."
+            KHZperFreq.Text = Format(Span.Value / Math.Max(NumberOfFreq.Value - 1, 1), "##0.#") + "kHz per freq."
         End If
+        MyPen.Dispose() : LinePenY.Dispose() : LinePenR.Dispose() : LinePenBB.Dispose()
 
     End Sub
 
@@ -340,7 +341,7 @@ Public Class Spectrum
             linedata = Now.ToString & ", " & (I + 1).ToString & ", " & Reading.Frequency & ", " & Reading.LastRead
             PrintLine(16, linedata)
         Catch ex As Exception
-
+            FileLabel.Text = ex.Message
         End Try
         ' Outside the Try so the file is closed even when writing throws.
         FileClose(16)

@@ -401,7 +401,7 @@ Public Class WMX
         P_eot = InStr(WMX, Chr(WMX_EOT))
         If P_soh > 0 And P_etx > P_soh And P_eot < MAX_WMX_LEN And P_etx < P_eot And P_soh < P_etx Then
             Dim index As Integer = 2
-            T = Mid$(WMX, index, 2)
+            T = Mid$(WMX, index, 1)
             WMXpkt.Destination = ""
             While (Asc(T) >= Asc("0") And i < 5 And index < P_soh)
                 WMXpkt.Destination &= T
@@ -430,7 +430,7 @@ Public Class WMX
                 End While
                 WMXpkt.Sequence = Val(Num)
             End If
-            WMXpkt.Sequence = 0
+            WMXpkt.RSSI = 0
             Num = ""
             If P_Dollar > 0 Then
                 index = P_Dollar + 1
@@ -444,11 +444,13 @@ Public Class WMX
             End If
             index = P_soh + 1
             i = 0
-            While (index < P_etx - P_soh)
-                c = CByte(Mid(WMX, index, 1))
+            WMXpkt.DataBytes = New Byte(MAX_WMX_LEN) {}
+            ' The DLE before the ETX ends the data.
+            While (index < P_etx - 1)
+                c = AscW(Mid(WMX, index, 1))
                 If c = 255 Then
                     index += 1
-                    c = CByte(Mid(WMX, index, 1))
+                    c = AscW(Mid(WMX, index, 1))
                     WMXpkt.DataBytes(i) = 255 - c
                 Else
                     WMXpkt.DataBytes(i) = c

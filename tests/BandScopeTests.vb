@@ -14,7 +14,7 @@ Public Class BandScopeTests
 
     ''' <summary>Clicks the band scope's display at step n's bar and returns the marker label.</summary>
     Private Shared Function MarkerAt(s As Spectrum, n As Integer, steps As Integer) As String
-        Dim x = If(s.Channelized.Checked, CInt((n / steps) * (s.Display.Width / 2)), CInt(n * (s.Display.Width - 8) / (steps - 1)) + 4)
+        Dim x = If(s.Channelized.Checked, CInt((n / steps) * s.Display.Width), CInt(n * (s.Display.Width - 8) / (steps - 1)) + 4)
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
             Invoke(s.Display, {New MouseEventArgs(MouseButtons.Left, 1, x, 10, 0)})
         s.Display.Refresh()
@@ -50,7 +50,7 @@ Public Class BandScopeTests
 
         ' Fewer steps redraw at once.
         OnUi(Sub() s.NumberOfFreq.Value = 5)
-        Assert.Equal("20kHz per freq.", OnUi(Function() s.KHZperFreq.Text))
+        Assert.Equal("25kHz per freq.", OnUi(Function() s.KHZperFreq.Text))
 
         ' The radio's channels: ATHP n, ATFR, ATRQ, each step showing that channel's frequency.
         Dim before = Count(r, "ATRQ")

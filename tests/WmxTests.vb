@@ -215,4 +215,13 @@ Public Class WmxTests
         Assert.Equal(rows + 1, OnUi(Function() w.RxMessageView.Rows.Count))
         CloseWmx(w, r)
     End Sub
+
+    <Fact>
+    Public Sub ProcessWmxTakesDataCharactersAsTheirCodes()
+        OnUi(Sub()
+                 Dim w As New WMX
+                 Assert.True(w.ProcessWMX(ChrW(1) & "B1!2" & ChrW(2) & "Hello WMX" & ChrW(&HFF) & ChrW(&HFC) & ChrW(&H10) & ChrW(3) & ChrW(4)))
+                 w.Dispose()
+             End Sub)
+    End Sub
 End Class
