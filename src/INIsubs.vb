@@ -268,11 +268,11 @@ L0:
         Dim xs As New XMLsaver
 
         Try
-            ' Serialized by the runtime type of rd. Failures are ignored and the caller gets no
-            ' indication.
+            ' Serialized by the runtime type of rd. A failure, such as a file that cannot be
+            ' written, goes on to the caller, which tells the user.
             xs.SaveToXML(Fname, rd, rd.GetType)
         Catch ex As Exception
-
+            Throw
         End Try
         xs = Nothing
 

@@ -15,7 +15,7 @@ Module MainSubs
     Public Function GetRadioModel(ByRef modl As String) As TornetoModel
         Try
             For Each Km As TornetoModel In MyRadios
-                If Km.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then Return Km
+                If Km.ModelNumber IsNot Nothing AndAlso Km.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then Return Km
             Next
 
             Return MyRadios(0)  ' return the first model radio

@@ -141,16 +141,16 @@ Partial Public Class Manager
                 End If
             End If
 
+            Me.Text = MyCompanyName & " Radio Manager " & Microsoft.VisualBasic.Left(Me.ProductVersion.ToString, 3)
+        Catch ex As Exception
+            MsgBox("Error. " & ex.Message)
+        End Try
+        Try
+            ' The fallback runs even when a step above failed. The tabs are built again because the
+            ' config load or the fallback may have changed CurrentRadio.
             If CurrentRadio Is Nothing Then
                 CurrentRadio = GetRadioModel("RV-M7")
             End If
-
-            Me.Text = MyCompanyName & " Radio Manager " & Microsoft.VisualBasic.Left(Me.ProductVersion.ToString, 3)
-        Catch ex As Exception
-        End Try
-        Try
-            ' The tabs are built again because the config load or the fallback below may have
-            ' changed CurrentRadio.
             BuildFeatureTabs(CurrentRadio)
             ClearUpdateChecks()
 

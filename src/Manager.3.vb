@@ -142,8 +142,8 @@ Partial Public Class Manager
                 If TheValue <= OTABaudList.Items.Count And Size > 0 Then
                     If CurrentRadio.OTAbaud IsNot Nothing Then
                         CurrentRadio.OTAbaud.ChangeValue(TheValue)
+                        PositionCombo(OTABaudList, CurrentRadio.OTAbaud.Descr)
                     End If
-                    PositionCombo(OTABaudList, CurrentRadio.OTAbaud.Descr)
                 End If
 
             Case "ATBC"
@@ -173,7 +173,7 @@ Partial Public Class Manager
 
             Case "ATNB"
                 If Size > 0 Then
-                    If TheValue <= ComParity.Items.Count Then
+                    If TheValue < ComParity.Items.Count Then
                         ComParity.SelectedIndex = TheValue
                     End If
                 End If
@@ -628,11 +628,11 @@ Partial Public Class Manager
 
     Private Sub MyIDBox_KeyDown(sender As Object, e As KeyEventArgs) Handles MyIDBox.KeyDown, ListenAddr.KeyDown
         Try
-            ' The key code is compared as a character. Only keys whose code equals a hex character
-            ' pass, and every other key is suppressed. An accepted key in either box ticks
-            ' Update2.
-            Dim C As Char = Convert.ToChar(e.KeyCode)
-            If Not ("abcdefABCDEF0123456789").Contains(C) Then
+            ' The key code is compared as a character, a keypad digit as its digit. Hex keys and the
+            ' editing keys pass, and every other key is suppressed. An accepted key in either box
+            ' ticks Update2.
+            Dim C As Char = Convert.ToChar(If(e.KeyCode >= Keys.NumPad0 And e.KeyCode <= Keys.NumPad9, e.KeyCode - Keys.NumPad0 + Keys.D0, e.KeyCode))
+            If Not ("ABCDEF0123456789").Contains(C) And Not {Keys.Back, Keys.Delete, Keys.Left, Keys.Right, Keys.Home, Keys.End}.Contains(e.KeyCode) Then
                 e.SuppressKeyPress = True
             Else
                 e.SuppressKeyPress = False

@@ -205,6 +205,7 @@ Partial Public Class Manager
     Sub COMportMode()
         COMBaudBox.Visible = True
         If TCPhostIP IsNot Nothing Then TCPhostIP.Visible = False
+        If TCPServerIP IsNot Nothing Then TCPServerIP.Visible = False
         ' In server mode COMbits itself served as the port box with this handler attached.
         ' Removing it stops bit changes from overwriting HostPortNumber.
         RemoveHandler COMbits.ValueChanged, AddressOf HostPort_valuechanged

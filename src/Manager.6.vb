@@ -502,8 +502,8 @@ Partial Public Class Manager
     Private Sub UpdateFirmwareToolStripMenuItem_Click(ByVal sender As System.Object, _
       ByVal e As System.EventArgs) Handles UpdateFirmwareToolStripMenuItem.Click
 
-        ' The steps run in order. An exception in any of them skips the remaining steps, and no
-        ' message is shown.
+        ' The steps run in order. An exception in any of them skips the remaining steps and is
+        ' shown in a message box.
         Try
 
             MyFirmwareUpdate.InitializeForms()
@@ -512,7 +512,7 @@ Partial Public Class Manager
 
             MyFirmwareUpdate.ReadBinFromFile()
         Catch ex As Exception
-
+            MsgBox("Error. " & ex.Message)
         End Try
 
     End Sub

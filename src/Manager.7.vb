@@ -721,7 +721,6 @@ Partial Public Class Manager
                 MyTree.ContextMenuStrip.Visible = True
                 MyTree.ContextMenuStrip.Enabled = True
                 MyTree.ContextMenuStrip.Show()
-                MyTree.ContextMenuStrip.Items.Add("123")
             End If
         Catch ex As Exception
         End Try

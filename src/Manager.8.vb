@@ -45,7 +45,7 @@ Partial Public Class Manager
     End Sub
 
     ''' <summary>
-    ''' Any failure in here is swallowed, so the user gets no message when a save does not happen.
+    ''' Any failure in here, such as a file that cannot be written, is shown in a message box.
     ''' </summary>
     Friend Sub SaveSetup(ByRef rd As TornetoModel)
         Try
@@ -85,7 +85,7 @@ Partial Public Class Manager
                 End While
             End If
         Catch ex As Exception
-
+            MsgBox("Error. The radio setup was not saved. " & ex.Message)
         End Try
     End Sub
 
@@ -208,7 +208,7 @@ Partial Public Class Manager
             End If
 
         Catch ex As Exception
-
+            MsgBox("Error. " & ex.Message)
         End Try
     End Sub
 

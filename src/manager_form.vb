@@ -58,7 +58,7 @@ Partial Public Class Manager
         Catch ex As Exception
             ' Any failure falls back to the first model in MyRadios.
             CurrentRadio = MyRadios(0)
-            ModelNumBox.SelectedItem = 0
+            ModelNumBox.SelectedIndex = 0
         End Try
     End Sub
 
@@ -72,7 +72,7 @@ Partial Public Class Manager
             Dim x As Int32 = 0
             For Each rad As TornetoModel In MyRadios
 
-                If rad.ModelNumber.Value = r Then Return x
+                If rad.ModelNumber IsNot Nothing AndAlso rad.ModelNumber.Value = r Then Return x
                 x += 1
             Next
 

@@ -212,7 +212,7 @@ Public Class LinkTests
     End Sub
 
     ''' <summary>Waits for the program's message box, closes it and returns its text.</summary>
-    Private Function CloseMessageBox() As String
+    Friend Shared Function CloseMessageBox() As String
         Dim box As Form = Nothing
         WaitFor(Function()
                     box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
@@ -224,4 +224,18 @@ Public Class LinkTests
                         Return t
                     End Function)
     End Function
+
+    <Fact>
+    Public Sub ComPortChoiceAfterTcpServerHidesTheServerAddress()
+        Dim m = MainWindow()
+        Dim serverIp = Function() CType(GetType(Manager).GetProperty("TCPServerIP", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m), ComboBox).Visible
+        OnUi(Sub()
+                 m.ComPortList.Items.Add("COM7")
+                 m.ComPortList.SelectedItem = TCPSERVER_TXT
+             End Sub)
+        Assert.True(OnUi(serverIp))
+        OnUi(Sub() m.ComPortList.SelectedItem = "COM7")
+        Assert.Equal({False, True}, OnUi(Function() {serverIp(), m.COMBaudBox.Visible}))
+        OnUi(Sub() m.ComPortList.Items.Remove("COM7"))
+    End Sub
 End Class

@@ -222,4 +222,18 @@ Public Class SettingsTests
                  End Sub)
         End Try
     End Sub
+
+    ''' <summary>The ID box takes hex keys, keypad digits and the editing keys, and keeps other keys out.</summary>
+    <Fact>
+    Public Sub IdBoxTakesHexDigitsAndEditingKeys()
+        Dim m = MainWindow()
+        Dim taken = OnUi(Function() {Keys.B, Keys.D7, Keys.NumPad7, Keys.Back, Keys.Delete, Keys.Left, Keys.G, Keys.Space}.Select(
+                             Function(k)
+                                 Dim e As New KeyEventArgs(k)
+                                 GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.MyIDBox, {e})
+                                 Return Not e.SuppressKeyPress
+                             End Function).ToArray)
+        OnUi(Sub() m.ClearUpdateChecks())
+        Assert.Equal({True, True, True, True, True, True, False, False}, taken)
+    End Sub
 End Class

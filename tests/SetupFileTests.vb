@@ -127,4 +127,18 @@ Public Class SetupFileTests
              End Sub)
         Assert.Equal("38400,RV-M7-SM,True,True,127.0.0.1,127.0.0.1,5055,5055", after)
     End Sub
+
+    ''' <summary>File > Save Radio Setup into a folder that takes no file says so.</summary>
+    <Fact>
+    Public Sub SaveRadioSetupTellsWhenTheFileIsNotWritten()
+        Dim m = MainWindow()
+        m.BeginInvoke(New Action(Sub() m.ToolStripMenuItem3.PerformClick()))
+        WaitFor(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = m.SaveFileDialog1.Title))
+        OnUi(Sub()
+                 Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m.SaveFileDialog1)
+                 field("fileNameComboBox").Text = "/proc/setup.rdax"
+                 field("openSaveButton").PerformClick()
+             End Sub)
+        Assert.StartsWith("Error. The radio setup was not saved.", LinkTests.CloseMessageBox())
+    End Sub
 End Class
