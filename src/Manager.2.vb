@@ -112,10 +112,10 @@ Partial Public Class Manager
             LoadComPortBox(ComPortList, 24)
             'Set paths
             Try
-                LogFilePath = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\"
+                LogFilePath = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\"
                 ' The day of year is not zero padded, so day 5 of a year gives RMlog_<year>_5.txt.
                 LogFileName = "RMlog_" & Now.Year & "_" & Now.DayOfYear & ".txt"
-                ManagerConfigFile = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\" & Application.ProductName & "\manager.ini"
+                ManagerConfigFile = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\" & Application.ProductName & "\manager.ini"
                 ManagerDataDir = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\" & Application.ProductName & "\"
                 LastStoreDirectory = ""
             Catch ex As Exception

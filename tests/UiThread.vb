@@ -5,11 +5,12 @@ Imports System.Threading
 
 ''' <summary>
 ''' Runs the program's forms on one thread with its own message loop, as the program does, so the
-''' timers tick while a test waits. USERPROFILE points at a folder that holds a manager.ini.
+''' timers tick while a test waits. The program's My Documents (Mono's HOME, set for the test host in
+''' tests.runsettings) holds a manager.ini.
 ''' </summary>
 Public Module UiThread
     Private Marker As Control
-    Public Folder As String = Path.Combine(Path.GetTempPath(), "rmtests" & Process.GetCurrentProcess.Id)
+    Public Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "rmtests" & Process.GetCurrentProcess.Id)).FullName
 
     Private Sub Start()
         Dim ready As New ManualResetEvent(False)
@@ -42,8 +43,7 @@ Public Module UiThread
         Return OnUi(Function()
                         Dim m = WindowsApplication1.My.MyProject.Forms.Manager
                         If Not m.Visible Then
-                            Environment.SetEnvironmentVariable("USERPROFILE", Folder)
-                            Dim ini = Folder & "\My Documents\" & m.CompanyName & "\" & Application.ProductName & "\manager.ini"
+                            Dim ini = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & m.CompanyName & "\" & Application.ProductName & "\manager.ini"
                             Directory.CreateDirectory(Path.GetDirectoryName(ini))
                             File.WriteAllText(ini, "MANAGER Configuration file" & vbCrLf & "END" & vbCrLf)
                             m.Show()
