@@ -112,10 +112,10 @@ Partial Public Class Manager
             LoadComPortBox(ComPortList, 24)
             'Set paths
             Try
-                LogFilePath = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\"
+                LogFilePath = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\"
                 ' The day of year is not zero padded, so day 5 of a year gives RMlog_<year>_5.txt.
                 LogFileName = "RMlog_" & Now.Year & "_" & Now.DayOfYear & ".txt"
-                ManagerConfigFile = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\" & Application.ProductName & "\manager.ini"
+                ManagerConfigFile = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\" & Application.ProductName & "\manager.ini"
                 ManagerDataDir = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\" & Application.ProductName & "\"
                 LastStoreDirectory = ""
             Catch ex As Exception
@@ -141,16 +141,16 @@ Partial Public Class Manager
                 End If
             End If
 
+            Me.Text = MyCompanyName & " Radio Manager " & Microsoft.VisualBasic.Left(Me.ProductVersion.ToString, 3)
+        Catch ex As Exception
+            MsgBox("Error. " & ex.Message)
+        End Try
+        Try
+            ' The fallback runs even when a step above failed. The tabs are built again because the
+            ' config load or the fallback may have changed CurrentRadio.
             If CurrentRadio Is Nothing Then
                 CurrentRadio = GetRadioModel("RV-M7")
             End If
-
-            Me.Text = MyCompanyName & " Radio Manager " & Microsoft.VisualBasic.Left(Me.ProductVersion.ToString, 3)
-        Catch ex As Exception
-        End Try
-        Try
-            ' The tabs are built again because the config load or the fallback below may have
-            ' changed CurrentRadio.
             BuildFeatureTabs(CurrentRadio)
             ClearUpdateChecks()
 

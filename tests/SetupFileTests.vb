@@ -169,18 +169,29 @@ Public Class SetupFileTests
     End Sub
 
     ''' <summary>
-    ''' A manager.ini line that cannot be read asks to recreate the file, and Yes rewrites it; a
-    ''' setup that cannot be written is reported.
+    ''' A manager.ini line that cannot be read asks to recreate the file, and Yes rewrites it.
     ''' </summary>
     <Fact>
-    Public Sub BadIniIsRecreatedAndAFailedSaveIsReported()
+    Public Sub BadIniIsRecreated()
         Dim m = MainWindow()
         Dim f = Path.Combine(Folder, "bad.ini")
         File.WriteAllText(f, "HostPort, 99999999999" & vbCrLf)
         m.BeginInvoke(New Action(Sub() LoadConfig(f)))
         Press("Yes")
         WaitFor(Function() File.ReadAllText(f).StartsWith("MANAGER Configuration file"))
-        m.BeginInvoke(New Action(Sub() SaveRadioData(Path.Combine(Folder, "no such folder", "x.rdax"), CurrentRadio)))
-        Press("OK")
+    End Sub
+
+    ''' <summary>File > Save Radio Setup into a folder that takes no file says so.</summary>
+    <Fact>
+    Public Sub SaveRadioSetupTellsWhenTheFileIsNotWritten()
+        Dim m = MainWindow()
+        m.BeginInvoke(New Action(Sub() m.ToolStripMenuItem3.PerformClick()))
+        WaitFor(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = m.SaveFileDialog1.Title))
+        OnUi(Sub()
+                 Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m.SaveFileDialog1)
+                 field("fileNameComboBox").Text = "/proc/setup.rdax"
+                 field("openSaveButton").PerformClick()
+             End Sub)
+        Assert.StartsWith("Radio data could not be saved:", LinkTests.CloseMessageBox())
     End Sub
 End Class
