@@ -63,14 +63,15 @@ Partial Public Class FirmwareUpdate
 
 
     ''' <summary>
-    ''' Closing only hides the form and cancels the close, so this instance and its fields stay
-    ''' alive for reuse. Any bootload sequence is sent to GOTO_IDLE.
+    ''' A close by the user only hides the form and cancels the close, so this instance and its
+    ''' fields stay alive for reuse; an application exit or shutdown is let through. Any bootload
+    ''' sequence is sent to GOTO_IDLE.
     ''' </summary>
     Private Sub FirmwareUpdate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             Me.Hide()
             BootloaderState = BootStates.GOTO_IDLE
-            e.Cancel = True
+            e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Catch ex As Exception
 
         End Try
@@ -140,7 +141,10 @@ Partial Public Class FirmwareUpdate
 
             ' If the directory cannot be created, fall back to My Documents.
             If Not System.IO.Directory.Exists(DirectoryName) Then
-                System.IO.Directory.CreateDirectory(DirectoryName)
+                Try
+                    System.IO.Directory.CreateDirectory(DirectoryName)
+                Catch ex As Exception
+                End Try
             End If
             If Not System.IO.Directory.Exists(DirectoryName) Then
                 DirectoryName = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\"

@@ -106,6 +106,8 @@ Public Class Xmodem
     Friend Sub SendBytes(ByRef BytesSend As Byte(), ByVal Len As Integer, ByVal ChWriteFunction As CharWrite, ByVal StrWriteFunction As StringWrite)
 
         Try
+            ' An earlier send still running keeps its data and counters.
+            If SendThread.IsAlive Then Exit Sub
             CancelTransfer = False
             StateCounter = 0
             TotalConnectionAttempts = 0
@@ -151,10 +153,13 @@ Public Class Xmodem
     Friend Sub NewCharIn(ByRef ch As Byte)
 
         Try
-            If BytesIn.Count < MAX_BYTE_BUFF Then
-                BytesIn.Add(ch)
-                TotalBytesIn += 1
-            End If
+            ' The receive thread adds while the send thread takes, so each holds the list's lock.
+            SyncLock BytesIn
+                If BytesIn.Count < MAX_BYTE_BUFF Then
+                    BytesIn.Add(ch)
+                    TotalBytesIn += 1
+                End If
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -167,15 +172,16 @@ Public Class Xmodem
     ''' </summary>
     Friend Function GetCharIn(ByRef c As Char) As Boolean
         Try
-
-            If BytesIn.Count > 0 Then
-                c = Chr(BytesIn(0))
-                BytesIn.RemoveAt(0)
-                Return True
-            Else
-                c = Nothing
-                Return False
-            End If
+            SyncLock BytesIn
+                If BytesIn.Count > 0 Then
+                    c = Chr(BytesIn(0))
+                    BytesIn.RemoveAt(0)
+                    Return True
+                Else
+                    c = Nothing
+                    Return False
+                End If
+            End SyncLock
 
         Catch ex As Exception
 
@@ -192,14 +198,18 @@ Public Class Xmodem
 
         Try
             If BytesIn.Count > 0 Then
-                GetByteIn = CType(BytesIn(0), Byte)
-                BytesIn.RemoveAt(0)
+                SyncLock BytesIn
+                    GetByteIn = CType(BytesIn(0), Byte)
+                    BytesIn.RemoveAt(0)
+                End SyncLock
             Else
                 Dim d1 As DateTime = Now
                 While (Now.Subtract(d1).TotalMilliseconds < 1500) And CancelTransfer = False
                     If BytesIn.Count > 0 Then
-                        GetByteIn = CType(BytesIn(0), Byte)
-                        BytesIn.RemoveAt(0)
+                        SyncLock BytesIn
+                            GetByteIn = CType(BytesIn(0), Byte)
+                            BytesIn.RemoveAt(0)
+                        End SyncLock
                         Return GetByteIn
                     End If
 
@@ -256,7 +266,9 @@ Public Class Xmodem
 
     Friend Sub DiscardInBuffer()
         Try
-            BytesIn.Clear()
+            SyncLock BytesIn
+                BytesIn.Clear()
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -303,10 +315,12 @@ Public Class Xmodem
         ' Waits up to 2 seconds for OK, ERROR or "+WDWL: 0" and returns whatever text arrived,
         ' matched or not.
         While Not (detect Or Now.Subtract(d1).TotalSeconds > 2)
-            While BytesIn.Count > 0
-                responsestring += Chr(BytesIn(0))
-                BytesIn.RemoveAt(0)
-            End While
+            SyncLock BytesIn
+                While BytesIn.Count > 0
+                    responsestring += Chr(BytesIn(0))
+                    BytesIn.RemoveAt(0)
+                End While
+            End SyncLock
             If (InStr(responsestring, "+WDWL: 0") > 0) Or (InStr(responsestring, "OK") > 0) Or (InStr(responsestring, "ERROR") > 0) Then
                 TotalResponsesIn += 1
                 detect = True
@@ -364,6 +378,9 @@ Public Class Xmodem
                     ' packetno is an Integer, so it is wrapped by hand to match the one-byte block
                     ' number.
                     If packetno >= 256 Then packetno = 0
+                ElseIf xbuff(1) = (Not xbuff(2)) AndAlso Dmstream.Length > 0 AndAlso (xbuff(1) = (packetno + 255) Mod 256) AndAlso check(useCRC, xbuff, 3, bufsz) Then
+                    ' The previous block sent again, its ACK lost: acknowledged and not kept twice.
+                    writeByte(ACK)
                 Else
                     writeByte(NAK)
                 End If
@@ -381,7 +398,8 @@ Public Class Xmodem
             Else
                 errors += 1
                 DiscardInBuffer()
-                writeByte(NAK)
+                ' Until the first block, CRC mode keeps asking with C; a NAK would ask for checksums.
+                writeByte(If(useCRC AndAlso Dmstream.Length = 0, C_pad, NAK))
             End If
 
         End While

@@ -35,6 +35,38 @@ Public Class FirmwareTests
         Disconnect(r)
         System.IO.File.Delete(file)
     End Sub
+
+    ''' <summary>
+    ''' Change File with a firmware folder that cannot be made (it would lie beneath a file) opens
+    ''' the file dialog in My Documents.
+    ''' </summary>
+    <Fact>
+    Public Sub ChangeFileStartsInMyDocumentsWhenTheFolderCannotBeMade()
+        Dim m = MainWindow()
+        Dim file = System.IO.Path.GetTempFileName()
+        Dim fw = OnUi(Function()
+                          m.MyFirmwareUpdate.Show()
+                          m.MyFirmwareUpdate.DirectoryName = System.IO.Path.Combine(file, "fw")
+                          Return m.MyFirmwareUpdate
+                      End Function)
+        fw.BeginInvoke(New Action(Sub() fw.Button2.PerformClick()))
+        ' The dialog, closed, is a cancel; the model question that follows is closed as Cancel.
+        For Each name In {"DialogForm", "MessageBoxForm"}
+            Dim box As Form = Nothing
+            WaitFor(Function()
+                        box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = name)
+                        Return box IsNot Nothing
+                    End Function)
+            If name = "DialogForm" Then
+                Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.OpenFileDialog1.InitialDirectory))
+            End If
+            OnUi(Sub() box.Close())
+        Next
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"))
+        Assert.Equal("", OnUi(Function() fw.FileNameToLoad))
+        OnUi(Sub() fw.Close())
+        System.IO.File.Delete(file)
+    End Sub
 End Class
 
 ''' <summary>The Xmodem sender's rules, against a receiver each test scripts.</summary>
@@ -112,6 +144,58 @@ Public Class XmodemTests
         Assert.Equal(Enumerable.Repeat(EOT, 10), silent.Bytes)
         Assert.Equal("Transfer Failed.", silent.X.StatusText)
     End Sub
+
+    ''' <summary>
+    ''' Bytes that the receive thread hands in while the send thread takes them out all arrive, once
+    ''' each and in order.
+    ''' </summary>
+    <Fact>
+    Public Sub BytesHandedInFromAnotherThreadArriveInOrder()
+        Dim x As New Xmodem
+        Dim sent = Enumerable.Range(0, 200000).Select(Function(i) i Mod 100).ToArray
+        ' As from a port, the bytes come while earlier ones are still being taken.
+        Dim t As New Threading.Thread(Sub()
+                                          For Each b In sent
+                                              While x.BytesIn.Count > 100
+                                                  Threading.Thread.Yield()
+                                              End While
+                                              x.NewCharIn(CByte(b))
+                                          Next
+                                      End Sub)
+        t.Start()
+        Dim got As New List(Of Integer)
+        Do
+            got.Add(x.GetIntCharIn(1000))
+        Loop Until got.Last < 0
+        Assert.Equal(sent.Concat({-1}), got)
+    End Sub
+
+    ''' <summary>
+    ''' The program's receiver in CRC mode takes a file from the program's sender, which starts
+    ''' after the first C and loses the first ACK: C is asked again until the first block, and the
+    ''' block sent again is acknowledged and kept once.
+    ''' </summary>
+    <Fact>
+    Public Sub ReceiverTakesAFileFromALateSenderThatLosesAnAck()
+        Dim data = Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 251)).ToArray
+        Dim s As New XmodemPeer With {.Answer = Function(b) b}
+        Dim r As New XmodemPeer
+        Dim lost = False
+        r.Answer = Function(b)
+                       If b(0) = ACK And Not lost Then lost = True : Return {}
+                       Return b
+                   End Function
+        s.Join(r)
+        r.Join(s)
+        Dim got = Threading.Tasks.Task.Run(Function() r.X.XModemReceive(True))
+        Threading.Thread.Sleep(300)
+        s.X.SendBytes(data, data.Length, s.X.ChWriteFunction, Nothing)
+        Assert.True(got.Wait(20000))
+        WaitFor(Function() Not s.X.TransferInProgress)
+        Assert.Equal(data.Concat({CByte(&H1A)}).Concat(New Byte(82) {}), got.Result)
+        Assert.Equal("XModem CRC", s.X.ProtocolText)
+        Assert.Equal("Transfer SUCCESSFUL.", s.X.StatusText)
+    End Sub
 End Class
 
 ''' <summary>
@@ -123,6 +207,14 @@ Friend Class XmodemPeer
     Public ReadOnly Frames As New List(Of Byte())
     Public ReadOnly Bytes As New List(Of Byte)
     Public Answer As Func(Of Byte(), Byte())
+    Private Peer As XmodemPeer
+
+    ''' <summary>What this side writes, after Answer, goes in to the other side.</summary>
+    Public Sub Join(ByVal other As XmodemPeer)
+        X.ByteArrayWriteFunction = AddressOf WriteFrame
+        X.ChWriteFunction = AddressOf WriteChar
+        Peer = other
+    End Sub
 
     Public Sub Send(ByVal data As Byte())
         X.ByteArrayWriteFunction = AddressOf WriteFrame
@@ -143,8 +235,9 @@ Friend Class XmodemPeer
     End Function
 
     Private Function Heard(ByVal b As Byte()) As Boolean
+        Dim sink = If(Peer, Me)
         For Each a In Answer(b)
-            X.NewCharIn(a)
+            sink.X.NewCharIn(a)
         Next
         Return True
     End Function
