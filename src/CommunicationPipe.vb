@@ -168,16 +168,18 @@ Public Class CommunicationPipe
                     If Not ConnectTelnetSocket() Then
                         StatusText = "Error. Cannot connect to server "
                     Else
+                        FuncResult = True
                         StatusText = "Connected to server." & HostIP & ":" & HostPort
                     End If
                 Case CommunicationMethod.TCPserver
-                    StartTheServer()
+                    FuncResult = StartTheServer()
                     StatusText = "Server listening on" & HostIP & ":" & HostPort
 
             End Select
         Catch ex As Exception
 
         End Try
+        Return FuncResult
     End Function
     ''' <summary>
     ''' Releases all three transports whatever MyCommMethod is, then drops the references.
@@ -264,23 +266,21 @@ Public Class CommunicationPipe
                 Case CommunicationMethod.COMport
                     Return WriteRS232string(s)
                 Case CommunicationMethod.TCPclient
-                    MyTelnetClient.Write(s)
-                    Return True
+                    Return MyTelnetClient.Write(s)
                 Case CommunicationMethod.TCPserver
-                    MyTelnetServer.Write(s)
-                    Return True
+                    Return MyTelnetServer.Write(s)
             End Select
         Catch ex As Exception
 
         End Try
-        Return True
+        Return False
     End Function
 
     Public Function Write(ByRef c As Char) As Boolean
         Try
             Dim ba(0) As Byte
             ' Convert.ToByte accepts only chars up to U+00FF. A larger char throws here, before
-            ' the Select, so nothing is sent on any transport.
+            ' the Select, so nothing is sent on any transport and False is returned.
             ba(0) = Convert.ToByte(c)
             Select Case MyCommMethod
                 Case CommunicationMethod.COMport
@@ -292,16 +292,14 @@ Public Class CommunicationPipe
                         Return True
                     End If
                 Case CommunicationMethod.TCPclient
-                    MyTelnetClient.WriteBytes(ba)
-                    Return True
+                    Return MyTelnetClient.WriteBytes(ba)
                 Case CommunicationMethod.TCPserver
-                    MyTelnetServer.WriteBytes(ba)
-                    Return True
+                    Return MyTelnetServer.WriteBytes(ba)
             End Select
         Catch ex As Exception
 
         End Try
-        Return True
+        Return False
     End Function
     Public Function WriteByte(ByRef b As Byte) As Boolean
         Try
@@ -310,11 +308,11 @@ Public Class CommunicationPipe
                     If RS232Port.IsOpen = False Then
                         Return False
                     Else
-                        RS232Port.Write(b)
+                        RS232Port.Write({b}, 0, 1)
                         Return True
                     End If
                 Case CommunicationMethod.TCPclient
-                    MyTelnetClient.Write(b)
+                    MyTelnetClient.WriteBytes({b})
                     Return True
                 Case CommunicationMethod.TCPserver
                     MyTelnetServer.Write(b)

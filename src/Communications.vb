@@ -72,9 +72,9 @@ Public Module Communications
                 Try
                     NewByte = SomeNewBytes(i)
                     NewChar = Convert.ToChar(SomeNewBytes(i))
+                    NewInt = AscW(NewChar)
                     WMX.InputWMXchars(NewByte)
 
-                    NewInt = AscW(NewChar)
                     NewComms.TotalBytes += 1
                     If SerialViewer.Visible Then
                         SerialViewer.UpdateRXviewer(NewChar, NewInt)

@@ -56,7 +56,11 @@ Public Class TelnetClient
 
         Try
             If InQ.Count > 0 Then
-                b = InQ.Dequeue
+                ' The worker adds and trims chunks under the same lock; it trims only above 20, so
+                ' the chunk counted here is still there.
+                SyncLock InQ.SyncRoot
+                    b = InQ.Dequeue
+                End SyncLock
                 Return b.Count
             End If
         Catch ex As Exception
@@ -78,7 +82,9 @@ Public Class TelnetClient
 
         Try
             If InQ.Count > 0 Then
-                b = InQ.Dequeue
+                SyncLock InQ.SyncRoot
+                    b = InQ.Dequeue
+                End SyncLock
                 If b.Count > 0 Then
                     s = System.Text.Encoding.UTF8.GetString(b, 0, b.Length)
                     Return b.Length
@@ -109,6 +115,7 @@ Public Class TelnetClient
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
         End Try
 
@@ -134,6 +141,7 @@ Public Class TelnetClient
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
         End Try
 
@@ -264,7 +272,8 @@ Public Class TelnetClient
                         ConnectionErrorText = ""
 
                         Try
-                            ' do it again
+                            ' do it again, releasing the previous client first
+                            Me.ClientSocket.Close()
                             Me.ClientSocket = New System.Net.Sockets.TcpClient()
                             Me.ClientSocket.Connect(Me.IPaddress, Me.IPport)
 
@@ -330,21 +339,33 @@ Public Class TelnetClient
                         If Me.ClientSocket.Available > 0 Then
                             ' we have data available
                             ReDim TelStream(Me.ClientSocket.ReceiveBufferSize)
-                            Dim lengthRead As Integer = Me.ClientStream.Read(TelStream, 0, Me.ClientSocket.ReceiveBufferSize)
+                            Dim lengthRead As Integer = 0
+                            Try
+                                lengthRead = Me.ClientStream.Read(TelStream, 0, Me.ClientSocket.ReceiveBufferSize)
+                            Catch ex2 As Exception
+                                ' the peer reset the connection.  Close it so it will re-open
+                                ClientSocket.Close()
+                            End Try
                             If lengthRead > 0 Then
                                 DataIn = System.Text.Encoding.UTF8.GetString(TelStream, 0, lengthRead)
                                 ' This trims the array to exactly the bytes read; for example, 5
                                 ' bytes read gives ReDim (4), which is 5 elements.
                                 ReDim Preserve TelStream(lengthRead - 1)
-                                InQ.Enqueue(TelStream)
+                                SyncLock InQ.SyncRoot
+                                    InQ.Enqueue(TelStream)
 
-                                ' Only the newest 20 chunks are kept; the 21st arrival drops the
-                                ' oldest one.
-                                While InQ.Count > 20
-                                    ' too many in the buffer
-                                    InQ.Dequeue()
-                                End While
+                                    ' Only the newest 20 chunks are kept; the 21st arrival drops
+                                    ' the oldest one.
+                                    While InQ.Count > 20
+                                        ' too many in the buffer
+                                        InQ.Dequeue()
+                                    End While
+                                End SyncLock
                             End If
+                        ElseIf Me.ClientSocket.Client.Poll(0, SelectMode.SelectRead) And Me.ClientSocket.Available = 0 Then
+                            ' Readable with nothing to read: the peer closed the connection.
+                            ' Closing ends this loop, so the outer loop connects again.
+                            ClientSocket.Close()
                         End If
                     End If
 

@@ -55,27 +55,30 @@ Public Class TelnetServer
         Read = 0
 
         Try
-            If (InQ.Count > 0) Then 'is there any data in the input Q ?
-                b = DirectCast(InQ.Dequeue, Byte())
-                Read = b.Count
+            ' The server thread adds and trims chunks under the same lock.
+            SyncLock InQ.SyncRoot
+                If (InQ.Count > 0) Then 'is there any data in the input Q ?
+                    b = DirectCast(InQ.Dequeue, Byte())
+                    Read = b.Count
 
-                ' Joins every queued chunk into one array, so one call drains the whole input
-                ' queue. Empty chunks add nothing.
-                While (InQ.Count > 0)
-                    bb = DirectCast(InQ.Dequeue, Byte())
-                    j = b.Count
+                    ' Joins every queued chunk into one array, so one call drains the whole input
+                    ' queue. Empty chunks add nothing.
+                    While (InQ.Count > 0)
+                        bb = DirectCast(InQ.Dequeue, Byte())
+                        j = b.Count
 
-                    If (b.Count > 0) And (bb.Count > 0) Then
+                        If (b.Count > 0) And (bb.Count > 0) Then
 
-                        ' The new upper bound is the combined length minus one, for example 3 + 4
-                        ' bytes gives b(6), and bb is then copied in starting at index 3.
-                        ReDim Preserve b(b.Count + bb.Count - 1)
-                        bb.CopyTo(b, j)
-                        Read = b.Count
+                            ' The new upper bound is the combined length minus one, for example 3 + 4
+                            ' bytes gives b(6), and bb is then copied in starting at index 3.
+                            ReDim Preserve b(b.Count + bb.Count - 1)
+                            bb.CopyTo(b, j)
+                            Read = b.Count
 
-                    End If
-                End While
-            End If
+                        End If
+                    End While
+                End If
+            End SyncLock
 
         Catch ex As Exception
         End Try
@@ -131,6 +134,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
 
         Catch ex As Exception
         End Try
@@ -150,6 +154,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
 
         Catch ex As Exception
         End Try
@@ -169,6 +174,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
 
         Catch ex As Exception
         End Try
@@ -345,8 +351,9 @@ Public Class TelnetServer
                             If (ServerSocket Is Nothing) Then
                                 ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
                             Else
-                                ' A new listener is built on each pass because the previous one
-                                ' was stopped.
+                                ' A new listener is built on each pass. The previous one is stopped
+                                ' first, since it still listens when the last client hung up.
+                                ServerSocket.Stop()
                                 ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
                             End If
 
@@ -449,7 +456,13 @@ Public Class TelnetServer
                                 Dim InBuf(0 To ServerClientConn.ReceiveBufferSize) As Byte
 
                                 cnt = ServerClientConn.Available
-                                cnt = ClientStream.Read(InBuf, 0, cnt) ' get the inbound data
+                                Try
+                                    cnt = ClientStream.Read(InBuf, 0, cnt) ' get the inbound data
+                                Catch ex As Exception
+                                    ' the client reset the connection.  Drop it and listen again
+                                    ServerClientConn.Close()
+                                    cnt = 0
+                                End Try
 
                                 If cnt > 0 Then
                                     ' this will be a serial stream 
@@ -458,15 +471,23 @@ Public Class TelnetServer
                                     ' 5 gives b(0 To 4).
                                     ReDim Preserve b(0 To cnt - 1)
 
-                                    InQ.Enqueue(b)
+                                    SyncLock InQ.SyncRoot
+                                        InQ.Enqueue(b)
+                                    End SyncLock
 
                                 End If
 
                                 ' toss old input messages if we have messages backing up in the que
-                                While (InQ.Count > 20)
-                                    InQ.Dequeue()  'remove the oldest message since we are way behind in reading it
-                                End While
+                                SyncLock InQ.SyncRoot
+                                    While (InQ.Count > 20)
+                                        InQ.Dequeue()  'remove the oldest message since we are way behind in reading it
+                                    End While
+                                End SyncLock
 
+                            ElseIf ServerClientConn.Client.Poll(0, SelectMode.SelectRead) And ServerClientConn.Available = 0 Then
+                                ' Readable with nothing to read: the client hung up. Dropping it
+                                ' ends this loop, so the outer loop listens again.
+                                ServerClientConn.Close()
                             End If
                         Else
                             j = j   ' no messages to be read

@@ -78,7 +78,8 @@ Public Class LinkTests
     Public Sub TcpServerTakesTheRadiosCallAndStopServerFreesThePort()
         ' The tests run in a network namespace of their own, where this machine's address is 127.0.0.1.
         Dim m = MainWindow()
-        For Each port In {FreePort(), FreePort()}
+        For Each hangUp In {False, True}
+            Dim port = FreePort()
             OnUi(Sub()
                      HostPortNumber = port
                      m.ComPortList.SelectedIndex = -1
@@ -91,9 +92,16 @@ Public Class LinkTests
             Dim r As New RadioStub.Radio
             r.Dial(port)
             WaitFor(Function() m.RadioStatus.Text = "Radio: Operational, not command mode.")
-            r.Close()
+            If hangUp Then
+                ' The radio hangs up: the window goes off-line, and Listen, then Stop Server, stop listening.
+                r.Close()
+                WaitFor(Function() m.RadioStatus.Text = "Radio: Off-Line" And Not m.MyCommPipe.Connected)
+                OnUi(Sub() m.OnLineButton.PerformClick())
+                WaitFor(Function() m.OnLineButton.Text = STOP_SERVER)
+            End If
             OnUi(Sub() m.OnLineButton.PerformClick())
             WaitFor(Function() m.OnLineButton.Text = "Listen")
+            r.Close()
             Assert.True(CanBind(ip, port))
         Next
     End Sub
@@ -224,4 +232,29 @@ Public Class LinkTests
                         Return t
                     End Function)
     End Function
+
+    <Fact>
+    Public Sub PipeSaysWhetherItConnectedAndSentTheRawByte()
+        Dim r = StartRadio()
+        Dim p = OnUi(Function() New CommunicationPipe With {.MyCommMethod = CommunicationPipe.CommunicationMethod.TCPclient})
+        ' Before the client exists, and for a char that is no byte, nothing is sent.
+        Assert.Equal({False, False}, OnUi(Function() {p.Write("x"), p.Write(ChrW(&H100))}))
+        Assert.True(OnUi(Function() p.ConnectPipe()))
+        WaitFor(Function() p.Connected)
+        Assert.True(OnUi(Function() p.WriteByte(200)))
+        WaitFor(Function() r.Received.Count > 0)
+        Threading.Thread.Sleep(200)
+        Assert.Equal({CByte(200)}, r.Received)
+        OnUi(Sub() p.Shutdown())
+        r.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RadioHangingUpTakesTheClientOffLine()
+        Dim m = MainWindow()
+        Dim r = StartRadio()
+        ClickOnLineButton("Radio: Operational, not command mode.")
+        r.Close()
+        WaitFor(Function() m.RadioStatus.Text = "Radio: Off-Line" And Not m.MyCommPipe.Connected)
+    End Sub
 End Class
