@@ -166,9 +166,10 @@ Public Class TelnetClient
         IPport = IPportNum
 
         Try
-            ' The worker starts only once. Later calls just store the new address and port, which
-            ' take effect on the next connect attempt.
-            If ClientSub Is Nothing Then
+            ' The worker starts once, and again only after it has ended (as it does at once for a
+            ' short address). Later calls just store the new address and port, which take effect
+            ' on the next connect attempt.
+            If ClientSub Is Nothing OrElse Not ClientSub.IsAlive Then
                 ClientSub = New System.Threading.Thread(AddressOf TelnetClientTask)
                 ClientSub.IsBackground = True
                 ClientSub.Start()

@@ -239,6 +239,11 @@ Public Class LinkTests
         Dim p = OnUi(Function() New CommunicationPipe With {.MyCommMethod = CommunicationPipe.CommunicationMethod.TCPclient})
         ' Before the client exists, and for a char that is no byte, nothing is sent.
         Assert.Equal({False, False}, OnUi(Function() {p.Write("x"), p.Write(ChrW(&H100))}))
+        ' A first call with no address ends the client's worker; the next call starts it again.
+        OnUi(Sub() HostIPaddress = "")
+        OnUi(Sub() p.ConnectPipe())
+        WaitFor(Function() Not p.MyTelnetClient.ClientSub.IsAlive)
+        OnUi(Sub() HostIPaddress = "127.0.0.1")
         Assert.True(OnUi(Function() p.ConnectPipe()))
         WaitFor(Function() p.Connected)
         Assert.True(OnUi(Function() p.WriteByte(200)))
