@@ -52,11 +52,7 @@ Public Class FirmwareTests
         fw.BeginInvoke(New Action(Sub() fw.Button2.PerformClick()))
         ' The dialog, closed, is a cancel; the model question that follows is closed as Cancel.
         For Each name In {"DialogForm", "MessageBoxForm"}
-            Dim box As Form = Nothing
-            WaitFor(Function()
-                        box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = name)
-                        Return box IsNot Nothing
-                    End Function)
+            Dim box = OpenWindow(name)
             If name = "DialogForm" Then
                 Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.OpenFileDialog1.InitialDirectory))
             End If

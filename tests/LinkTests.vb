@@ -215,17 +215,13 @@ Public Class LinkTests
     End Function
 
     ''' <summary>Raises a control's event through its protected On... method, as a user action would.</summary>
-    Private Sub Raise(c As Control, method As String, e As EventArgs)
+    Friend Shared Sub Raise(c As Control, method As String, e As EventArgs)
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     ''' <summary>Waits for the program's message box, closes it and returns its text.</summary>
     Friend Shared Function CloseMessageBox() As String
-        Dim box As Form = Nothing
-        WaitFor(Function()
-                    box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
-                    Return box IsNot Nothing
-                End Function)
+        Dim box = OpenWindow("MessageBoxForm")
         Return OnUi(Function()
                         Dim t = box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
                         box.Close()

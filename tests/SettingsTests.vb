@@ -267,7 +267,7 @@ Public Class SettingsTests
         Dim taken = OnUi(Function() {Keys.B, Keys.D7, Keys.NumPad7, Keys.Back, Keys.Delete, Keys.Left, Keys.G, Keys.Space}.Select(
                              Function(k)
                                  Dim e As New KeyEventArgs(k)
-                                 GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m.MyIDBox, {e})
+                                 LinkTests.Raise(m.MyIDBox, "OnKeyDown", e)
                                  Return Not e.SuppressKeyPress
                              End Function).ToArray)
         OnUi(Sub() m.ClearUpdateChecks())

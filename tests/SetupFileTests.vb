@@ -130,9 +130,8 @@ Public Class SetupFileTests
 
     ''' <summary>Waits for the program's message box and presses its button with the given text.</summary>
     Private Shared Sub Press(button As String)
-        Dim box = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
-        WaitFor(Function() box() IsNot Nothing)
-        OnUi(Sub() box().Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
+        Dim box = OpenWindow("MessageBoxForm")
+        OnUi(Sub() box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
     End Sub
 
     ''' <summary>

@@ -52,6 +52,16 @@ Public Module UiThread
                     End Function)
     End Function
 
+    ''' <summary>Waits until a window of the given type (Mono's MessageBoxForm, DialogForm) is open, and returns it.</summary>
+    Public Function OpenWindow(typeName As String) As Form
+        Dim box As Form = Nothing
+        WaitFor(Function()
+                    box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName)
+                    Return box IsNot Nothing
+                End Function)
+        Return box
+    End Function
+
     ''' <summary>Waits, with the message loop running, until the condition holds.</summary>
     Public Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Double = 10)
         Dim until = Now.AddSeconds(seconds)
