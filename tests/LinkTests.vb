@@ -120,7 +120,7 @@ Public Class LinkTests
         r.Send("hello" & vbCrLf & "there")
         WaitFor(Function() m.TerminalWindow.Text = "hello" & vbCrLf & "there" And MyTerminal.RichTextBox1.Text.Contains("there"))
         Assert.True(OnUi(Function() MyTerminal.Visible))
-        OnUi(Sub() MyTerminal.Hide())
+        FreshTerminal()
         Disconnect(r)
     End Sub
 

@@ -62,6 +62,18 @@ Public Module UiThread
         Return box
     End Function
 
+    ''' <summary>
+    ''' Puts back the never shown terminal form that the window starts with. One that has been shown
+    ''' keeps a pane of up to 2500 characters that every received byte rewrites, which under Mono
+    ''' slows every later test severalfold.
+    ''' </summary>
+    Public Sub FreshTerminal()
+        OnUi(Sub()
+                 MyTerminal.Dispose()
+                 MyTerminal = New TerminalForm
+             End Sub)
+    End Sub
+
     ''' <summary>Waits, with the message loop running, until the condition holds.</summary>
     Public Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Double = 10)
         Dim until = Now.AddSeconds(seconds)

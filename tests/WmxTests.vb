@@ -172,8 +172,8 @@ Public Class WmxTests
                  Assert.Equal("", t.RichTextBox1.Text)
                  t.LocalEchoCB.Checked = False
                  t.ShowHexBox.Checked = False
-                 t.Hide()
              End Sub)
+        FreshTerminal()
         Disconnect(r)
     End Sub
 

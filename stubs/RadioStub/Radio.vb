@@ -16,8 +16,8 @@ Public Class Radio
     Public ReadOnly Table As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Public ReadOnly RX(6), TX(6), Bandwidth(6) As String
     Public ReadOnly Repeat(4) As String
-    ''' <summary>Every command line received, and every byte received outside command mode.</summary>
-    Public ReadOnly Commands As New List(Of String)
+    ''' <summary>Every command line received (a new list on each, so a test may read it while the radio talks), and every byte received outside command mode.</summary>
+    Public Commands As New List(Of String)
     Public ReadOnly Received As New List(Of Byte)
     Public InCommandMode As Boolean
     Public Booting As Boolean
@@ -177,7 +177,7 @@ Public Class Radio
                 If Mode = Modes.PasswordWait Then
                     CheckPassword(l)
                 Else
-                    Commands.Add(l)
+                    Commands = New List(Of String)(Commands) From {l}
                     RunCommand(l)
                 End If
             End If
