@@ -23,8 +23,8 @@ Partial Class PassWordForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.PasswordText = New System.Windows.Forms.TextBox()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.TextBox2 = New System.Windows.Forms.TextBox()
+        Me.OKButton = New System.Windows.Forms.Button()
+        Me.PromptText = New System.Windows.Forms.TextBox()
         Me.SuspendLayout()
         '
         'PasswordText
@@ -34,33 +34,33 @@ Partial Class PassWordForm
         Me.PasswordText.Size = New System.Drawing.Size(143, 20)
         Me.PasswordText.TabIndex = 0
         '
-        'Button1
+        'OKButton
         '
-        Me.Button1.Location = New System.Drawing.Point(107, 82)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(48, 24)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "OK"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.OKButton.Location = New System.Drawing.Point(107, 82)
+        Me.OKButton.Name = "OKButton"
+        Me.OKButton.Size = New System.Drawing.Size(48, 24)
+        Me.OKButton.TabIndex = 1
+        Me.OKButton.Text = "OK"
+        Me.OKButton.UseVisualStyleBackColor = True
         '
-        'TextBox2
+        'PromptText
         '
-        Me.TextBox2.Location = New System.Drawing.Point(13, 35)
-        Me.TextBox2.Multiline = True
-        Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.ReadOnly = True
-        Me.TextBox2.Size = New System.Drawing.Size(141, 41)
-        Me.TextBox2.TabIndex = 2
-        Me.TextBox2.Text = "Enter the password to use to access this radio's user interface."
-        Me.TextBox2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.PromptText.Location = New System.Drawing.Point(13, 35)
+        Me.PromptText.Multiline = True
+        Me.PromptText.Name = "PromptText"
+        Me.PromptText.ReadOnly = True
+        Me.PromptText.Size = New System.Drawing.Size(141, 41)
+        Me.PromptText.TabIndex = 2
+        Me.PromptText.Text = "Enter the password to use to access this radio's user interface."
+        Me.PromptText.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'PassWordForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(160, 110)
-        Me.Controls.Add(Me.TextBox2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.PromptText)
+        Me.Controls.Add(Me.OKButton)
         Me.Controls.Add(Me.PasswordText)
         Me.KeyPreview = True
         Me.Name = "PassWordForm"
@@ -70,6 +70,6 @@ Partial Class PassWordForm
 
     End Sub
     Friend WithEvents PasswordText As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents OKButton As System.Windows.Forms.Button
+    Friend WithEvents PromptText As System.Windows.Forms.TextBox
 End Class

@@ -1,6 +1,6 @@
 Public Class PassWordForm
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
         ThePassWord = PasswordText.Text.Trim
         Me.Close()
     End Sub

@@ -185,7 +185,7 @@ Public Class LinkTests
         OnUi(Sub()
                  Dim f = WindowsApplication1.My.MyProject.Forms.PassWordForm
                  f.PasswordText.Text = pw
-                 f.Button1.PerformClick()
+                 f.OKButton.PerformClick()
              End Sub)
     End Sub
 
