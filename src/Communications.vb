@@ -65,7 +65,7 @@ Public Module Communications
         Dim NewChar As Char
         Dim NewInt As Integer
         Dim i As Integer
-        Dim ANSIstreamthing As String = ""
+        Dim ChunkText As String = ""
         Try
             For i = 0 To SomeNewBytes.Length - 1
                 ' The per-byte Try keeps one failing consumer from dropping the rest of the chunk.
@@ -95,7 +95,7 @@ Public Module Communications
                 ' nothing and reach only the byte consumers above.
                 Select Case NewInt
                     Case 13 'carriage return
-                        ANSIstreamthing &= NewChar
+                        ChunkText &= NewChar
                         If NewComms.TotalLines > 0 Then
                             NewComms.GotEOL = True 'this flag used in timeout techniques
                             ' These tests run in order and each overwrites Response, so a line
@@ -131,7 +131,7 @@ Public Module Communications
                         ' one line break (Mono's ignores a lone CR).
                         Manager.TerminalWindow.AppendText(vbCrLf)
                     Case 58 'this is a :, 
-                        ANSIstreamthing &= NewChar
+                        ChunkText &= NewChar
                         NewComms.GotEOL = False
                         ' Each Lines entry stops growing at 200 chars, and InputBytes receives
                         ' only what was kept.
@@ -147,7 +147,7 @@ Public Module Communications
                         End If
                         Manager.TerminalWindow.AppendText(NewChar)
                     Case Is > 13
-                        ANSIstreamthing &= NewChar
+                        ChunkText &= NewChar
                         If NewComms.TotalLines = 0 Then
                             NewComms.TotalLines = 1
                             Lines(NewComms.TotalLines) = ""
@@ -183,11 +183,11 @@ Public Module Communications
 
             'watch for overfilling the terminal window
 
-            If Manager.TerminalWindow.Text.Length > (MAX_TERMINAL_CHARS + Len(ANSIstreamthing)) Then
+            If Manager.TerminalWindow.Text.Length > (MAX_TERMINAL_CHARS + Len(ChunkText)) Then
                 ' Drops the oldest chunk+100 chars. With MAX_TERMINAL_CHARS 10000 and a 50-char
                 ' chunk, trimming starts above 10050, and 10051 chars shrink to 9901.
                 Manager.TerminalWindow.Text = Microsoft.VisualBasic.Right(Manager.TerminalWindow.Text, Manager.TerminalWindow.Text.Length _
-                 - (Len(ANSIstreamthing) + 100))
+                 - (Len(ChunkText) + 100))
             End If
             If SerialViewer.Visible Then
                 SerialViewer.DataGridViewRX.Refresh()
