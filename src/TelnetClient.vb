@@ -4,7 +4,7 @@ Imports System.Net.NetworkInformation
 
 Public Class TelnetClient
     Dim ClientSocket As System.Net.Sockets.TcpClient
-    Friend ClientSub As Threading.Thread
+    Friend WorkerThread As Threading.Thread
     Friend IPaddress As String = ""
     ''' <summary>
     ''' The port is held as text and converted back when connecting, so it must be a whole number
@@ -169,10 +169,10 @@ Public Class TelnetClient
             ' The worker starts once, and again only after it has ended (as it does at once for a
             ' short address). Later calls just store the new address and port, which take effect
             ' on the next connect attempt.
-            If ClientSub Is Nothing OrElse Not ClientSub.IsAlive Then
-                ClientSub = New System.Threading.Thread(AddressOf TelnetClientTask)
-                ClientSub.IsBackground = True
-                ClientSub.Start()
+            If WorkerThread Is Nothing OrElse Not WorkerThread.IsAlive Then
+                WorkerThread = New System.Threading.Thread(AddressOf TelnetClientTask)
+                WorkerThread.IsBackground = True
+                WorkerThread.Start()
             End If
         Catch ex As Exception
             Return False

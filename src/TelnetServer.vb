@@ -14,7 +14,7 @@ Public Class TelnetServer
     Dim ServerSocket As TcpListener
     Dim WithEvents ServerClientConn As TcpClient
     Dim ClientIPend As System.Net.IPEndPoint
-    Friend ClientSub As Thread
+    Friend ServerThread As Thread
     Friend RemoteIPaddress As String = ""
     Friend RemoteIPport As String = 23
     Friend MyServerPort As String = 5001
@@ -217,10 +217,10 @@ Public Class TelnetServer
 
             ' The thread is created only once. Later calls restart listening by toggling
             ' OKtoConnect, which the running thread watches.
-            If (ClientSub Is Nothing) Then
-                ClientSub = New Thread(AddressOf TelnetServerTask)
-                ClientSub.IsBackground = True
-                ClientSub.Start()
+            If (ServerThread Is Nothing) Then
+                ServerThread = New Thread(AddressOf TelnetServerTask)
+                ServerThread.IsBackground = True
+                ServerThread.Start()
             End If
         Catch ex As Exception
             Return False

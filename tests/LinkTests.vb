@@ -252,7 +252,7 @@ Public Class LinkTests
         ' A first call with no address ends the client's worker; the next call starts it again.
         OnUi(Sub() HostIPaddress = "")
         OnUi(Sub() p.ConnectPipe())
-        WaitFor(Function() Not p.MyTelnetClient.ClientSub.IsAlive)
+        WaitFor(Function() Not p.MyTelnetClient.WorkerThread.IsAlive)
         OnUi(Sub() HostIPaddress = "127.0.0.1")
         Assert.True(OnUi(Function() p.ConnectPipe()))
         WaitFor(Function() p.Connected)
