@@ -188,8 +188,7 @@ Public Class TelnetClient
     ''' 2.
     ''' </summary>
     Public Function GetSecondsRunning() As Integer
-        Dim timespan As TimeSpan = Now.Subtract(StartTime)
-        Return timespan.TotalSeconds
+        Return Now.Subtract(StartTime).TotalSeconds
     End Function
 
     ''' <summary>
@@ -397,10 +396,7 @@ Public Class TelnetClient
         Dim networkInterfaces() As NetworkInterface = NetworkInterface.GetAllNetworkInterfaces()
         Dim IPProps As IPGlobalProperties = IPGlobalProperties.GetIPGlobalProperties
 
-        Dim retString As String = ""
-        retString = IPProps.HostName
-
-        Return retString
+        Return IPProps.HostName
 
     End Function
 

@@ -58,13 +58,13 @@ Public Class TelnetServer
             ' The server thread adds and trims chunks under the same lock.
             SyncLock InQ.SyncRoot
                 If (InQ.Count > 0) Then 'is there any data in the input Q ?
-                    b = DirectCast(InQ.Dequeue, Byte())
+                    b = InQ.Dequeue
                     Read = b.Count
 
                     ' Joins every queued chunk into one array, so one call drains the whole input
                     ' queue. Empty chunks add nothing.
                     While (InQ.Count > 0)
-                        bb = DirectCast(InQ.Dequeue, Byte())
+                        bb = InQ.Dequeue
                         j = b.Count
 
                         If (b.Count > 0) And (bb.Count > 0) Then
@@ -113,11 +113,9 @@ Public Class TelnetServer
     ' ###################################################################
     ' returns the number of DataSets currently in the output Q
     Function GetOutBufferCount() As Integer
-        Dim Q As System.Collections.Queue
         Try
 
-            Q = OutQ
-            Return Q.Count
+            Return OutQ.Count
 
         Catch ex As Exception
         End Try
@@ -257,10 +255,9 @@ Public Class TelnetServer
     ' ###################################################################
 
     Function GetSecondsRunning() As Integer
-        Dim TS As TimeSpan = Now.Subtract(StartTime)
         ' TotalSeconds is a Double, and assigning it to Integer rounds it to the nearest whole
         ' second.
-        GetSecondsRunning = TS.TotalSeconds
+        GetSecondsRunning = Now.Subtract(StartTime).TotalSeconds
     End Function
     ' ###################################################################
 
@@ -304,8 +301,6 @@ Public Class TelnetServer
         ' This is the thread to establish a connection to and listen on the 
         ' second part of the Telnet connection
 
-        Dim j As Integer
-        Dim OldServerMessage As String = ""
         Dim ServerMessage As String
 
         Try
@@ -419,7 +414,7 @@ Public Class TelnetServer
                                         If OutQ.Count > 0 Then 'is there any data in the output Q ?
                                             Try
                                                 Dim b As Byte()
-                                                b = DirectCast(OutQ.Dequeue, Byte())
+                                                b = OutQ.Dequeue
                                                 If (b IsNot Nothing) Then
                                                     ClientStream.Write(b, 0, b.Length)  ' send entire block to the TCP host
                                                 End If
@@ -490,7 +485,6 @@ Public Class TelnetServer
                                 ServerClientConn.Close()
                             End If
                         Else
-                            j = j   ' no messages to be read
                             ' sleep briefly to allow more time for setting up new conections
                             Thread.Sleep(40)
                         End If
@@ -536,11 +530,7 @@ Public Class TelnetServer
         interfaceList = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
         properties = Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties()
 
-        Dim HostName As String = ""
-
-        HostName = properties.HostName
-
-        Return HostName
+        Return properties.HostName
     End Function
 
 
