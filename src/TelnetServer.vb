@@ -543,16 +543,16 @@ Public Class TelnetServer
         ' return a list of IP address that are linked to our network card(s)
 
         Dim ipentry As IPHostEntry = Dns.GetHostEntry(Dns.GetHostName)
-        Dim TelnetServerList As ArrayList = New ArrayList
+        Dim IPv4List As ArrayList = New ArrayList
         Dim address As IPAddress = Nothing
 
         For Each address In ipentry.AddressList
             If address.AddressFamily = AddressFamily.InterNetwork Then
-                TelnetServerList.Add(address.ToString)
+                IPv4List.Add(address.ToString)
             End If
         Next
 
-        Return TelnetServerList
+        Return IPv4List
 
     End Function
 
