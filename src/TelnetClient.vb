@@ -232,7 +232,7 @@ Public Class TelnetClient
         ' This is the thread task that runs as an asynchronous thread
         ' keeping the active TCP Client connection active.
 
-        Dim TelStream() As Byte
+        Dim Chunk() As Byte
 
         Try
             ' An address shorter than four characters ends the worker before any connect attempt.
@@ -316,9 +316,9 @@ Public Class TelnetClient
                         SyncLock Me.OutQ.SyncRoot
                             If Me.OutQ IsNot Nothing AndAlso Me.OutQ.Count > 0 Then
                                 Try
-                                    TelStream = Me.OutQ.Dequeue
-                                    Me.ClientStream.Write(TelStream, 0, TelStream.Length)
-                                    DataOut = System.Text.Encoding.UTF8.GetString(TelStream, 0, TelStream.Length)
+                                    Chunk = Me.OutQ.Dequeue
+                                    Me.ClientStream.Write(Chunk, 0, Chunk.Length)
+                                    DataOut = System.Text.Encoding.UTF8.GetString(Chunk, 0, Chunk.Length)
                                 Catch ex2 As Exception
                                     ' something went wrong writing.  Let's close the connection so it will re-open
                                     Try
@@ -338,21 +338,21 @@ Public Class TelnetClient
                     If Me.ClientSocket.Connected Then
                         If Me.ClientSocket.Available > 0 Then
                             ' we have data available
-                            ReDim TelStream(Me.ClientSocket.ReceiveBufferSize)
+                            ReDim Chunk(Me.ClientSocket.ReceiveBufferSize)
                             Dim lengthRead As Integer = 0
                             Try
-                                lengthRead = Me.ClientStream.Read(TelStream, 0, Me.ClientSocket.ReceiveBufferSize)
+                                lengthRead = Me.ClientStream.Read(Chunk, 0, Me.ClientSocket.ReceiveBufferSize)
                             Catch ex2 As Exception
                                 ' the peer reset the connection.  Close it so it will re-open
                                 ClientSocket.Close()
                             End Try
                             If lengthRead > 0 Then
-                                DataIn = System.Text.Encoding.UTF8.GetString(TelStream, 0, lengthRead)
+                                DataIn = System.Text.Encoding.UTF8.GetString(Chunk, 0, lengthRead)
                                 ' This trims the array to exactly the bytes read; for example, 5
                                 ' bytes read gives ReDim (4), which is 5 elements.
-                                ReDim Preserve TelStream(lengthRead - 1)
+                                ReDim Preserve Chunk(lengthRead - 1)
                                 SyncLock InQ.SyncRoot
-                                    InQ.Enqueue(TelStream)
+                                    InQ.Enqueue(Chunk)
 
                                     ' Only the newest 20 chunks are kept; the 21st arrival drops
                                     ' the oldest one.
