@@ -47,7 +47,7 @@ Partial Public Class FirmwareUpdate
             FileSizeTxt.Text = ByteCount.ToString & "(bytes)"
             ' ProgressBar.Value throws outside Minimum..Maximum (0..100 by default). The catch
             ' would then skip the visibility lines below.
-            ProgressBar1.Value = MyXmodem.PersentDone
+            ProgressBar1.Value = MyXmodem.PercentDone
             ' Whenever no transfer is running, each call hides the bar and calls StopThread.
             If MyXmodem.TransferInProgress Then
                 ProgressBar1.Visible = True

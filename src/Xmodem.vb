@@ -55,7 +55,7 @@ Public Class Xmodem
     Friend TotalNAKcount As Integer
     Friend StatusText As String = "Initializing"
     Friend ProtocolText As String = "XModem"
-    Friend PersentDone As Integer = 0
+    Friend PercentDone As Integer = 0
     Friend OneK As Boolean = False
     Friend TotalResponsesIn As Integer = 0
     Friend StateCounter As Integer = 0
@@ -119,7 +119,7 @@ Public Class Xmodem
             ByteCountToSend = Len
             Me.ChWriteFunction = ChWriteFunction
             Me.StrWriteFunction = StrWriteFunction
-            PersentDone = 0
+            PercentDone = 0
             TransferInProgress = True
             If OneK Then
                 ProtocolText = "XModem 1K"
@@ -285,12 +285,12 @@ Public Class Xmodem
         If ByteCountToSend > 0 Then
             ' Example: 384 of 1000 bytes gives 38. BytesTransferred counts whole padded blocks and
             ' can exceed ByteCountToSend, hence the clamp below.
-            PersentDone = (BytesTransferred / ByteCountToSend) * 100
+            PercentDone = (BytesTransferred / ByteCountToSend) * 100
         Else
-            PersentDone = 100
+            PercentDone = 100
         End If
-        If PersentDone > 100 Then
-            PersentDone = 100
+        If PercentDone > 100 Then
+            PercentDone = 100
         End If
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
