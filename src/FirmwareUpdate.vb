@@ -2,7 +2,7 @@ Partial Public Class FirmwareUpdate
     Friend MAXFILEBYTES As Integer
     Friend FileNameToLoad As String
     Friend DirectoryName As String
-    Friend FirmExention As String
+    Friend FirmExtension As String
     Friend BinaryData() As Byte
     Friend ByteCount As Integer
     Friend TargetBootMethod As BOOTLOADERS
@@ -92,7 +92,7 @@ Partial Public Class FirmwareUpdate
         Try
             OpenFileDialog1.DefaultExt = ".txt"
             ByteCount = 0
-            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExention & ")| *." & FirmExention
+            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExtension & ")| *." & FirmExtension
             OpenFileDialog1.Title = "Select File to Update Firmware"
             CurrentRev.Text = TargetFirmwareVer
             BootloadTypeBox.Text = TargetBootMethod.ToString
@@ -156,7 +156,7 @@ Partial Public Class FirmwareUpdate
             While Not goodfile
                 OpenFileDialog1.InitialDirectory = DirectoryName
                 OpenFileDialog1.FileName = ""
-                OpenFileDialog1.DefaultExt = FirmExention
+                OpenFileDialog1.DefaultExt = FirmExtension
                 ' This replaces the filter set in InitializeForms.
                 OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
                 OpenFileDialog1.ShowDialog()
