@@ -44,9 +44,9 @@ Partial Class FirmwareUpdate
         Me.FileNameBox = New System.Windows.Forms.TextBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.FileSizeTxt = New System.Windows.Forms.Label
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button3 = New System.Windows.Forms.Button
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.ChangeFileButton = New System.Windows.Forms.Button
+        Me.SendFirmwareButton = New System.Windows.Forms.Button
+        Me.BootTimer = New System.Windows.Forms.Timer(Me.components)
         Me.BootStateText = New System.Windows.Forms.Label
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
@@ -228,7 +228,7 @@ Partial Class FirmwareUpdate
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.FileSizeTxt)
-        Me.GroupBox2.Controls.Add(Me.Button2)
+        Me.GroupBox2.Controls.Add(Me.ChangeFileButton)
         Me.GroupBox2.Controls.Add(Me.FileNameBox)
         Me.GroupBox2.Location = New System.Drawing.Point(12, 76)
         Me.GroupBox2.Name = "GroupBox2"
@@ -246,28 +246,28 @@ Partial Class FirmwareUpdate
         Me.FileSizeTxt.TabIndex = 11
         Me.FileSizeTxt.Text = "Size"
         '
-        'Button2
+        'ChangeFileButton
         '
-        Me.Button2.Location = New System.Drawing.Point(143, 16)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(96, 21)
-        Me.Button2.TabIndex = 10
-        Me.Button2.Text = "Change File"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.ChangeFileButton.Location = New System.Drawing.Point(143, 16)
+        Me.ChangeFileButton.Name = "ChangeFileButton"
+        Me.ChangeFileButton.Size = New System.Drawing.Size(96, 21)
+        Me.ChangeFileButton.TabIndex = 10
+        Me.ChangeFileButton.Text = "Change File"
+        Me.ChangeFileButton.UseVisualStyleBackColor = True
         '
-        'Button3
+        'SendFirmwareButton
         '
-        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Location = New System.Drawing.Point(12, 350)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(193, 24)
-        Me.Button3.TabIndex = 12
-        Me.Button3.Text = "Send New Firmware to Radio"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.SendFirmwareButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.SendFirmwareButton.Location = New System.Drawing.Point(12, 350)
+        Me.SendFirmwareButton.Name = "SendFirmwareButton"
+        Me.SendFirmwareButton.Size = New System.Drawing.Size(193, 24)
+        Me.SendFirmwareButton.TabIndex = 12
+        Me.SendFirmwareButton.Text = "Send New Firmware to Radio"
+        Me.SendFirmwareButton.UseVisualStyleBackColor = True
         '
-        'Timer1
+        'BootTimer
         '
-        Me.Timer1.Interval = 10
+        Me.BootTimer.Interval = 10
         '
         'BootStateText
         '
@@ -284,7 +284,7 @@ Partial Class FirmwareUpdate
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(293, 386)
         Me.Controls.Add(Me.BootStateText)
-        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.SendFirmwareButton)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.BootloadTypeBox)
         Me.Controls.Add(Me.Label3)
@@ -313,8 +313,8 @@ Partial Class FirmwareUpdate
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents FileNameBox As System.Windows.Forms.TextBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents ChangeFileButton As System.Windows.Forms.Button
+    Friend WithEvents SendFirmwareButton As System.Windows.Forms.Button
     Friend WithEvents ProtocolBox As System.Windows.Forms.Label
     Friend WithEvents StateBox As System.Windows.Forms.TextBox
     Friend WithEvents Label5 As System.Windows.Forms.Label
@@ -322,7 +322,7 @@ Partial Class FirmwareUpdate
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents BlockErrBox As System.Windows.Forms.TextBox
     Friend WithEvents TransferStatusText As System.Windows.Forms.TextBox
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents BootTimer As System.Windows.Forms.Timer
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents FileSizeTxt As System.Windows.Forms.Label
     Friend WithEvents BootStateText As System.Windows.Forms.Label

@@ -82,7 +82,7 @@ Partial Public Class FirmwareUpdate
         Try
             FileNameToLoad = ""
             CancelUpload = False
-            Timer1.Enabled = True
+            BootTimer.Enabled = True
 
         Catch ex As Exception
 
@@ -216,7 +216,7 @@ Partial Public Class FirmwareUpdate
     ''' <summary>
     ''' Stop sets both cancel flags and also disables the transfer timer.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+    Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
         Try
             CancelUpload = True
             MyXmodem.CancelTransfer = True
@@ -228,7 +228,7 @@ Partial Public Class FirmwareUpdate
         
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub SendFirmwareButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendFirmwareButton.Click
         Try
             If MyXmodem.TransferInProgress Then
                 MsgBox("Wait.  Transfer is already in progress.")
@@ -250,7 +250,7 @@ Partial Public Class FirmwareUpdate
     ''' the user is asked to reset it and the sequence waits for the bootloader's prompt; Skip
     ''' Initialization (radio already in its bootloader) goes straight to sending.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub BootTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BootTimer.Tick
         Try
             Select Case BootloaderState
                 Case BootStates.STARTBOOTLOAD
@@ -312,7 +312,7 @@ Partial Public Class FirmwareUpdate
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ChangeFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeFileButton.Click
         Try
             GetFileName()
             UpdateFormInformation()

@@ -19,7 +19,7 @@ Public Class FirmwareTests
                           f.InitializeForms()
                           f.FileNameToLoad = file
                           f.ReadBinFromFile()
-                          f.Button3.PerformClick()
+                          f.SendFirmwareButton.PerformClick()
                           Return f
                       End Function)
         ' The form asks for the reset; the person at the radio gives it.
@@ -49,7 +49,7 @@ Public Class FirmwareTests
                           m.MyFirmwareUpdate.DirectoryName = System.IO.Path.Combine(file, "fw")
                           Return m.MyFirmwareUpdate
                       End Function)
-        fw.BeginInvoke(New Action(Sub() fw.Button2.PerformClick()))
+        fw.BeginInvoke(New Action(Sub() fw.ChangeFileButton.PerformClick()))
         ' The dialog, closed, is a cancel; the model question that follows is closed as Cancel.
         For Each name In {"DialogForm", "MessageBoxForm"}
             Dim box = OpenWindow(name)
