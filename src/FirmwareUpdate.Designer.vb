@@ -32,8 +32,8 @@ Partial Class FirmwareUpdate
         Me.BlockErrBox = New System.Windows.Forms.TextBox
         Me.Label5 = New System.Windows.Forms.Label
         Me.BlockCountBox = New System.Windows.Forms.TextBox
-        Me.ProtocolBox = New System.Windows.Forms.Label
-        Me.StateBox = New System.Windows.Forms.TextBox
+        Me.ProtocolLabel = New System.Windows.Forms.Label
+        Me.ProtocolBox = New System.Windows.Forms.TextBox
         Me.BytesSentBox = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
@@ -71,8 +71,8 @@ Partial Class FirmwareUpdate
         Me.GroupBox1.Controls.Add(Me.BlockErrBox)
         Me.GroupBox1.Controls.Add(Me.Label5)
         Me.GroupBox1.Controls.Add(Me.BlockCountBox)
+        Me.GroupBox1.Controls.Add(Me.ProtocolLabel)
         Me.GroupBox1.Controls.Add(Me.ProtocolBox)
-        Me.GroupBox1.Controls.Add(Me.StateBox)
         Me.GroupBox1.Controls.Add(Me.BytesSentBox)
         Me.GroupBox1.Controls.Add(Me.Label2)
         Me.GroupBox1.Location = New System.Drawing.Point(1, 184)
@@ -142,22 +142,22 @@ Partial Class FirmwareUpdate
         Me.BlockCountBox.Size = New System.Drawing.Size(46, 20)
         Me.BlockCountBox.TabIndex = 11
         '
+        'ProtocolLabel
+        '
+        Me.ProtocolLabel.AutoSize = True
+        Me.ProtocolLabel.Location = New System.Drawing.Point(205, 58)
+        Me.ProtocolLabel.Name = "ProtocolLabel"
+        Me.ProtocolLabel.Size = New System.Drawing.Size(46, 13)
+        Me.ProtocolLabel.TabIndex = 10
+        Me.ProtocolLabel.Text = "Protocol"
+        '
         'ProtocolBox
         '
-        Me.ProtocolBox.AutoSize = True
-        Me.ProtocolBox.Location = New System.Drawing.Point(205, 58)
+        Me.ProtocolBox.Location = New System.Drawing.Point(178, 73)
         Me.ProtocolBox.Name = "ProtocolBox"
-        Me.ProtocolBox.Size = New System.Drawing.Size(46, 13)
-        Me.ProtocolBox.TabIndex = 10
-        Me.ProtocolBox.Text = "Protocol"
-        '
-        'StateBox
-        '
-        Me.StateBox.Location = New System.Drawing.Point(178, 73)
-        Me.StateBox.Name = "StateBox"
-        Me.StateBox.ReadOnly = True
-        Me.StateBox.Size = New System.Drawing.Size(106, 20)
-        Me.StateBox.TabIndex = 9
+        Me.ProtocolBox.ReadOnly = True
+        Me.ProtocolBox.Size = New System.Drawing.Size(106, 20)
+        Me.ProtocolBox.TabIndex = 9
         '
         'BytesSentBox
         '
@@ -315,8 +315,8 @@ Partial Class FirmwareUpdate
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents ChangeFileButton As System.Windows.Forms.Button
     Friend WithEvents SendFirmwareButton As System.Windows.Forms.Button
-    Friend WithEvents ProtocolBox As System.Windows.Forms.Label
-    Friend WithEvents StateBox As System.Windows.Forms.TextBox
+    Friend WithEvents ProtocolLabel As System.Windows.Forms.Label
+    Friend WithEvents ProtocolBox As System.Windows.Forms.TextBox
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents BlockCountBox As System.Windows.Forms.TextBox
     Friend WithEvents Label6 As System.Windows.Forms.Label

@@ -40,7 +40,7 @@ Partial Public Class FirmwareUpdate
     Friend Function UpdateStatusInfo() As Boolean
         Try
             BytesSentBox.Text = MyXmodem.TotalBytesOut
-            StateBox.Text = MyXmodem.ProtocolText
+            ProtocolBox.Text = MyXmodem.ProtocolText
             BlockErrBox.Text = MyXmodem.TotalBlockErrors.ToString
             BlockCountBox.Text = MyXmodem.TotalBlocksSent.ToString
             TransferStatusText.Text = MyXmodem.StatusText
