@@ -24,32 +24,32 @@ Partial Class FirmwareUpdate
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.StopButton = New System.Windows.Forms.Button
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.TransferStatusGroup = New System.Windows.Forms.GroupBox
         Me.SkipInitBox = New System.Windows.Forms.CheckBox
-        Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
+        Me.TransferProgressBar = New System.Windows.Forms.ProgressBar
         Me.TransferStatusText = New System.Windows.Forms.TextBox
-        Me.Label6 = New System.Windows.Forms.Label
+        Me.BlockErrLabel = New System.Windows.Forms.Label
         Me.BlockErrBox = New System.Windows.Forms.TextBox
-        Me.Label5 = New System.Windows.Forms.Label
+        Me.BlockCountLabel = New System.Windows.Forms.Label
         Me.BlockCountBox = New System.Windows.Forms.TextBox
         Me.ProtocolLabel = New System.Windows.Forms.Label
         Me.ProtocolBox = New System.Windows.Forms.TextBox
         Me.BytesSentBox = New System.Windows.Forms.TextBox
-        Me.Label2 = New System.Windows.Forms.Label
+        Me.BytesSentLabel = New System.Windows.Forms.Label
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.CurrentRev = New System.Windows.Forms.TextBox
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.Label3 = New System.Windows.Forms.Label
+        Me.CurrentRevLabel = New System.Windows.Forms.Label
+        Me.BootloadTypeLabel = New System.Windows.Forms.Label
         Me.BootloadTypeBox = New System.Windows.Forms.TextBox
         Me.FileNameBox = New System.Windows.Forms.TextBox
-        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.FirmwareFileGroup = New System.Windows.Forms.GroupBox
         Me.FileSizeTxt = New System.Windows.Forms.Label
         Me.ChangeFileButton = New System.Windows.Forms.Button
         Me.SendFirmwareButton = New System.Windows.Forms.Button
         Me.BootTimer = New System.Windows.Forms.Timer(Me.components)
         Me.BootStateText = New System.Windows.Forms.Label
-        Me.GroupBox1.SuspendLayout()
-        Me.GroupBox2.SuspendLayout()
+        Me.TransferStatusGroup.SuspendLayout()
+        Me.FirmwareFileGroup.SuspendLayout()
         Me.SuspendLayout()
         '
         'StopButton
@@ -62,25 +62,25 @@ Partial Class FirmwareUpdate
         Me.StopButton.Text = "Stop"
         Me.StopButton.UseVisualStyleBackColor = True
         '
-        'GroupBox1
+        'TransferStatusGroup
         '
-        Me.GroupBox1.Controls.Add(Me.SkipInitBox)
-        Me.GroupBox1.Controls.Add(Me.ProgressBar1)
-        Me.GroupBox1.Controls.Add(Me.TransferStatusText)
-        Me.GroupBox1.Controls.Add(Me.Label6)
-        Me.GroupBox1.Controls.Add(Me.BlockErrBox)
-        Me.GroupBox1.Controls.Add(Me.Label5)
-        Me.GroupBox1.Controls.Add(Me.BlockCountBox)
-        Me.GroupBox1.Controls.Add(Me.ProtocolLabel)
-        Me.GroupBox1.Controls.Add(Me.ProtocolBox)
-        Me.GroupBox1.Controls.Add(Me.BytesSentBox)
-        Me.GroupBox1.Controls.Add(Me.Label2)
-        Me.GroupBox1.Location = New System.Drawing.Point(1, 184)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(290, 149)
-        Me.GroupBox1.TabIndex = 1
-        Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = "Transfer Status"
+        Me.TransferStatusGroup.Controls.Add(Me.SkipInitBox)
+        Me.TransferStatusGroup.Controls.Add(Me.TransferProgressBar)
+        Me.TransferStatusGroup.Controls.Add(Me.TransferStatusText)
+        Me.TransferStatusGroup.Controls.Add(Me.BlockErrLabel)
+        Me.TransferStatusGroup.Controls.Add(Me.BlockErrBox)
+        Me.TransferStatusGroup.Controls.Add(Me.BlockCountLabel)
+        Me.TransferStatusGroup.Controls.Add(Me.BlockCountBox)
+        Me.TransferStatusGroup.Controls.Add(Me.ProtocolLabel)
+        Me.TransferStatusGroup.Controls.Add(Me.ProtocolBox)
+        Me.TransferStatusGroup.Controls.Add(Me.BytesSentBox)
+        Me.TransferStatusGroup.Controls.Add(Me.BytesSentLabel)
+        Me.TransferStatusGroup.Location = New System.Drawing.Point(1, 184)
+        Me.TransferStatusGroup.Name = "TransferStatusGroup"
+        Me.TransferStatusGroup.Size = New System.Drawing.Size(290, 149)
+        Me.TransferStatusGroup.TabIndex = 1
+        Me.TransferStatusGroup.TabStop = False
+        Me.TransferStatusGroup.Text = "Transfer Status"
         '
         'SkipInitBox
         '
@@ -93,12 +93,12 @@ Partial Class FirmwareUpdate
         Me.SkipInitBox.Text = "Skip Initialization"
         Me.SkipInitBox.UseVisualStyleBackColor = True
         '
-        'ProgressBar1
+        'TransferProgressBar
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(199, 125)
-        Me.ProgressBar1.Name = "ProgressBar1"
-        Me.ProgressBar1.Size = New System.Drawing.Size(75, 18)
-        Me.ProgressBar1.TabIndex = 16
+        Me.TransferProgressBar.Location = New System.Drawing.Point(199, 125)
+        Me.TransferProgressBar.Name = "TransferProgressBar"
+        Me.TransferProgressBar.Size = New System.Drawing.Size(75, 18)
+        Me.TransferProgressBar.TabIndex = 16
         '
         'TransferStatusText
         '
@@ -108,14 +108,14 @@ Partial Class FirmwareUpdate
         Me.TransferStatusText.Size = New System.Drawing.Size(272, 20)
         Me.TransferStatusText.TabIndex = 15
         '
-        'Label6
+        'BlockErrLabel
         '
-        Me.Label6.AutoSize = True
-        Me.Label6.Location = New System.Drawing.Point(8, 105)
-        Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(64, 13)
-        Me.Label6.TabIndex = 14
-        Me.Label6.Text = "Block Errors"
+        Me.BlockErrLabel.AutoSize = True
+        Me.BlockErrLabel.Location = New System.Drawing.Point(8, 105)
+        Me.BlockErrLabel.Name = "BlockErrLabel"
+        Me.BlockErrLabel.Size = New System.Drawing.Size(64, 13)
+        Me.BlockErrLabel.TabIndex = 14
+        Me.BlockErrLabel.Text = "Block Errors"
         '
         'BlockErrBox
         '
@@ -125,14 +125,14 @@ Partial Class FirmwareUpdate
         Me.BlockErrBox.Size = New System.Drawing.Size(59, 20)
         Me.BlockErrBox.TabIndex = 13
         '
-        'Label5
+        'BlockCountLabel
         '
-        Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(107, 61)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(65, 13)
-        Me.Label5.TabIndex = 12
-        Me.Label5.Text = "Block Count"
+        Me.BlockCountLabel.AutoSize = True
+        Me.BlockCountLabel.Location = New System.Drawing.Point(107, 61)
+        Me.BlockCountLabel.Name = "BlockCountLabel"
+        Me.BlockCountLabel.Size = New System.Drawing.Size(65, 13)
+        Me.BlockCountLabel.TabIndex = 12
+        Me.BlockCountLabel.Text = "Block Count"
         '
         'BlockCountBox
         '
@@ -167,14 +167,14 @@ Partial Class FirmwareUpdate
         Me.BytesSentBox.Size = New System.Drawing.Size(92, 20)
         Me.BytesSentBox.TabIndex = 7
         '
-        'Label2
+        'BytesSentLabel
         '
-        Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(15, 59)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(90, 13)
-        Me.Label2.TabIndex = 8
-        Me.Label2.Text = "Bytes Transferred"
+        Me.BytesSentLabel.AutoSize = True
+        Me.BytesSentLabel.Location = New System.Drawing.Point(15, 59)
+        Me.BytesSentLabel.Name = "BytesSentLabel"
+        Me.BytesSentLabel.Size = New System.Drawing.Size(90, 13)
+        Me.BytesSentLabel.TabIndex = 8
+        Me.BytesSentLabel.Text = "Bytes Transferred"
         '
         'OpenFileDialog1
         '
@@ -188,23 +188,23 @@ Partial Class FirmwareUpdate
         Me.CurrentRev.Size = New System.Drawing.Size(53, 20)
         Me.CurrentRev.TabIndex = 2
         '
-        'Label1
+        'CurrentRevLabel
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(6, 16)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(153, 13)
-        Me.Label1.TabIndex = 3
-        Me.Label1.Text = "Device's Current Firmware Rev"
+        Me.CurrentRevLabel.AutoSize = True
+        Me.CurrentRevLabel.Location = New System.Drawing.Point(6, 16)
+        Me.CurrentRevLabel.Name = "CurrentRevLabel"
+        Me.CurrentRevLabel.Size = New System.Drawing.Size(153, 13)
+        Me.CurrentRevLabel.TabIndex = 3
+        Me.CurrentRevLabel.Text = "Device's Current Firmware Rev"
         '
-        'Label3
+        'BootloadTypeLabel
         '
-        Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(28, 42)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(85, 13)
-        Me.Label3.TabIndex = 5
-        Me.Label3.Text = "Bootloader Type"
+        Me.BootloadTypeLabel.AutoSize = True
+        Me.BootloadTypeLabel.Location = New System.Drawing.Point(28, 42)
+        Me.BootloadTypeLabel.Name = "BootloadTypeLabel"
+        Me.BootloadTypeLabel.Size = New System.Drawing.Size(85, 13)
+        Me.BootloadTypeLabel.TabIndex = 5
+        Me.BootloadTypeLabel.Text = "Bootloader Type"
         '
         'BootloadTypeBox
         '
@@ -225,17 +225,17 @@ Partial Class FirmwareUpdate
         Me.FileNameBox.Size = New System.Drawing.Size(267, 55)
         Me.FileNameBox.TabIndex = 9
         '
-        'GroupBox2
+        'FirmwareFileGroup
         '
-        Me.GroupBox2.Controls.Add(Me.FileSizeTxt)
-        Me.GroupBox2.Controls.Add(Me.ChangeFileButton)
-        Me.GroupBox2.Controls.Add(Me.FileNameBox)
-        Me.GroupBox2.Location = New System.Drawing.Point(12, 76)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(273, 102)
-        Me.GroupBox2.TabIndex = 11
-        Me.GroupBox2.TabStop = False
-        Me.GroupBox2.Text = "Firmware File"
+        Me.FirmwareFileGroup.Controls.Add(Me.FileSizeTxt)
+        Me.FirmwareFileGroup.Controls.Add(Me.ChangeFileButton)
+        Me.FirmwareFileGroup.Controls.Add(Me.FileNameBox)
+        Me.FirmwareFileGroup.Location = New System.Drawing.Point(12, 76)
+        Me.FirmwareFileGroup.Name = "FirmwareFileGroup"
+        Me.FirmwareFileGroup.Size = New System.Drawing.Size(273, 102)
+        Me.FirmwareFileGroup.TabIndex = 11
+        Me.FirmwareFileGroup.TabStop = False
+        Me.FirmwareFileGroup.Text = "Firmware File"
         '
         'FileSizeTxt
         '
@@ -285,45 +285,45 @@ Partial Class FirmwareUpdate
         Me.ClientSize = New System.Drawing.Size(293, 386)
         Me.Controls.Add(Me.BootStateText)
         Me.Controls.Add(Me.SendFirmwareButton)
-        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.FirmwareFileGroup)
         Me.Controls.Add(Me.BootloadTypeBox)
-        Me.Controls.Add(Me.Label3)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.BootloadTypeLabel)
+        Me.Controls.Add(Me.CurrentRevLabel)
         Me.Controls.Add(Me.CurrentRev)
-        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.TransferStatusGroup)
         Me.Controls.Add(Me.StopButton)
         Me.Name = "FirmwareUpdate"
         Me.Text = "Firmware Update"
-        Me.GroupBox1.ResumeLayout(False)
-        Me.GroupBox1.PerformLayout()
-        Me.GroupBox2.ResumeLayout(False)
-        Me.GroupBox2.PerformLayout()
+        Me.TransferStatusGroup.ResumeLayout(False)
+        Me.TransferStatusGroup.PerformLayout()
+        Me.FirmwareFileGroup.ResumeLayout(False)
+        Me.FirmwareFileGroup.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
     Friend WithEvents StopButton As System.Windows.Forms.Button
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents TransferStatusGroup As System.Windows.Forms.GroupBox
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents CurrentRev As System.Windows.Forms.TextBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents CurrentRevLabel As System.Windows.Forms.Label
+    Friend WithEvents BootloadTypeLabel As System.Windows.Forms.Label
     Friend WithEvents BootloadTypeBox As System.Windows.Forms.TextBox
     Friend WithEvents BytesSentBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents BytesSentLabel As System.Windows.Forms.Label
     Friend WithEvents FileNameBox As System.Windows.Forms.TextBox
-    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents FirmwareFileGroup As System.Windows.Forms.GroupBox
     Friend WithEvents ChangeFileButton As System.Windows.Forms.Button
     Friend WithEvents SendFirmwareButton As System.Windows.Forms.Button
     Friend WithEvents ProtocolLabel As System.Windows.Forms.Label
     Friend WithEvents ProtocolBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents BlockCountLabel As System.Windows.Forms.Label
     Friend WithEvents BlockCountBox As System.Windows.Forms.TextBox
-    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents BlockErrLabel As System.Windows.Forms.Label
     Friend WithEvents BlockErrBox As System.Windows.Forms.TextBox
     Friend WithEvents TransferStatusText As System.Windows.Forms.TextBox
     Friend WithEvents BootTimer As System.Windows.Forms.Timer
-    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents TransferProgressBar As System.Windows.Forms.ProgressBar
     Friend WithEvents FileSizeTxt As System.Windows.Forms.Label
     Friend WithEvents BootStateText As System.Windows.Forms.Label
     Friend WithEvents SkipInitBox As System.Windows.Forms.CheckBox

@@ -47,12 +47,12 @@ Partial Public Class FirmwareUpdate
             FileSizeTxt.Text = ByteCount.ToString & "(bytes)"
             ' ProgressBar.Value throws outside Minimum..Maximum (0..100 by default). The catch
             ' would then skip the visibility lines below.
-            ProgressBar1.Value = MyXmodem.PercentDone
+            TransferProgressBar.Value = MyXmodem.PercentDone
             ' Whenever no transfer is running, each call hides the bar and calls StopThread.
             If MyXmodem.TransferInProgress Then
-                ProgressBar1.Visible = True
+                TransferProgressBar.Visible = True
             Else
-                ProgressBar1.Visible = False
+                TransferProgressBar.Visible = False
                 MyXmodem.StopThread()
             End If
 
@@ -323,7 +323,7 @@ Partial Public Class FirmwareUpdate
         
     End Sub
 
-    Private Sub Label5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label5.Click
+    Private Sub BlockCountLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlockCountLabel.Click
 
     End Sub
     ''' <summary>
