@@ -199,7 +199,7 @@ Public Class Xmodem
         Try
             If BytesIn.Count > 0 Then
                 SyncLock BytesIn
-                    GetByteIn = CType(BytesIn(0), Byte)
+                    GetByteIn = BytesIn(0)
                     BytesIn.RemoveAt(0)
                 End SyncLock
             Else
@@ -207,7 +207,7 @@ Public Class Xmodem
                 While (Now.Subtract(d1).TotalMilliseconds < 1500) And CancelTransfer = False
                     If BytesIn.Count > 0 Then
                         SyncLock BytesIn
-                            GetByteIn = CType(BytesIn(0), Byte)
+                            GetByteIn = BytesIn(0)
                             BytesIn.RemoveAt(0)
                         End SyncLock
                         Return GetByteIn
@@ -228,7 +228,6 @@ Public Class Xmodem
     ''' </summary>
     Friend Function GetIntCharIn(ByRef WaitMS As Integer) As Integer
         Dim CharIn As Char
-        Dim starttick As Integer = 0
 
         Dim d1 As DateTime = Now
         Try
@@ -253,7 +252,6 @@ Public Class Xmodem
     ''' </summary>
     Friend Function GetIntCharIn() As Integer
         Dim CharIn As Char
-        Dim starttick As Integer = 0
         Try
             If GetCharIn(CharIn) Then
                 Return (AscW(CharIn))
@@ -336,8 +334,7 @@ Public Class Xmodem
         Dim Dmstream As New System.IO.MemoryStream
         Dim charin As Integer
         Dim i As Integer
-        Dim packetno As New Integer
-        packetno = 1
+        Dim packetno As Integer = 1
         Dim errors As Integer = 0
         Dim KbsTransferred As Double = 0
         If useCRC Then
@@ -370,9 +367,7 @@ Public Class Xmodem
 
                     Dmstream.Write(xbuff, 3, bufsz)
                     writeByte(ACK)
-                    Dim temp As Double = bufsz
-                    temp = temp / 1024
-                    KbsTransferred += temp
+                    KbsTransferred += bufsz / 1024
                     RaiseEvent PacketReceived(Me, Nothing)
                     packetno += 1
                     ' packetno is an Integer, so it is wrapped by hand to match the one-byte block
@@ -441,7 +436,6 @@ Public Class Xmodem
     ''' never acknowledged. The handshake allows 16 one-second waits.
     ''' </summary>
     Public Function XmodemTransmitThreadSub() As Integer
-        Dim starttime As DateTime = Now
         Dim result As Integer = 0
         TransferInProgress = True
         StatusText = "Handshake wait."
@@ -451,7 +445,6 @@ Public Class Xmodem
         DiscardInBuffer()
         retry = 0
         Do
-            starttime = Now
             StatusText = "Wait Handshake #" + retry.ToString
             TotalConnectionAttempts += 1
             c = GetIntCharIn(1000)
@@ -475,7 +468,8 @@ Public Class Xmodem
                     Return result
                 ElseIf (c = CAN) Then 'Cancel Transfer
                     ' The second CAN is read with GetByteIn, so it may arrive up to 1.5 s later.
-                    If (InlineAssignHelper(Of Integer)(c, GetByteIn()) = CAN) Then
+                    c = GetByteIn()
+                    If c = CAN Then
                         StatusText = "Remote Canceled."
                         writeByte(ACK)
                         DiscardInBuffer()
@@ -564,9 +558,7 @@ Public Class Xmodem
                     ' Keeps xsum within 0 to 255 by subtracting 256 on overflow: 250 plus 10 gives
                     ' 4.
                     For i = 3 To bufsz + 2
-                        Dim xs As Long
-                        xs = xsum + xbuff(i)
-                        If xs > 255 Then
+                        If xsum + xbuff(i) > 255 Then
                             xsum += xbuff(i) - 256
                         Else
                             xsum += xbuff(i)
@@ -601,7 +593,8 @@ Public Class Xmodem
                             acked = True
                         End If
                         If c = CAN Then
-                            If (InlineAssignHelper(Of Integer)(c, GetIntCharIn()) = CAN) Then
+                            c = GetIntCharIn()
+                            If c = CAN Then
                                 StatusText = "Remote Cancelled."
                                 writeByte(ACK)
                                 DiscardInBuffer()
@@ -699,11 +692,6 @@ Public Class Xmodem
         Next
     End Sub
 
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
-    End Function
-
     ''' <summary>
     ''' CRC-16 with polynomial 0x1021 and initial value 0, most significant bit first, kept to 16
     ''' bits.
@@ -713,7 +701,6 @@ Public Class Xmodem
         crc = &H0
         Dim i As Long
         Dim tt As Long
-        Dim ttt As Long
 
         For i = index To index + len - 1
             tt = CULng(Buffer(i)) << 8
@@ -727,8 +714,7 @@ Public Class Xmodem
             Next
         Next
 
-        ttt = crc And &HFFFF
-        Return ttt
+        Return crc And &HFFFF
     End Function
 
 End Class
