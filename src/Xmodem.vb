@@ -312,7 +312,7 @@ Public Class Xmodem
         Dim d1 As DateTime = Now
         ' Waits up to 2 seconds for OK, ERROR or "+WDWL: 0" and returns whatever text arrived,
         ' matched or not.
-        While Not (detect Or Now.Subtract(d1).TotalSeconds > 2)
+        While Not (detect Or Now.Subtract(d1).TotalSeconds > XMODEM_RESPONSE_TIMEOUT)
             SyncLock BytesIn
                 While BytesIn.Count > 0
                     responsestring += Chr(BytesIn(0))
