@@ -109,7 +109,7 @@ Public Module Communications
                                 'We are in the bootloader
                                 NewComms.Response = RadioResponses.GotBootloadPrompt
                                 If Manager.MyFirmwareUpdate IsNot Nothing Then
-                                    Manager.MyFirmwareUpdate.HearTheBootloader = True
+                                    Manager.MyFirmwareUpdate.BootloaderHeard = True
                                 End If
 
                             End If

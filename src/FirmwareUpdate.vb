@@ -30,7 +30,7 @@ Partial Public Class FirmwareUpdate
         GOTO_IDLE
     End Enum
     Friend BootloaderState As BootStates
-    Friend HearTheBootloader As Boolean
+    Friend BootloaderHeard As Boolean
     Friend UploadInProgress As Boolean
     Friend OperationalBaud As Integer
     Friend Operationalbits As Integer
@@ -256,7 +256,7 @@ Partial Public Class FirmwareUpdate
                 Case BootStates.STARTBOOTLOAD
                     UploadInProgress = True
                     CancelUpload = False
-                    HearTheBootloader = False
+                    BootloaderHeard = False
                     ConfigureCommSettings(True)
                     If SkipInitBox.Checked Then
                         BootloaderState = BootStates.STARTSENDING
@@ -272,7 +272,7 @@ Partial Public Class FirmwareUpdate
                     MyXmodem.IncrementStateCounter()
                     If CancelUpload Then
                         BootloaderState = BootStates.BOOTCANCELLED
-                    ElseIf HearTheBootloader Then
+                    ElseIf BootloaderHeard Then
                         BootloaderState = BootStates.HEARDBOOTLOADER
                     ElseIf MyXmodem.StateCounter > 6000 Then
                         BootloaderState = BootStates.FAILEDWAKUP
