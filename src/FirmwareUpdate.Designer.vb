@@ -36,7 +36,7 @@ Partial Class FirmwareUpdate
         Me.ProtocolBox = New System.Windows.Forms.TextBox
         Me.BytesSentBox = New System.Windows.Forms.TextBox
         Me.BytesSentLabel = New System.Windows.Forms.Label
-        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
+        Me.FirmwareFileDialog = New System.Windows.Forms.OpenFileDialog
         Me.CurrentRev = New System.Windows.Forms.TextBox
         Me.CurrentRevLabel = New System.Windows.Forms.Label
         Me.BootloadTypeLabel = New System.Windows.Forms.Label
@@ -176,9 +176,9 @@ Partial Class FirmwareUpdate
         Me.BytesSentLabel.TabIndex = 8
         Me.BytesSentLabel.Text = "Bytes Transferred"
         '
-        'OpenFileDialog1
+        'FirmwareFileDialog
         '
-        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        Me.FirmwareFileDialog.FileName = "OpenFileDialog1"
         '
         'CurrentRev
         '
@@ -304,7 +304,7 @@ Partial Class FirmwareUpdate
     End Sub
     Friend WithEvents StopButton As System.Windows.Forms.Button
     Friend WithEvents TransferStatusGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FirmwareFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents CurrentRev As System.Windows.Forms.TextBox
     Friend WithEvents CurrentRevLabel As System.Windows.Forms.Label
     Friend WithEvents BootloadTypeLabel As System.Windows.Forms.Label

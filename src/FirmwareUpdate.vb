@@ -90,10 +90,10 @@ Partial Public Class FirmwareUpdate
     End Sub
     Public Sub InitializeForms()
         Try
-            OpenFileDialog1.DefaultExt = ".txt"
+            FirmwareFileDialog.DefaultExt = ".txt"
             ByteCount = 0
-            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExtension & ")| *." & FirmExtension
-            OpenFileDialog1.Title = "Select File to Update Firmware"
+            FirmwareFileDialog.Filter = "Radio Firmware files (*." & FirmExtension & ")| *." & FirmExtension
+            FirmwareFileDialog.Title = "Select File to Update Firmware"
             CurrentRev.Text = TargetFirmwareVer
             BootloadTypeBox.Text = TargetBootMethod.ToString
             FileNameBox.Text = FileNameToLoad
@@ -154,13 +154,13 @@ Partial Public Class FirmwareUpdate
             ' leaves. A cancelled dialog returns an empty name, which fails the model check and
             ' brings up the prompt.
             While Not goodfile
-                OpenFileDialog1.InitialDirectory = DirectoryName
-                OpenFileDialog1.FileName = ""
-                OpenFileDialog1.DefaultExt = FirmExtension
+                FirmwareFileDialog.InitialDirectory = DirectoryName
+                FirmwareFileDialog.FileName = ""
+                FirmwareFileDialog.DefaultExt = FirmExtension
                 ' This replaces the filter set in InitializeForms.
-                OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
-                OpenFileDialog1.ShowDialog()
-                FileNameToLoad = OpenFileDialog1.FileName
+                FirmwareFileDialog.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
+                FirmwareFileDialog.ShowDialog()
+                FileNameToLoad = FirmwareFileDialog.FileName
 
                 ' An empty FirmwareFile on the radio turns off the model check and accepts any
                 ' file.
@@ -199,9 +199,9 @@ Partial Public Class FirmwareUpdate
 
         End Try
     End Sub
-    Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
+    Private Sub FirmwareFileDialog_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles FirmwareFileDialog.FileOk
         Try
-            FileNameToLoad = OpenFileDialog1.FileName
+            FileNameToLoad = FirmwareFileDialog.FileName
 
         Catch ex As Exception
 

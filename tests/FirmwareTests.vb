@@ -54,7 +54,7 @@ Public Class FirmwareTests
         For Each name In {"DialogForm", "MessageBoxForm"}
             Dim box = OpenWindow(name)
             If name = "DialogForm" Then
-                Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.OpenFileDialog1.InitialDirectory))
+                Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.FirmwareFileDialog.InitialDirectory))
             End If
             OnUi(Sub() box.Close())
         Next
