@@ -2,7 +2,7 @@ Partial Public Class FirmwareUpdate
     Friend MAXFILEBYTES As Integer
     Friend FileNameToLoad As String
     Friend DirectoryName As String
-    Friend FirmExention As String
+    Friend FirmExtension As String
     Friend BinaryData() As Byte
     Friend ByteCount As Integer
     Friend TargetBootMethod As BOOTLOADERS
@@ -30,7 +30,7 @@ Partial Public Class FirmwareUpdate
         GOTO_IDLE
     End Enum
     Friend BootloaderState As BootStates
-    Friend HearTheBootloader As Boolean
+    Friend BootloaderHeard As Boolean
     Friend UploadInProgress As Boolean
     Friend OperationalBaud As Integer
     Friend Operationalbits As Integer
@@ -40,19 +40,19 @@ Partial Public Class FirmwareUpdate
     Friend Function UpdateStatusInfo() As Boolean
         Try
             BytesSentBox.Text = MyXmodem.TotalBytesOut
-            StateBox.Text = MyXmodem.ProtocolText
+            ProtocolBox.Text = MyXmodem.ProtocolText
             BlockErrBox.Text = MyXmodem.TotalBlockErrors.ToString
             BlockCountBox.Text = MyXmodem.TotalBlocksSent.ToString
             TransferStatusText.Text = MyXmodem.StatusText
             FileSizeTxt.Text = ByteCount.ToString & "(bytes)"
             ' ProgressBar.Value throws outside Minimum..Maximum (0..100 by default). The catch
             ' would then skip the visibility lines below.
-            ProgressBar1.Value = MyXmodem.PersentDone
+            TransferProgressBar.Value = MyXmodem.PercentDone
             ' Whenever no transfer is running, each call hides the bar and calls StopThread.
             If MyXmodem.TransferInProgress Then
-                ProgressBar1.Visible = True
+                TransferProgressBar.Visible = True
             Else
-                ProgressBar1.Visible = False
+                TransferProgressBar.Visible = False
                 MyXmodem.StopThread()
             End If
 
@@ -82,7 +82,7 @@ Partial Public Class FirmwareUpdate
         Try
             FileNameToLoad = ""
             CancelUpload = False
-            Timer1.Enabled = True
+            BootTimer.Enabled = True
 
         Catch ex As Exception
 
@@ -90,10 +90,10 @@ Partial Public Class FirmwareUpdate
     End Sub
     Public Sub InitializeForms()
         Try
-            OpenFileDialog1.DefaultExt = ".txt"
+            FirmwareFileDialog.DefaultExt = ".txt"
             ByteCount = 0
-            OpenFileDialog1.Filter = "Radio Firmware files (*." & FirmExention & ")| *." & FirmExention
-            OpenFileDialog1.Title = "Select File to Update Firmware"
+            FirmwareFileDialog.Filter = "Radio Firmware files (*." & FirmExtension & ")| *." & FirmExtension
+            FirmwareFileDialog.Title = "Select File to Update Firmware"
             CurrentRev.Text = TargetFirmwareVer
             BootloadTypeBox.Text = TargetBootMethod.ToString
             FileNameBox.Text = FileNameToLoad
@@ -154,13 +154,13 @@ Partial Public Class FirmwareUpdate
             ' leaves. A cancelled dialog returns an empty name, which fails the model check and
             ' brings up the prompt.
             While Not goodfile
-                OpenFileDialog1.InitialDirectory = DirectoryName
-                OpenFileDialog1.FileName = ""
-                OpenFileDialog1.DefaultExt = FirmExention
+                FirmwareFileDialog.InitialDirectory = DirectoryName
+                FirmwareFileDialog.FileName = ""
+                FirmwareFileDialog.DefaultExt = FirmExtension
                 ' This replaces the filter set in InitializeForms.
-                OpenFileDialog1.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
-                OpenFileDialog1.ShowDialog()
-                FileNameToLoad = OpenFileDialog1.FileName
+                FirmwareFileDialog.Filter = "Product Firmware (bin)|*.bin| All Files (*.*)|*.*"
+                FirmwareFileDialog.ShowDialog()
+                FileNameToLoad = FirmwareFileDialog.FileName
 
                 ' An empty FirmwareFile on the radio turns off the model check and accepts any
                 ' file.
@@ -199,9 +199,9 @@ Partial Public Class FirmwareUpdate
 
         End Try
     End Sub
-    Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
+    Private Sub FirmwareFileDialog_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles FirmwareFileDialog.FileOk
         Try
-            FileNameToLoad = OpenFileDialog1.FileName
+            FileNameToLoad = FirmwareFileDialog.FileName
 
         Catch ex As Exception
 
@@ -216,7 +216,7 @@ Partial Public Class FirmwareUpdate
     ''' <summary>
     ''' Stop sets both cancel flags and also disables the transfer timer.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
+    Private Sub StopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
         Try
             CancelUpload = True
             MyXmodem.CancelTransfer = True
@@ -228,7 +228,7 @@ Partial Public Class FirmwareUpdate
         
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub SendFirmwareButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendFirmwareButton.Click
         Try
             If MyXmodem.TransferInProgress Then
                 MsgBox("Wait.  Transfer is already in progress.")
@@ -250,13 +250,13 @@ Partial Public Class FirmwareUpdate
     ''' the user is asked to reset it and the sequence waits for the bootloader's prompt; Skip
     ''' Initialization (radio already in its bootloader) goes straight to sending.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub BootTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BootTimer.Tick
         Try
             Select Case BootloaderState
                 Case BootStates.STARTBOOTLOAD
                     UploadInProgress = True
                     CancelUpload = False
-                    HearTheBootloader = False
+                    BootloaderHeard = False
                     ConfigureCommSettings(True)
                     If SkipInitBox.Checked Then
                         BootloaderState = BootStates.STARTSENDING
@@ -272,7 +272,7 @@ Partial Public Class FirmwareUpdate
                     MyXmodem.IncrementStateCounter()
                     If CancelUpload Then
                         BootloaderState = BootStates.BOOTCANCELLED
-                    ElseIf HearTheBootloader Then
+                    ElseIf BootloaderHeard Then
                         BootloaderState = BootStates.HEARDBOOTLOADER
                     ElseIf MyXmodem.StateCounter > 6000 Then
                         BootloaderState = BootStates.FAILEDWAKUP
@@ -312,7 +312,7 @@ Partial Public Class FirmwareUpdate
         End Try
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ChangeFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeFileButton.Click
         Try
             GetFileName()
             UpdateFormInformation()
@@ -323,7 +323,7 @@ Partial Public Class FirmwareUpdate
         
     End Sub
 
-    Private Sub Label5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label5.Click
+    Private Sub BlockCountLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlockCountLabel.Click
 
     End Sub
     ''' <summary>

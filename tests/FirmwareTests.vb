@@ -19,7 +19,7 @@ Public Class FirmwareTests
                           f.InitializeForms()
                           f.FileNameToLoad = file
                           f.ReadBinFromFile()
-                          f.Button3.PerformClick()
+                          f.SendFirmwareButton.PerformClick()
                           Return f
                       End Function)
         ' The form asks for the reset; the person at the radio gives it.
@@ -49,12 +49,12 @@ Public Class FirmwareTests
                           m.MyFirmwareUpdate.DirectoryName = System.IO.Path.Combine(file, "fw")
                           Return m.MyFirmwareUpdate
                       End Function)
-        fw.BeginInvoke(New Action(Sub() fw.Button2.PerformClick()))
+        fw.BeginInvoke(New Action(Sub() fw.ChangeFileButton.PerformClick()))
         ' The dialog, closed, is a cancel; the model question that follows is closed as Cancel.
         For Each name In {"DialogForm", "MessageBoxForm"}
             Dim box = OpenWindow(name)
             If name = "DialogForm" Then
-                Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.OpenFileDialog1.InitialDirectory))
+                Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\", OnUi(Function() fw.FirmwareFileDialog.InitialDirectory))
             End If
             OnUi(Sub() box.Close())
         Next
