@@ -50,7 +50,7 @@ Public Class WMX
     Dim CharsIn(MAX_INPUT) As Byte
     Dim CharCount As Integer = 0
     Dim WMX_RXstate As Integer = WMXrxing.NO_CHARS_YET 'Initially no characters have been received
-    'A populated WMX packet is available in the struct WMSpacket. WMX processing creates the WMSpacket and passes it with a WMXrx event
+    'A populated WMX packet is available in the struct WMXpacket. WMX processing creates the WMXpacket and passes it with a WMXrx event
     Dim SourceID(4) As Byte
     Dim DestinationID(4) As Byte
     Dim GroupNum(MAX_GROUP_LEN) As Byte
@@ -76,7 +76,7 @@ Public Class WMX
     Dim RxMessageCount As Long = 0
     Dim WMX_msg_errorcount As Long = 0
 
-    Structure WMSpacket
+    Structure WMXpacket
         Dim Source As String
         Dim Destination As String
         Dim Group As Byte
@@ -244,7 +244,7 @@ Public Class WMX
     End Sub
 
     'Event used to signal a completed WMX pacet
-    Public Delegate Sub WMXrx(ByRef SA As WMSpacket, ByRef TheData As String)
+    Public Delegate Sub WMXrx(ByRef SA As WMXpacket, ByRef TheData As String)
     Public Event WMXReceived As WMXrx
 
     'This routine takes the WMX fields and turns them into a readable structure and a string
@@ -254,7 +254,7 @@ Public Class WMX
         Dim S As String = ""
         Dim I2 As Integer
         Dim Acii As Byte
-        Dim WMXpkt As WMSpacket = Nothing
+        Dim WMXpkt As WMXpacket = Nothing
 
         WMXpkt.Source = ""
         For I = 0 To 4
@@ -290,7 +290,7 @@ Public Class WMX
 
     'THIS IS THE MAIN SUB TO REFORMAT AND DISPATCH WMX MESSAGES TO THE USER
     'Shows the resulting messsage on the RX view form
-    Public Sub got_data(ByRef WXmsg As WMSpacket, ByRef Mssg As String) Handles Me.WMXReceived
+    Public Sub got_data(ByRef WXmsg As WMXpacket, ByRef Mssg As String) Handles Me.WMXReceived
         Dim B_PKT_STUFF2 As String
 
         If RxMessageView.Columns.Count = 0 Then 'Set up columns
@@ -391,7 +391,7 @@ Public Class WMX
         Dim P_etx As Integer
         Dim P_eot As Integer
         Dim i As Integer
-        Dim WMXpkt As WMSpacket
+        Dim WMXpkt As WMXpacket
 
         P_Exclam = InStr(WMX, "!")
         P_Quote = InStr(WMX, """")
@@ -464,7 +464,7 @@ Public Class WMX
 
         ProcessWMX = True
     End Function
-    Public Function Build_WMX(ByVal M As WMSpacket) As Array
+    Public Function Build_WMX(ByVal M As WMXpacket) As Array
         Dim bytes(1000) As Char
         Dim index As Integer = 0
 
@@ -517,7 +517,7 @@ Public Class WMX
     End Function
 
     Private Sub SendButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
-        Dim WM As WMSpacket
+        Dim WM As WMXpacket
         Dim Wstr(1000) As Char
         Dim D(100) As Char
         Dim n As Integer
@@ -747,7 +747,7 @@ Public Class WMX
             If (AutoSendWMX = True) Then
                 'Send a hard message
                 'Fills a WMX structure
-                Dim WM As WMSpacket = Nothing
+                Dim WM As WMXpacket = Nothing
                 If (TXdataButton.Checked) Then
                     WM.ControlByte = WMX_SEND_DATA
 
