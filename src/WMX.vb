@@ -13,8 +13,8 @@ Public Class WMX
     Public Const WMX_DLE = &H10
     Public Const MAX_WMX_LEN = 1000
 
-    Const WMX_RECIEVE_DATA = &H42
-    Const WMX_RECIEVE_RSP = &H45
+    Const WMX_RECEIVE_DATA = &H42
+    Const WMX_RECEIVE_RSP = &H45
     Const WMX_SEND_DATA = &H40
     Const WMX_SEND_COMMAND = &H44
     Const MAX_INPUT = 2000
@@ -303,7 +303,7 @@ Public Class WMX
         RxMessageView.Rows().Item(0).Cells("data").Value = Mssg
         RxMessageView.Rows().Item(0).Cells("Count").Value = WXmsg.ByteCount
 
-        If (WXmsg.ControlByte = WMX_RECIEVE_RSP) Then
+        If (WXmsg.ControlByte = WMX_RECEIVE_RSP) Then
             RxMessageView.Rows().Item(0).Cells("Control").Style.BackColor = Color.LightBlue
         Else
 
