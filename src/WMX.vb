@@ -387,7 +387,7 @@ Public Class WMX
         Dim P_Exclam As Integer
         Dim P_Quote As Integer
         Dim P_Dollar As Integer
-        Dim P_soh As Integer
+        Dim P_sot As Integer
         Dim P_etx As Integer
         Dim P_eot As Integer
         Dim i As Integer
@@ -396,14 +396,14 @@ Public Class WMX
         P_Exclam = InStr(WMX, "!")
         P_Quote = InStr(WMX, """")
         P_Dollar = InStr(WMX, "$")
-        P_soh = InStr(WMX, Chr(WMX_SOT))
+        P_sot = InStr(WMX, Chr(WMX_SOT))
         P_etx = InStr(WMX, Chr(WMX_ETX))
         P_eot = InStr(WMX, Chr(WMX_EOT))
-        If P_soh > 0 And P_etx > P_soh And P_eot < MAX_WMX_LEN And P_etx < P_eot And P_soh < P_etx Then
+        If P_sot > 0 And P_etx > P_sot And P_eot < MAX_WMX_LEN And P_etx < P_eot And P_sot < P_etx Then
             Dim index As Integer = 2
             T = Mid$(WMX, index, 1)
             WMXpkt.Destination = ""
-            While (Asc(T) >= Asc("0") And i < 5 And index < P_soh)
+            While (Asc(T) >= Asc("0") And i < 5 And index < P_sot)
                 WMXpkt.Destination &= T
                 index += 1
                 T = Mid$(WMX, index, 1)
@@ -412,7 +412,7 @@ Public Class WMX
             If P_Exclam > 0 Then
                 index = P_Exclam + 1
                 T = Mid$(WMX, index, 1)
-                While (Asc(T) >= Asc("0") And i < 5 And index < P_soh)
+                While (Asc(T) >= Asc("0") And i < 5 And index < P_sot)
                     WMXpkt.Source &= T
                     index += 1
                     T = Mid$(WMX, index, 1)
@@ -442,7 +442,7 @@ Public Class WMX
                 End While
                 WMXpkt.RSSI = Val(Num)
             End If
-            index = P_soh + 1
+            index = P_sot + 1
             i = 0
             WMXpkt.DataBytes = New Byte(MAX_WMX_LEN) {}
             ' The DLE before the ETX ends the data.
