@@ -51,14 +51,14 @@ Public Class WMX
     Dim CharCount As Integer = 0
     Dim WMX_RXstate As Integer = WMXrxing.NO_CHARS_YET 'Initially no characters have been received
     'A populated WMX packet is available in the struct WMXpacket. WMX processing creates the WMXpacket and passes it with a WMXrx event
-    Dim SourceID(4) As Byte
-    Dim DestinationID(4) As Byte
+    Dim SourceID(MAX_ID_LEN) As Byte
+    Dim DestinationID(MAX_ID_LEN) As Byte
     Dim GroupNum(MAX_GROUP_LEN) As Byte
     Dim SequenceNum(MAX_SEQ_LEN) As Byte
     Dim TheIndex As Integer = 0
     Dim RXdataBytes(MAX_INPUT) As Byte
-    Dim TheChecksum(4) As Byte
-    Dim TheRSSI(4) As Byte
+    Dim TheChecksum(MAX_CKS_LEN) As Byte
+    Dim TheRSSI(MAX_RSSI_LEN) As Byte
     Dim RxControlByte As Byte
     Dim WMXmessagesReceived As Long = 0
     Dim RxMessageTimer As Integer = 0
@@ -99,7 +99,7 @@ Public Class WMX
         End If
         Select Case WMX_RXstate
             Case WMXrxing.NO_CHARS_YET
-                If (C <> &H1) Then
+                If (C <> WMX_SOH) Then
                     CharCount = 0
                     RxMessageTimer = 0
                 Else
@@ -120,7 +120,7 @@ Public Class WMX
                     DestinationID(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 4) Then
+                If (TheIndex > MAX_ID_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_1
@@ -137,7 +137,7 @@ Public Class WMX
                     SourceID(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 4) Then
+                If (TheIndex > MAX_ID_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_2
@@ -157,7 +157,7 @@ Public Class WMX
                     TheIndex = 0
                 End If
 
-                If (TheIndex > 3) Then
+                If (TheIndex > MAX_GROUP_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_3
@@ -171,7 +171,7 @@ Public Class WMX
                     SequenceNum(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 3) Then
+                If (TheIndex > MAX_SEQ_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_4
@@ -257,16 +257,16 @@ Public Class WMX
         Dim WMXpkt As WMXpacket = Nothing
 
         WMXpkt.Source = ""
-        For I = 0 To 4
+        For I = 0 To MAX_ID_LEN
             WMXpkt.Source = WMXpkt.Source & Convert.ToChar(SourceID(I))
         Next
         WMXpkt.Destination = ""
-        For I = 0 To 4
+        For I = 0 To MAX_ID_LEN
             WMXpkt.Destination = WMXpkt.Destination & Convert.ToChar(DestinationID(I))
         Next
         WMXpkt.RSSI = 0
         S = ""
-        For I = 0 To 4
+        For I = 0 To MAX_RSSI_LEN
             Acii = TheRSSI(I)
             If Acii >= 48 And Acii <= 57 Then
                 S = S & Convert.ToChar(Acii)
@@ -465,10 +465,10 @@ Public Class WMX
         ProcessWMX = True
     End Function
     Public Function Build_WMX(ByVal M As WMXpacket) As Array
-        Dim bytes(1000) As Char
+        Dim bytes(MAX_WMX_LEN) As Char
         Dim index As Integer = 0
 
-        bytes(index) = Chr(1)
+        bytes(index) = Chr(WMX_SOH)
         index += 1
         bytes(index) = Chr(M.ControlByte)
         index += 1
@@ -502,23 +502,23 @@ Public Class WMX
             bytes(index) = Mid(M.Group.ToString, i, 1)
             index += 1
         Next
-        bytes(index) = Chr(2)
+        bytes(index) = Chr(WMX_SOT)
         index += 1
         For i = 1 To M.ByteCount
             bytes(index) = M.DataBytes(i - 1)
             index += 1
         Next
-        bytes(index) = Chr(&H10)
+        bytes(index) = Chr(WMX_DLE)
         index += 1
-        bytes(index) = Chr(&H3)
+        bytes(index) = Chr(WMX_ETX)
         index += 1
-        bytes(index) = Chr(&H4)
+        bytes(index) = Chr(WMX_EOT)
         Build_WMX = bytes
     End Function
 
     Private Sub SendButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
         Dim WM As WMXpacket
-        Dim Wstr(1000) As Char
+        Dim Wstr(MAX_WMX_LEN) As Char
         Dim D(100) As Char
         Dim n As Integer
         Dim IL As Boolean
@@ -572,7 +572,7 @@ Public Class WMX
 
                 While (Not IL And n < MAX_WMX_LEN)
                     SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
-                    If (Asc(Wstr(n)) = 4) Then
+                    If (Asc(Wstr(n)) = WMX_EOT) Then
                         IL = True
                     End If
                     n += 1
@@ -590,10 +590,10 @@ Public Class WMX
 
     'This converts the special characters into code that is compatible with the WMX transmission.
     Private Function BinaryEncodeWMX(ByRef bdata() As Char, ByRef ByteCount As Integer) As Array
-        Dim NewChars(1000) As Char
+        Dim NewChars(MAX_WMX_LEN) As Char
         Dim index As Integer = 0
         For i = 0 To ByteCount - 1
-            If (bdata(i) = Chr(&HFF) Or bdata(i) = Chr(&H3) Or bdata(i) = Chr(&H4) Or bdata(i) = Chr(&HD)) Then
+            If (bdata(i) = Chr(&HFF) Or bdata(i) = Chr(WMX_ETX) Or bdata(i) = Chr(WMX_EOT) Or bdata(i) = Chr(&HD)) Then
 
                 NewChars(index) = Chr(&HFF)
                 index += 1
@@ -616,7 +616,7 @@ Public Class WMX
         ErrCount.Text = WMX_msg_errorcount.ToString
         WMXcounttext.Text = Str(WMXmessagesReceived)
 
-        If (WMX_RXstate > 0) Then
+        If (WMX_RXstate > WMXrxing.NO_CHARS_YET) Then
             'WMX is in process of receiving
 
             If RxMessageTimer > RXTIMEOUT Then
@@ -765,7 +765,7 @@ Public Class WMX
 
                     While (Not IL And n < MAX_WMX_LEN)
                         SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
-                        If (Asc(Wstr(n)) = 4) Then
+                        If (Asc(Wstr(n)) = WMX_EOT) Then
                             IL = True
                         End If
                         n += 1
