@@ -252,8 +252,7 @@ Public Class WMX
     Sub GoodWMXrx()
         Dim I As Short = 0
         Dim S As String = ""
-        Dim I2 As Integer
-        Dim Acii As Byte
+        Dim Ascii As Byte
         Dim WMXpkt As WMXpacket = Nothing
 
         WMXpkt.Source = ""
@@ -267,11 +266,10 @@ Public Class WMX
         WMXpkt.RSSI = 0
         S = ""
         For I = 0 To MAX_RSSI_LEN
-            Acii = TheRSSI(I)
-            If Acii >= 48 And Acii <= 57 Then
-                S = S & Convert.ToChar(Acii)
+            Ascii = TheRSSI(I)
+            If Ascii >= 48 And Ascii <= 57 Then
+                S = S & Convert.ToChar(Ascii)
             Else
-                I2 = 0
                 Exit For
             End If
         Next
@@ -291,7 +289,6 @@ Public Class WMX
     'THIS IS THE MAIN SUB TO REFORMAT AND DISPATCH WMX MESSAGES TO THE USER
     'Shows the resulting messsage on the RX view form
     Public Sub got_data(ByRef WXmsg As WMXpacket, ByRef Mssg As String) Handles Me.WMXReceived
-        Dim B_PKT_STUFF2 As String
 
         If RxMessageView.Columns.Count = 0 Then 'Set up columns
             InitRXView()
@@ -313,8 +310,7 @@ Public Class WMX
         RxMessageView.Rows().Item(0).Cells("MessageNum").Value = RxMessageCount.ToString
         RxMessageView.Rows().Item(0).Cells("RSSI").Value = WXmsg.RSSI.ToString
 
-        B_PKT_STUFF2 = Date.Now.ToString
-        RxMessageView.Rows().Item(0).Cells("Time").Value = B_PKT_STUFF2
+        RxMessageView.Rows().Item(0).Cells("Time").Value = Date.Now.ToString
         If (RxMessageView.Rows.Count >= MAX_MESSAGE_ROWS) Then
             'Too many rows!
             RxMessageView.Rows.RemoveAt(RxMessageView.Rows.Count - 2)
