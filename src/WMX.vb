@@ -517,7 +517,7 @@ Public Class WMX
         Dim Wstr(MAX_WMX_LEN) As Char
         Dim D(100) As Char
         Dim n As Integer
-        Dim IL As Boolean
+        Dim EOTfound As Boolean
 
         Try
             'Fills a WMX structure
@@ -564,12 +564,12 @@ Public Class WMX
             If Manager.MyCommPipe.Connected Then
                 Wstr = Build_WMX(WM)
                 n = 0
-                IL = False
+                EOTfound = False
 
-                While (Not IL And n < MAX_WMX_LEN)
+                While (Not EOTfound And n < MAX_WMX_LEN)
                     SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
                     If (Asc(Wstr(n)) = WMX_EOT) Then
-                        IL = True
+                        EOTfound = True
                     End If
                     n += 1
                 End While
@@ -738,7 +738,7 @@ Public Class WMX
     Private Sub AutoSendTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoSendTimer.Tick
         Dim Wstr(MAX_WMX_LEN) As Char
         Dim n As Integer
-        Dim IL As Boolean
+        Dim EOTfound As Boolean
         Try
             If (AutoSendWMX = True) Then
                 'Send a hard message
@@ -757,12 +757,12 @@ Public Class WMX
                 If (Manager.MyCommPipe.Connected) Then
                     Wstr = Build_WMX(WM)
                     n = 0
-                    IL = False
+                    EOTfound = False
 
-                    While (Not IL And n < MAX_WMX_LEN)
+                    While (Not EOTfound And n < MAX_WMX_LEN)
                         SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
                         If (Asc(Wstr(n)) = WMX_EOT) Then
-                            IL = True
+                            EOTfound = True
                         End If
                         n += 1
                     End While
