@@ -8,7 +8,7 @@ Public Class Spectrum
         Dim MinRead As Single
         Dim MaxRead As Single
         Dim LastRead As Single
-        Dim Requesed As Boolean
+        Dim Requested As Boolean
         Dim Xposition As Integer
     End Structure
 
@@ -19,7 +19,7 @@ Public Class Spectrum
     Private Running As Boolean
     Dim CurrentReadingIndex As Integer
     Dim SpecAnTimer As Single
-    Dim MaxAmplitued As Single, MinAmplitude As Single
+    Dim MaxAmplitude As Single, MinAmplitude As Single
     Dim Marker As Integer
 
 
@@ -44,7 +44,7 @@ Public Class Spectrum
 
 
         If Val(CenterFreq.Text) < 100 Then CenterFreq.Text = "460.000"
-        MaxAmplitued = -50 : MinAmplitude = -130
+        MaxAmplitude = -50 : MinAmplitude = -130
         ' While stopped, ticks only reset the timeout count and the button text.
         SAtimer.Enabled = True
         Marker = 0
@@ -97,7 +97,7 @@ Public Class Spectrum
         Dim LinePenR As New Pen(Color.Red, 2)
         Dim LinePenBB As New Pen(Color.Black, 3)
 
-        ScaleAmount = MaxAmplitued - MinAmplitude
+        ScaleAmount = MaxAmplitude - MinAmplitude
 
         Dim Grapher As Graphics
         Grapher = e.Graphics
@@ -161,7 +161,7 @@ Public Class Spectrum
 
             End Try
             ScreenCoord2.X = ScreenCoord.X
-            ' MinAmplitude maps to the bottom edge and MaxAmplitued to the top. On a 163-pixel
+            ' MinAmplitude maps to the bottom edge and MaxAmplitude to the top. On a 163-pixel
             ' panel, -130 gives y 163, -90 about 82 and -50 gives 0. Stronger readings go above
             ' the top.
             ScreenCoord2.Y = Display.Height + Display.Height * (MinAmplitude - SAdisplay(n).LastRead) / ScaleAmount
@@ -225,7 +225,7 @@ Public Class Spectrum
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The step left waiting by a stop or an exit is requested afresh in the next sweep.
-        SAdisplay(CurrentReadingIndex).Requesed = False
+        SAdisplay(CurrentReadingIndex).Requested = False
         CurrentReadingIndex = 0
         ' Clears any pending answer so it is not stored against step 0.
         Manager.RSSIval.Tag = False
@@ -259,7 +259,7 @@ Public Class Spectrum
         If Running Then
             Button1.Text = "Stop"
             ' Request from the Radio
-            If Not SAdisplay(CurrentReadingIndex).Requesed Then
+            If Not SAdisplay(CurrentReadingIndex).Requested Then
                 If Channelized.Checked Then
                     NumberOfFreq.Value = 6
                     ' Channels count from 1, so step 0 selects channel 1. The frequency holds the
@@ -277,7 +277,7 @@ Public Class Spectrum
                     PutInCommandQueue("ATFR", FreqString)
                 End If
                 PutInCommandQueue("ATRQ", "")
-                SAdisplay(CurrentReadingIndex).Requesed = True
+                SAdisplay(CurrentReadingIndex).Requested = True
                 Manager.RSSIval.Tag = False
                 SpecAnTimer = 0
 
@@ -304,7 +304,7 @@ Public Class Spectrum
                     FileLabel.Text = ""
                 End If
 
-                SAdisplay(CurrentReadingIndex).Requesed = False
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
@@ -312,7 +312,7 @@ Public Class Spectrum
             ' SpecAnTimer adds Interval per tick rather than measuring time, so the real wait is
             ' longer when ticks arrive late. A step that times out keeps its previous reading.
             If SpecAnTimer > 100 Then
-                SAdisplay(CurrentReadingIndex).Requesed = False
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
@@ -323,7 +323,7 @@ Public Class Spectrum
         End If
 
         ' Wrapping also clears step 0's flag so the next sweep requests it again.
-        If CurrentReadingIndex >= NumberOfFreq.Value Then CurrentReadingIndex = 0 : SAdisplay(CurrentReadingIndex).Requesed = False
+        If CurrentReadingIndex >= NumberOfFreq.Value Then CurrentReadingIndex = 0 : SAdisplay(CurrentReadingIndex).Requested = False
     End Sub
 
 
