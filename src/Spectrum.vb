@@ -69,10 +69,8 @@ Public Class Spectrum
 
     Private Sub Display_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Display.MouseClick
         Dim MinDist As Int32, MinDistNdx As Int32
-        Dim Mx As Int32
 
         'Click the mouse inside the panel to set a new vertical marker line at that location. Pick the nearest reading.
-        Mx = e.Location.X
         MinDistNdx = -1
         MinDist = 9999
 
@@ -90,7 +88,6 @@ Public Class Spectrum
 
     Private Sub Display_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Display.Paint
         Dim ScaleAmount As Single
-        Dim ddd As Int32, Freqscale As Single ' ddd = distance between frequences(pixels)
         Dim ScreenCoord As Point, ScreenCoord2 As Point
         Dim MyPen As New Pen(Color.Blue, 5)
         Dim LinePenY As New Pen(Color.Yellow, 1)
@@ -122,7 +119,6 @@ Public Class Spectrum
         'Readings from -130dBm to -50dBm are displayed, 8 lines of 10db each
         Divisions = Display.Height / ((Val(MaxLabel.Text) - Val(MinLabel.Text)) / 10)
         VertScale.Text = Str(10) + "dB/"
-        ddd = CInt(Display.Width / NumberOfFreq.Value)
         ' This is kHz per pixel, and the 8 pixels held back keep the end steps inside the panel.
         ' 100 kHz over 251 pixels is about 0.398.
         FreqBarWidth = Span.Value / (Display.Width - 8)
