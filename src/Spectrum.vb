@@ -214,7 +214,7 @@ Public Class Spectrum
 
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfFreq.ValueChanged
+    Private Sub NumberOfFreq_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfFreq.ValueChanged
         Display.Refresh()   ' New sample size, so update the display
 
     End Sub
@@ -307,7 +307,7 @@ Public Class Spectrum
             End If
             ' SpecAnTimer adds Interval per tick rather than measuring time, so the real wait is
             ' longer when ticks arrive late. A step that times out keeps its previous reading.
-            If SpecAnTimer > 100 Then
+            If SpecAnTimer > MAX_RQ_WAIT Then
                 SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
