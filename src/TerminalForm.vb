@@ -196,7 +196,7 @@ done:
         End Try
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHexBox.CheckedChanged
+    Private Sub ShowHexBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHexBox.CheckedChanged
 
     End Sub
 End Class
