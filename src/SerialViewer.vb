@@ -7,7 +7,7 @@ Public Class SerialViewer
     Dim CurrentCol As Integer = 0
     Dim CurrentTxCol As Integer = 0
     Dim Pause As Boolean = False
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SerialViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Index As Integer = 0
         Do
             DataGridViewTX.Columns.Add(Index.ToString, Index.ToString)
@@ -117,7 +117,7 @@ Public Class SerialViewer
     ''' <summary>
     ''' Clearing resets both write positions to column 0 but leaves the pause state as it is.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         Dim Index As Integer = 0
         Do
             DataGridViewTX.Rows(0).Cells(Index).Value = ""
@@ -134,7 +134,7 @@ Public Class SerialViewer
         CurrentTxCol = 0
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub PauseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PauseButton.Click
         If Pause Then
             Pause = False
         Else

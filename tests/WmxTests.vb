@@ -116,7 +116,7 @@ Public Class WmxTests
         Dim v = OnUi(Function()
                          w.BinaryDebugCheck.Checked = True
                          Dim sv = WindowsApplication1.My.MyProject.Forms.SerialViewer
-                         sv.Button1.PerformClick()
+                         sv.ClearButton.PerformClick()
                          w.TXdataButton.Checked = True
                          w.DestinationBox.Text = "0003"
                          w.TextBox1.Text = New String("A"c, 110) & ChrW(&H85)
