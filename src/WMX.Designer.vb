@@ -48,8 +48,8 @@ Partial Class WMX
         Me.TXdataButton = New System.Windows.Forms.RadioButton
         Me.GroupBox6 = New System.Windows.Forms.GroupBox
         Me.ErrCount = New System.Windows.Forms.Label
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.ClearButton = New System.Windows.Forms.Button
+        Me.ExitButton = New System.Windows.Forms.Button
         Me.GroupBox5 = New System.Windows.Forms.GroupBox
         Me.RxMessageView = New System.Windows.Forms.DataGridView
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
@@ -87,8 +87,8 @@ Partial Class WMX
         'SplitContainer1.Panel2
         '
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox6)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button2)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.Button1)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ClearButton)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.ExitButton)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox5)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox4)
         Me.SplitContainer1.Panel2.Controls.Add(Me.GroupBox3)
@@ -339,23 +339,23 @@ Partial Class WMX
         Me.ErrCount.TabIndex = 0
         Me.ErrCount.Text = "WMXrxcount"
         '
-        'Button2
+        'ClearButton
         '
-        Me.Button2.Location = New System.Drawing.Point(377, 317)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(45, 24)
-        Me.Button2.TabIndex = 4
-        Me.Button2.Text = "Clear"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.ClearButton.Location = New System.Drawing.Point(377, 317)
+        Me.ClearButton.Name = "ClearButton"
+        Me.ClearButton.Size = New System.Drawing.Size(45, 24)
+        Me.ClearButton.TabIndex = 4
+        Me.ClearButton.Text = "Clear"
+        Me.ClearButton.UseVisualStyleBackColor = True
         '
-        'Button1
+        'ExitButton
         '
-        Me.Button1.Location = New System.Drawing.Point(445, 314)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(67, 28)
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "Exit"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.ExitButton.Location = New System.Drawing.Point(445, 314)
+        Me.ExitButton.Name = "ExitButton"
+        Me.ExitButton.Size = New System.Drawing.Size(67, 28)
+        Me.ExitButton.TabIndex = 3
+        Me.ExitButton.Text = "Exit"
+        Me.ExitButton.UseVisualStyleBackColor = True
         '
         'GroupBox5
         '
@@ -471,10 +471,10 @@ Partial Class WMX
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
     Friend WithEvents RxMessageView As System.Windows.Forms.DataGridView
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ExitButton As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents CommandList As System.Windows.Forms.ComboBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
     Friend WithEvents BinaryDebugCheck As System.Windows.Forms.CheckBox
     Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
     Friend WithEvents ErrCount As System.Windows.Forms.Label

@@ -636,7 +636,7 @@ Public Class WMX
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
         Me.Hide()
     End Sub
 
@@ -676,7 +676,7 @@ Public Class WMX
         CommandList.Enabled = TXcommandButton.Checked
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         RxMessageView.Rows.Clear()
     End Sub
 
