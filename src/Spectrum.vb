@@ -219,7 +219,7 @@ Public Class Spectrum
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         ' The step left waiting by a stop or an exit is requested afresh in the next sweep.
         SAdisplay(CurrentReadingIndex).Requested = False
         CurrentReadingIndex = 0
@@ -227,11 +227,11 @@ Public Class Spectrum
         Manager.RSSIval.Tag = False
         SpecAnTimer = 0
         If Not Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             Running = True
             SAtimer.Enabled = True
         Else
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
             Running = False
             SAtimer.Enabled = False
         End If
@@ -253,7 +253,7 @@ Public Class Spectrum
         End Try
 
         If Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             ' Request from the Radio
             If Not SAdisplay(CurrentReadingIndex).Requested Then
                 If Channelized.Checked Then
@@ -315,7 +315,7 @@ Public Class Spectrum
             End If
         Else
             SpecAnTimer = 0
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
         End If
 
         ' Wrapping also clears step 0's flag so the next sweep requests it again.
@@ -358,7 +358,7 @@ Public Class Spectrum
         Manager.RestoreFrequency()
         SAtimer.Enabled = False
         Running = False
-        Button1.Text = "Start"
+        StartButton.Text = "Start"
         Me.Hide()
     End Sub
 

@@ -37,10 +37,10 @@ Public Class BandScopeTests
                  s.Show()
                  s.CenterFreq.Text = rx
                  s.DiskLogCheck.Checked = True
-                 s.Button1.PerformClick()
+                 s.StartButton.PerformClick()
              End Sub)
         WaitFor(Function() Count(r, "ATRQ") >= 8, 60)
-        OnUi(Sub() s.Button1.PerformClick())
+        OnUi(Sub() s.StartButton.PerformClick())
         Idle()
         Dim sent = r.Commands.ToArray.Where(Function(c) c.StartsWith("ATFR")).Take(7).ToArray
         Assert.Equal({"ATFR 150.050", "ATFR 150.067", "ATFR 150.083", "ATFR 150.100", "ATFR 150.117", "ATFR 150.133", "ATFR 150.150"}, sent)
@@ -56,7 +56,7 @@ Public Class BandScopeTests
         Dim before = Count(r, "ATRQ")
         OnUi(Sub()
                  s.Channelized.Checked = True
-                 s.Button1.PerformClick()
+                 s.StartButton.PerformClick()
              End Sub)
         WaitFor(Function() Count(r, "ATRQ") >= before + 7, 60)
         Assert.Equal(Format(Val(r.RX(6)), "##0.000") & "MHz (" & LevelAt(r.RX(6)) & ".0dBm)", OnUi(Function() MarkerAt(s, 5, 6)))
@@ -73,9 +73,9 @@ Public Class BandScopeTests
         before = Count(r, "ATRQ")
         OnUi(Sub()
                  s.Show()
-                 s.Button1.PerformClick()
+                 s.StartButton.PerformClick()
              End Sub)
-        Assert.Equal("Stop", OnUi(Function() s.Button1.Text))
+        Assert.Equal("Stop", OnUi(Function() s.StartButton.Text))
         WaitFor(Function() Count(r, "ATRQ") >= before + 6, 60)
         Assert.Equal(Enumerable.Range(1, 6).SelectMany(Function(n) {"ATHP " & n, "ATFR", "ATRQ"}), r.Commands.ToArray.Skip(n0).Take(18))
         ' Closing the form puts the frequency back too.
