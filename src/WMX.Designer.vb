@@ -38,7 +38,7 @@ Partial Class WMX
         Me.CommandList = New System.Windows.Forms.ComboBox
         Me.SendButton = New System.Windows.Forms.Button
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.MessageText = New System.Windows.Forms.TextBox
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.BinaryTestButton = New System.Windows.Forms.RadioButton
         Me.BinaryDebugCheck = New System.Windows.Forms.CheckBox
@@ -229,7 +229,7 @@ Partial Class WMX
         '
         'GroupBox2
         '
-        Me.GroupBox2.Controls.Add(Me.TextBox1)
+        Me.GroupBox2.Controls.Add(Me.MessageText)
         Me.GroupBox2.Location = New System.Drawing.Point(168, 8)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(335, 73)
@@ -237,14 +237,14 @@ Partial Class WMX
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Message or Data to send"
         '
-        'TextBox1
+        'MessageText
         '
-        Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Top
-        Me.TextBox1.Location = New System.Drawing.Point(3, 16)
-        Me.TextBox1.Multiline = True
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(329, 55)
-        Me.TextBox1.TabIndex = 4
+        Me.MessageText.Dock = System.Windows.Forms.DockStyle.Top
+        Me.MessageText.Location = New System.Drawing.Point(3, 16)
+        Me.MessageText.Multiline = True
+        Me.MessageText.Name = "MessageText"
+        Me.MessageText.Size = New System.Drawing.Size(329, 55)
+        Me.MessageText.TabIndex = 4
         '
         'GroupBox1
         '
@@ -461,7 +461,7 @@ Partial Class WMX
     Friend WithEvents TXdataButton As System.Windows.Forms.RadioButton
     Friend WithEvents SendButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents MessageText As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents DestinationBox As System.Windows.Forms.MaskedTextBox
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox

@@ -546,15 +546,15 @@ Public Class WMX
                     D(17) = Chr(&H4E)
                     WM.DataBytes = Me.BinaryEncodeWMX(D, WM.ByteCount)
                 Else
-                    WM.ByteCount = TextBox1.Text.Length
-                    WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                    WM.ByteCount = MessageText.Text.Length
+                    WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
                 End If
             Else
                 WM.ControlByte = WMX_SEND_COMMAND
-                WM.ByteCount = TextBox1.Text.Length
-                WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                WM.ByteCount = MessageText.Text.Length
+                WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
             End If
-            If InStr(TextBox1.Text, "QSIZE") > 0 Then
+            If InStr(MessageText.Text, "QSIZE") > 0 Then
                 WM.Destination = "0"
             Else
                 WM.Destination = DestinationBox.Text
@@ -644,12 +644,12 @@ Public Class WMX
         TXcommandButton.Checked = True
         Try
             If (InStr(CommandList.Text, ",") > 1) Then
-                TextBox1.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
+                MessageText.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
     End Sub
 
@@ -657,18 +657,18 @@ Public Class WMX
         TXcommandButton.Checked = True
         Try
             If (InStr(CommandList.Text, ",") > 1) Then
-                TextBox1.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
+                MessageText.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
 
     End Sub
 
     Private Sub TXcommandButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXcommandButton.CheckedChanged
-        TextBox1.Text = ""
+        MessageText.Text = ""
         CommandList.Enabled = TXcommandButton.Checked
     End Sub
 
@@ -680,17 +680,17 @@ Public Class WMX
         RxMessageView.Rows.Clear()
     End Sub
 
-    Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
+    Private Sub MessageText_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MessageText.KeyDown
         If (e.KeyCode = Keys.F2) Then
-            TextBox1.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0x" & "ff" & Chr(255) & "End"
+            MessageText.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0x" & "ff" & Chr(255) & "End"
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub MessageText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MessageText.KeyPress
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub MessageText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MessageText.TextChanged
 
     End Sub
 
@@ -750,8 +750,8 @@ Public Class WMX
                 Else
                     WM.ControlByte = WMX_SEND_COMMAND
                 End If
-                WM.ByteCount = TextBox1.Text.Length
-                WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                WM.ByteCount = MessageText.Text.Length
+                WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
                 WM.Destination = CurrentAutoID
                 WM.Sequence = 0
                 If (Manager.MyCommPipe.Connected) Then

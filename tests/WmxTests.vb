@@ -68,7 +68,7 @@ Public Class WmxTests
         OnUi(Sub() m.ExpertToolStripMenuItem.PerformClick())
         OnUi(Sub()
                  w.TXcommandButton.Checked = True
-                 w.TextBox1.Text = "ATVR"
+                 w.MessageText.Text = "ATVR"
                  w.DestinationBox.Text = "0001"
              End Sub)
         r.Received.Clear()
@@ -94,7 +94,7 @@ Public Class WmxTests
         Dim w = OpenWmx()
         OnUi(Sub()
                  w.TXcommandButton.Checked = True
-                 w.TextBox1.Text = "ATMY"
+                 w.MessageText.Text = "ATMY"
                  w.FirstID.Text = "0010"
                  w.LastID.Text = "0011"
                  w.AutoInterval.Value = 100
@@ -119,7 +119,7 @@ Public Class WmxTests
                          sv.ClearButton.PerformClick()
                          w.TXdataButton.Checked = True
                          w.DestinationBox.Text = "0003"
-                         w.TextBox1.Text = New String("A"c, 110) & ChrW(&H85)
+                         w.MessageText.Text = New String("A"c, 110) & ChrW(&H85)
                          Return sv
                      End Function)
         SendAndWait(w)
