@@ -150,8 +150,7 @@ done:
     End Sub
 
     Private Sub RichTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles RichTextBox1.KeyPress
-        Dim ch As Char = e.KeyChar
-        If ch = Chr(27) Then
+        If e.KeyChar = Chr(27) Then
             RichTextBox1.Clear()
         Else
             Manager.MyCommPipe.Write(e.KeyChar)

@@ -295,8 +295,8 @@ Public Class WMX
         End If
         RxMessageView.Rows.Insert(0)
         RxMessageCount += 1
-        RxMessageView.Rows().Item(0).Cells("Source").Value = WXmsg.Source.ToString
-        RxMessageView.Rows().Item(0).Cells("Destination").Value = WXmsg.Destination.ToString
+        RxMessageView.Rows().Item(0).Cells("Source").Value = WXmsg.Source
+        RxMessageView.Rows().Item(0).Cells("Destination").Value = WXmsg.Destination
         RxMessageView.Rows().Item(0).Cells("data").Value = Mssg
         RxMessageView.Rows().Item(0).Cells("Count").Value = WXmsg.ByteCount
 
