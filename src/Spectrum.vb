@@ -8,7 +8,7 @@ Public Class Spectrum
         Dim MinRead As Single
         Dim MaxRead As Single
         Dim LastRead As Single
-        Dim Requesed As Boolean
+        Dim Requested As Boolean
         Dim Xposition As Integer
     End Structure
 
@@ -19,7 +19,7 @@ Public Class Spectrum
     Private Running As Boolean
     Dim CurrentReadingIndex As Integer
     Dim SpecAnTimer As Single
-    Dim MaxAmplitued As Single, MinAmplitude As Single
+    Dim MaxAmplitude As Single, MinAmplitude As Single
     Dim Marker As Integer
 
 
@@ -44,7 +44,7 @@ Public Class Spectrum
 
 
         If Val(CenterFreq.Text) < 100 Then CenterFreq.Text = "460.000"
-        MaxAmplitued = -50 : MinAmplitude = -130
+        MaxAmplitude = -50 : MinAmplitude = -130
         ' While stopped, ticks only reset the timeout count and the button text.
         SAtimer.Enabled = True
         Marker = 0
@@ -69,10 +69,8 @@ Public Class Spectrum
 
     Private Sub Display_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Display.MouseClick
         Dim MinDist As Int32, MinDistNdx As Int32
-        Dim Mx As Int32
 
         'Click the mouse inside the panel to set a new vertical marker line at that location. Pick the nearest reading.
-        Mx = e.Location.X
         MinDistNdx = -1
         MinDist = 9999
 
@@ -90,14 +88,13 @@ Public Class Spectrum
 
     Private Sub Display_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Display.Paint
         Dim ScaleAmount As Single
-        Dim ddd As Int32, Freqscale As Single ' ddd = distance between frequences(pixels)
         Dim ScreenCoord As Point, ScreenCoord2 As Point
         Dim MyPen As New Pen(Color.Blue, 5)
         Dim LinePenY As New Pen(Color.Yellow, 1)
         Dim LinePenR As New Pen(Color.Red, 2)
         Dim LinePenBB As New Pen(Color.Black, 3)
 
-        ScaleAmount = MaxAmplitued - MinAmplitude
+        ScaleAmount = MaxAmplitude - MinAmplitude
 
         Dim Grapher As Graphics
         Grapher = e.Graphics
@@ -122,7 +119,6 @@ Public Class Spectrum
         'Readings from -130dBm to -50dBm are displayed, 8 lines of 10db each
         Divisions = Display.Height / ((Val(MaxLabel.Text) - Val(MinLabel.Text)) / 10)
         VertScale.Text = Str(10) + "dB/"
-        ddd = CInt(Display.Width / NumberOfFreq.Value)
         ' This is kHz per pixel, and the 8 pixels held back keep the end steps inside the panel.
         ' 100 kHz over 251 pixels is about 0.398.
         FreqBarWidth = Span.Value / (Display.Width - 8)
@@ -161,7 +157,7 @@ Public Class Spectrum
 
             End Try
             ScreenCoord2.X = ScreenCoord.X
-            ' MinAmplitude maps to the bottom edge and MaxAmplitued to the top. On a 163-pixel
+            ' MinAmplitude maps to the bottom edge and MaxAmplitude to the top. On a 163-pixel
             ' panel, -130 gives y 163, -90 about 82 and -50 gives 0. Stronger readings go above
             ' the top.
             ScreenCoord2.Y = Display.Height + Display.Height * (MinAmplitude - SAdisplay(n).LastRead) / ScaleAmount
@@ -218,24 +214,24 @@ Public Class Spectrum
 
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfFreq.ValueChanged
+    Private Sub NumberOfFreq_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumberOfFreq.ValueChanged
         Display.Refresh()   ' New sample size, so update the display
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         ' The step left waiting by a stop or an exit is requested afresh in the next sweep.
-        SAdisplay(CurrentReadingIndex).Requesed = False
+        SAdisplay(CurrentReadingIndex).Requested = False
         CurrentReadingIndex = 0
         ' Clears any pending answer so it is not stored against step 0.
         Manager.RSSIval.Tag = False
         SpecAnTimer = 0
         If Not Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             Running = True
             SAtimer.Enabled = True
         Else
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
             Running = False
             SAtimer.Enabled = False
         End If
@@ -257,9 +253,9 @@ Public Class Spectrum
         End Try
 
         If Running Then
-            Button1.Text = "Stop"
+            StartButton.Text = "Stop"
             ' Request from the Radio
-            If Not SAdisplay(CurrentReadingIndex).Requesed Then
+            If Not SAdisplay(CurrentReadingIndex).Requested Then
                 If Channelized.Checked Then
                     NumberOfFreq.Value = 6
                     ' Channels count from 1, so step 0 selects channel 1. The frequency holds the
@@ -277,7 +273,7 @@ Public Class Spectrum
                     PutInCommandQueue("ATFR", FreqString)
                 End If
                 PutInCommandQueue("ATRQ", "")
-                SAdisplay(CurrentReadingIndex).Requesed = True
+                SAdisplay(CurrentReadingIndex).Requested = True
                 Manager.RSSIval.Tag = False
                 SpecAnTimer = 0
 
@@ -304,26 +300,26 @@ Public Class Spectrum
                     FileLabel.Text = ""
                 End If
 
-                SAdisplay(CurrentReadingIndex).Requesed = False
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
             End If
             ' SpecAnTimer adds Interval per tick rather than measuring time, so the real wait is
             ' longer when ticks arrive late. A step that times out keeps its previous reading.
-            If SpecAnTimer > 100 Then
-                SAdisplay(CurrentReadingIndex).Requesed = False
+            If SpecAnTimer > MAX_RQ_WAIT Then
+                SAdisplay(CurrentReadingIndex).Requested = False
                 CurrentReadingIndex += 1
                 SpecAnTimer = 0
                 Display.Refresh()
             End If
         Else
             SpecAnTimer = 0
-            Button1.Text = "Start"
+            StartButton.Text = "Start"
         End If
 
         ' Wrapping also clears step 0's flag so the next sweep requests it again.
-        If CurrentReadingIndex >= NumberOfFreq.Value Then CurrentReadingIndex = 0 : SAdisplay(CurrentReadingIndex).Requesed = False
+        If CurrentReadingIndex >= NumberOfFreq.Value Then CurrentReadingIndex = 0 : SAdisplay(CurrentReadingIndex).Requested = False
     End Sub
 
 
@@ -362,7 +358,7 @@ Public Class Spectrum
         Manager.RestoreFrequency()
         SAtimer.Enabled = False
         Running = False
-        Button1.Text = "Start"
+        StartButton.Text = "Start"
         Me.Hide()
     End Sub
 

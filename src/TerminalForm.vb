@@ -150,8 +150,7 @@ done:
     End Sub
 
     Private Sub RichTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles RichTextBox1.KeyPress
-        Dim ch As Char = e.KeyChar
-        If ch = Chr(27) Then
+        If e.KeyChar = Chr(27) Then
             RichTextBox1.Clear()
         Else
             Manager.MyCommPipe.Write(e.KeyChar)
@@ -196,7 +195,7 @@ done:
         End Try
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHexBox.CheckedChanged
+    Private Sub ShowHexBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHexBox.CheckedChanged
 
     End Sub
 End Class

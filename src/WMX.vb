@@ -13,8 +13,8 @@ Public Class WMX
     Public Const WMX_DLE = &H10
     Public Const MAX_WMX_LEN = 1000
 
-    Const WMX_RECIEVE_DATA = &H42
-    Const WMX_RECIEVE_RSP = &H45
+    Const WMX_RECEIVE_DATA = &H42
+    Const WMX_RECEIVE_RSP = &H45
     Const WMX_SEND_DATA = &H40
     Const WMX_SEND_COMMAND = &H44
     Const MAX_INPUT = 2000
@@ -50,15 +50,15 @@ Public Class WMX
     Dim CharsIn(MAX_INPUT) As Byte
     Dim CharCount As Integer = 0
     Dim WMX_RXstate As Integer = WMXrxing.NO_CHARS_YET 'Initially no characters have been received
-    'A populated WMX packet is available in the struct WMSpacket. WMX processing creates the WMSpacket and passes it with a WMXrx event
-    Dim SourceID(4) As Byte
-    Dim DestinationID(4) As Byte
+    'A populated WMX packet is available in the struct WMXpacket. WMX processing creates the WMXpacket and passes it with a WMXrx event
+    Dim SourceID(MAX_ID_LEN) As Byte
+    Dim DestinationID(MAX_ID_LEN) As Byte
     Dim GroupNum(MAX_GROUP_LEN) As Byte
     Dim SequenceNum(MAX_SEQ_LEN) As Byte
     Dim TheIndex As Integer = 0
     Dim RXdataBytes(MAX_INPUT) As Byte
-    Dim TheChecksum(4) As Byte
-    Dim TheRSSI(4) As Byte
+    Dim TheChecksum(MAX_CKS_LEN) As Byte
+    Dim TheRSSI(MAX_RSSI_LEN) As Byte
     Dim RxControlByte As Byte
     Dim WMXmessagesReceived As Long = 0
     Dim RxMessageTimer As Integer = 0
@@ -76,7 +76,7 @@ Public Class WMX
     Dim RxMessageCount As Long = 0
     Dim WMX_msg_errorcount As Long = 0
 
-    Structure WMSpacket
+    Structure WMXpacket
         Dim Source As String
         Dim Destination As String
         Dim Group As Byte
@@ -99,7 +99,7 @@ Public Class WMX
         End If
         Select Case WMX_RXstate
             Case WMXrxing.NO_CHARS_YET
-                If (C <> &H1) Then
+                If (C <> WMX_SOH) Then
                     CharCount = 0
                     RxMessageTimer = 0
                 Else
@@ -120,7 +120,7 @@ Public Class WMX
                     DestinationID(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 4) Then
+                If (TheIndex > MAX_ID_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_1
@@ -137,7 +137,7 @@ Public Class WMX
                     SourceID(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 4) Then
+                If (TheIndex > MAX_ID_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_2
@@ -157,7 +157,7 @@ Public Class WMX
                     TheIndex = 0
                 End If
 
-                If (TheIndex > 3) Then
+                If (TheIndex > MAX_GROUP_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_3
@@ -171,7 +171,7 @@ Public Class WMX
                     SequenceNum(TheIndex) = C
                     TheIndex += 1
                 End If
-                If (TheIndex > 3) Then
+                If (TheIndex > MAX_SEQ_LEN) Then
                     ErrorWithRX()
                 End If
             Case WMXrxing.GOT_SEPARATOR_4
@@ -244,7 +244,7 @@ Public Class WMX
     End Sub
 
     'Event used to signal a completed WMX pacet
-    Public Delegate Sub WMXrx(ByRef SA As WMSpacket, ByRef TheData As String)
+    Public Delegate Sub WMXrx(ByRef SA As WMXpacket, ByRef TheData As String)
     Public Event WMXReceived As WMXrx
 
     'This routine takes the WMX fields and turns them into a readable structure and a string
@@ -252,26 +252,24 @@ Public Class WMX
     Sub GoodWMXrx()
         Dim I As Short = 0
         Dim S As String = ""
-        Dim I2 As Integer
-        Dim Acii As Byte
-        Dim WMXpkt As WMSpacket = Nothing
+        Dim Ascii As Byte
+        Dim WMXpkt As WMXpacket = Nothing
 
         WMXpkt.Source = ""
-        For I = 0 To 4
+        For I = 0 To MAX_ID_LEN
             WMXpkt.Source = WMXpkt.Source & Convert.ToChar(SourceID(I))
         Next
         WMXpkt.Destination = ""
-        For I = 0 To 4
+        For I = 0 To MAX_ID_LEN
             WMXpkt.Destination = WMXpkt.Destination & Convert.ToChar(DestinationID(I))
         Next
         WMXpkt.RSSI = 0
         S = ""
-        For I = 0 To 4
-            Acii = TheRSSI(I)
-            If Acii >= 48 And Acii <= 57 Then
-                S = S & Convert.ToChar(Acii)
+        For I = 0 To MAX_RSSI_LEN
+            Ascii = TheRSSI(I)
+            If Ascii >= 48 And Ascii <= 57 Then
+                S = S & Convert.ToChar(Ascii)
             Else
-                I2 = 0
                 Exit For
             End If
         Next
@@ -290,20 +288,19 @@ Public Class WMX
 
     'THIS IS THE MAIN SUB TO REFORMAT AND DISPATCH WMX MESSAGES TO THE USER
     'Shows the resulting messsage on the RX view form
-    Public Sub got_data(ByRef WXmsg As WMSpacket, ByRef Mssg As String) Handles Me.WMXReceived
-        Dim B_PKT_STUFF2 As String
+    Public Sub got_data(ByRef WXmsg As WMXpacket, ByRef Mssg As String) Handles Me.WMXReceived
 
         If RxMessageView.Columns.Count = 0 Then 'Set up columns
             InitRXView()
         End If
         RxMessageView.Rows.Insert(0)
         RxMessageCount += 1
-        RxMessageView.Rows().Item(0).Cells("Source").Value = WXmsg.Source.ToString
-        RxMessageView.Rows().Item(0).Cells("Destination").Value = WXmsg.Destination.ToString
+        RxMessageView.Rows().Item(0).Cells("Source").Value = WXmsg.Source
+        RxMessageView.Rows().Item(0).Cells("Destination").Value = WXmsg.Destination
         RxMessageView.Rows().Item(0).Cells("data").Value = Mssg
         RxMessageView.Rows().Item(0).Cells("Count").Value = WXmsg.ByteCount
 
-        If (WXmsg.ControlByte = WMX_RECIEVE_RSP) Then
+        If (WXmsg.ControlByte = WMX_RECEIVE_RSP) Then
             RxMessageView.Rows().Item(0).Cells("Control").Style.BackColor = Color.LightBlue
         Else
 
@@ -313,8 +310,7 @@ Public Class WMX
         RxMessageView.Rows().Item(0).Cells("MessageNum").Value = RxMessageCount.ToString
         RxMessageView.Rows().Item(0).Cells("RSSI").Value = WXmsg.RSSI.ToString
 
-        B_PKT_STUFF2 = Date.Now.ToString
-        RxMessageView.Rows().Item(0).Cells("Time").Value = B_PKT_STUFF2
+        RxMessageView.Rows().Item(0).Cells("Time").Value = Date.Now.ToString
         If (RxMessageView.Rows.Count >= MAX_MESSAGE_ROWS) Then
             'Too many rows!
             RxMessageView.Rows.RemoveAt(RxMessageView.Rows.Count - 2)
@@ -387,23 +383,23 @@ Public Class WMX
         Dim P_Exclam As Integer
         Dim P_Quote As Integer
         Dim P_Dollar As Integer
-        Dim P_soh As Integer
+        Dim P_sot As Integer
         Dim P_etx As Integer
         Dim P_eot As Integer
         Dim i As Integer
-        Dim WMXpkt As WMSpacket
+        Dim WMXpkt As WMXpacket
 
         P_Exclam = InStr(WMX, "!")
         P_Quote = InStr(WMX, """")
         P_Dollar = InStr(WMX, "$")
-        P_soh = InStr(WMX, Chr(WMX_SOT))
+        P_sot = InStr(WMX, Chr(WMX_SOT))
         P_etx = InStr(WMX, Chr(WMX_ETX))
         P_eot = InStr(WMX, Chr(WMX_EOT))
-        If P_soh > 0 And P_etx > P_soh And P_eot < MAX_WMX_LEN And P_etx < P_eot And P_soh < P_etx Then
+        If P_sot > 0 And P_etx > P_sot And P_eot < MAX_WMX_LEN And P_etx < P_eot And P_sot < P_etx Then
             Dim index As Integer = 2
             T = Mid$(WMX, index, 1)
             WMXpkt.Destination = ""
-            While (Asc(T) >= Asc("0") And i < 5 And index < P_soh)
+            While (Asc(T) >= Asc("0") And i < 5 And index < P_sot)
                 WMXpkt.Destination &= T
                 index += 1
                 T = Mid$(WMX, index, 1)
@@ -412,7 +408,7 @@ Public Class WMX
             If P_Exclam > 0 Then
                 index = P_Exclam + 1
                 T = Mid$(WMX, index, 1)
-                While (Asc(T) >= Asc("0") And i < 5 And index < P_soh)
+                While (Asc(T) >= Asc("0") And i < 5 And index < P_sot)
                     WMXpkt.Source &= T
                     index += 1
                     T = Mid$(WMX, index, 1)
@@ -442,7 +438,7 @@ Public Class WMX
                 End While
                 WMXpkt.RSSI = Val(Num)
             End If
-            index = P_soh + 1
+            index = P_sot + 1
             i = 0
             WMXpkt.DataBytes = New Byte(MAX_WMX_LEN) {}
             ' The DLE before the ETX ends the data.
@@ -464,11 +460,11 @@ Public Class WMX
 
         ProcessWMX = True
     End Function
-    Public Function Build_WMX(ByVal M As WMSpacket) As Array
-        Dim bytes(1000) As Char
+    Public Function Build_WMX(ByVal M As WMXpacket) As Array
+        Dim bytes(MAX_WMX_LEN) As Char
         Dim index As Integer = 0
 
-        bytes(index) = Chr(1)
+        bytes(index) = Chr(WMX_SOH)
         index += 1
         bytes(index) = Chr(M.ControlByte)
         index += 1
@@ -502,26 +498,26 @@ Public Class WMX
             bytes(index) = Mid(M.Group.ToString, i, 1)
             index += 1
         Next
-        bytes(index) = Chr(2)
+        bytes(index) = Chr(WMX_SOT)
         index += 1
         For i = 1 To M.ByteCount
             bytes(index) = M.DataBytes(i - 1)
             index += 1
         Next
-        bytes(index) = Chr(&H10)
+        bytes(index) = Chr(WMX_DLE)
         index += 1
-        bytes(index) = Chr(&H3)
+        bytes(index) = Chr(WMX_ETX)
         index += 1
-        bytes(index) = Chr(&H4)
+        bytes(index) = Chr(WMX_EOT)
         Build_WMX = bytes
     End Function
 
     Private Sub SendButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
-        Dim WM As WMSpacket
-        Dim Wstr(1000) As Char
+        Dim WM As WMXpacket
+        Dim Wstr(MAX_WMX_LEN) As Char
         Dim D(100) As Char
         Dim n As Integer
-        Dim IL As Boolean
+        Dim EOTfound As Boolean
 
         Try
             'Fills a WMX structure
@@ -550,15 +546,15 @@ Public Class WMX
                     D(17) = Chr(&H4E)
                     WM.DataBytes = Me.BinaryEncodeWMX(D, WM.ByteCount)
                 Else
-                    WM.ByteCount = TextBox1.Text.Length
-                    WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                    WM.ByteCount = MessageText.Text.Length
+                    WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
                 End If
             Else
                 WM.ControlByte = WMX_SEND_COMMAND
-                WM.ByteCount = TextBox1.Text.Length
-                WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                WM.ByteCount = MessageText.Text.Length
+                WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
             End If
-            If InStr(TextBox1.Text, "QSIZE") > 0 Then
+            If InStr(MessageText.Text, "QSIZE") > 0 Then
                 WM.Destination = "0"
             Else
                 WM.Destination = DestinationBox.Text
@@ -568,12 +564,12 @@ Public Class WMX
             If Manager.MyCommPipe.Connected Then
                 Wstr = Build_WMX(WM)
                 n = 0
-                IL = False
+                EOTfound = False
 
-                While (Not IL And n < MAX_WMX_LEN)
+                While (Not EOTfound And n < MAX_WMX_LEN)
                     SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
-                    If (Asc(Wstr(n)) = 4) Then
-                        IL = True
+                    If (Asc(Wstr(n)) = WMX_EOT) Then
+                        EOTfound = True
                     End If
                     n += 1
                 End While
@@ -590,10 +586,10 @@ Public Class WMX
 
     'This converts the special characters into code that is compatible with the WMX transmission.
     Private Function BinaryEncodeWMX(ByRef bdata() As Char, ByRef ByteCount As Integer) As Array
-        Dim NewChars(1000) As Char
+        Dim NewChars(MAX_WMX_LEN) As Char
         Dim index As Integer = 0
         For i = 0 To ByteCount - 1
-            If (bdata(i) = Chr(&HFF) Or bdata(i) = Chr(&H3) Or bdata(i) = Chr(&H4) Or bdata(i) = Chr(&HD)) Then
+            If (bdata(i) = Chr(&HFF) Or bdata(i) = Chr(WMX_ETX) Or bdata(i) = Chr(WMX_EOT) Or bdata(i) = Chr(&HD)) Then
 
                 NewChars(index) = Chr(&HFF)
                 index += 1
@@ -616,7 +612,7 @@ Public Class WMX
         ErrCount.Text = WMX_msg_errorcount.ToString
         WMXcounttext.Text = Str(WMXmessagesReceived)
 
-        If (WMX_RXstate > 0) Then
+        If (WMX_RXstate > WMXrxing.NO_CHARS_YET) Then
             'WMX is in process of receiving
 
             If RxMessageTimer > RXTIMEOUT Then
@@ -640,7 +636,7 @@ Public Class WMX
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
         Me.Hide()
     End Sub
 
@@ -648,12 +644,12 @@ Public Class WMX
         TXcommandButton.Checked = True
         Try
             If (InStr(CommandList.Text, ",") > 1) Then
-                TextBox1.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
+                MessageText.Text = Trim(Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1))
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
     End Sub
 
@@ -661,18 +657,18 @@ Public Class WMX
         TXcommandButton.Checked = True
         Try
             If (InStr(CommandList.Text, ",") > 1) Then
-                TextBox1.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
+                MessageText.Text = Strings.Left(CommandList.Text, InStr(CommandList.Text, ",") - 1)
             Else
-                TextBox1.Text = ""
+                MessageText.Text = ""
             End If
         Catch ex As Exception
-            TextBox1.Text = ""
+            MessageText.Text = ""
         End Try
 
     End Sub
 
     Private Sub TXcommandButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXcommandButton.CheckedChanged
-        TextBox1.Text = ""
+        MessageText.Text = ""
         CommandList.Enabled = TXcommandButton.Checked
     End Sub
 
@@ -680,21 +676,21 @@ Public Class WMX
         CommandList.Enabled = TXcommandButton.Checked
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
         RxMessageView.Rows.Clear()
     End Sub
 
-    Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
+    Private Sub MessageText_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MessageText.KeyDown
         If (e.KeyCode = Keys.F2) Then
-            TextBox1.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0x" & "ff" & Chr(255) & "End"
+            MessageText.Text = "Binary Test: 1" & Chr(1) & "2" & Chr(2) & "3" & Chr(3) & "4" & Chr(4) & "0x" & "ff" & Chr(255) & "End"
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
+    Private Sub MessageText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MessageText.KeyPress
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+    Private Sub MessageText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MessageText.TextChanged
 
     End Sub
 
@@ -742,31 +738,31 @@ Public Class WMX
     Private Sub AutoSendTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoSendTimer.Tick
         Dim Wstr(MAX_WMX_LEN) As Char
         Dim n As Integer
-        Dim IL As Boolean
+        Dim EOTfound As Boolean
         Try
             If (AutoSendWMX = True) Then
                 'Send a hard message
                 'Fills a WMX structure
-                Dim WM As WMSpacket = Nothing
+                Dim WM As WMXpacket = Nothing
                 If (TXdataButton.Checked) Then
                     WM.ControlByte = WMX_SEND_DATA
 
                 Else
                     WM.ControlByte = WMX_SEND_COMMAND
                 End If
-                WM.ByteCount = TextBox1.Text.Length
-                WM.DataBytes = Me.BinaryEncodeWMX(TextBox1.Text.ToArray, WM.ByteCount)
+                WM.ByteCount = MessageText.Text.Length
+                WM.DataBytes = Me.BinaryEncodeWMX(MessageText.Text.ToArray, WM.ByteCount)
                 WM.Destination = CurrentAutoID
                 WM.Sequence = 0
                 If (Manager.MyCommPipe.Connected) Then
                     Wstr = Build_WMX(WM)
                     n = 0
-                    IL = False
+                    EOTfound = False
 
-                    While (Not IL And n < MAX_WMX_LEN)
+                    While (Not EOTfound And n < MAX_WMX_LEN)
                         SerialViewer.UpdateTXviewer(Wstr(n), AscW(Wstr(n)))
-                        If (Asc(Wstr(n)) = 4) Then
-                            IL = True
+                        If (Asc(Wstr(n)) = WMX_EOT) Then
+                            EOTfound = True
                         End If
                         n += 1
                     End While
