@@ -170,7 +170,7 @@ Partial Public Class Manager
                 ' overrides the timeout state.
                 If NewComms.Response = RadioResponses.GotOK Then
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ComState = ConnectionMachinestates.SearchCMSearchCommandModeNoOK
                         ComTimer = 0.0
                     Catch ex As Exception
@@ -236,7 +236,7 @@ Partial Public Class Manager
 
                 If NewComms.Response = RadioResponses.GotOK Then ' See if we got the "OK" from the radio
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ClearMyComData()
                         ' These are the first commands queued once command mode is found.
                         ' DoSearchCMCommandModeFound sends them one per pass.
@@ -531,7 +531,7 @@ Partial Public Class Manager
                 End If
 
             Case ConnectionMachinestates.RadioCommandQueue1_GetOK
-                ProcessRadioReponses()
+                ProcessRadioResponses()
                 ComState = ConnectionMachinestates.DoSearchCMCommandModeFound
                 ' Resetting ComTimer here restarts the idle time used for the ATVR keep-alive.
                 ComTimer = 0.0

@@ -293,7 +293,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Trig1CLB.SelectedIndexChanged
+    Private Sub Trig1CLB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Trig1CLB.SelectedIndexChanged
 
     End Sub
 

@@ -9,7 +9,7 @@ Partial Public Class Manager
     Private Sub GPSmode_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles GPSmode.SelectedIndexChanged
         Update10.Checked = True
     End Sub
-    Private Sub DataMute_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataMuteCheck.CheckedChanged
+    Private Sub DataMuteCheck_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataMuteCheck.CheckedChanged
         Update6.Checked = True
     End Sub
     ''' <summary>
@@ -64,7 +64,7 @@ Partial Public Class Manager
         End Try
 
     End Function
-    Private Sub StopBitsBox_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
+    Private Sub StopBitsUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
 
         Update3.Checked = True
     End Sub
@@ -115,7 +115,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub NMEAinterval_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMEArateUD.ValueChanged
+    Private Sub NMEArateUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMEArateUD.ValueChanged
         Try
             ' With no radio loaded nothing is stored and Update5 stays as it was.
             If CurrentRadio Is Nothing Then Exit Sub
@@ -159,7 +159,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ConfgureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfigureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
     Private Sub ComPortList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComPortList.SelectedIndexChanged
@@ -634,11 +634,11 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles CH4button.Click
+    Private Sub CH4button_Click(sender As Object, e As EventArgs) Handles CH4button.Click
         TestChannel.Value = 4
     End Sub
 
-    Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Ch5button.Click
+    Private Sub Ch5button_Click(sender As Object, e As EventArgs) Handles Ch5button.Click
         TestChannel.Value = 5
     End Sub
 

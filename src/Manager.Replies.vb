@@ -470,7 +470,7 @@ Partial Public Class Manager
 #End Region
 
 #Region "COMM STRING OPERATIONS"
-    Private Sub ConnectionButton(sender As Object, e As EventArgs) Handles OnLineButton.Click
+    Private Sub OnLineButton_Click(sender As Object, e As EventArgs) Handles OnLineButton.Click
         ' The queue is flushed in both directions so stale commands are not sent. When
         ' disconnecting, EXIT is queued after the flush and so is the only command left.
         TerminalWindow.Clear()

@@ -11,7 +11,7 @@ Partial Public Class Manager
 
     Private WithEvents TCPServerIP As ComboBox
 
-#Region "Program Intializations"
+#Region "Program Initializations"
 
 
     Private Sub ManagerClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
@@ -225,7 +225,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Label8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerialBaudLabel.Click
+    Private Sub SerialBaudLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerialBaudLabel.Click
 
     End Sub
 
@@ -262,7 +262,7 @@ Partial Public Class Manager
         If (TimerSequence > 4) Then TimerSequence = 0
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscoverButton.Click
+    Private Sub DiscoverButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscoverButton.Click
 
         Try
 
@@ -398,7 +398,7 @@ Partial Public Class Manager
         Return (B)
     End Function
 
-    Public Sub ProcessRadioReponses()
+    Public Sub ProcessRadioResponses()
         Dim CmdSentB As String = UCase(NewComms.CommandSent)
         Dim LineCount = NewComms.TotalLines
         Dim ModelName As String

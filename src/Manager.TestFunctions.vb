@@ -33,9 +33,9 @@ Partial Public Class Manager
     End Sub
 #End Region
 
-    Private Sub SatusTextTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.Click
+    Private Sub StatusTextTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.Click
     End Sub
-    Private Sub SatusTextTop_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.MouseHover
+    Private Sub StatusTextTop_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusTextTop.MouseHover
         ' The tooltip is re-armed on every hover, so it always shows the latest error log.
         If Len(ErrorLog) > 0 Then
             mytip.Active = True
@@ -117,7 +117,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub LoadSetingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadSettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
 

@@ -525,7 +525,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub TXrate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXrateUD.ValueChanged
+    Private Sub TXrateUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TXrateUD.ValueChanged
         Update6.Checked = True
         Dim m As Int32
         Try
@@ -573,7 +573,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub TrigSpeed_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrigSpeedUD.ValueChanged
+    Private Sub TrigSpeedUD_ValueChanged(sender As System.Object, e As System.EventArgs) Handles TrigSpeedUD.ValueChanged
         Update8.Checked = True
 
     End Sub
