@@ -30,7 +30,7 @@ Partial Class Manager
         Me.ButtonBox = New System.Windows.Forms.GroupBox
         Me.ClearUpdates = New System.Windows.Forms.Button
         Me.RadioStatus = New System.Windows.Forms.Label
-        Me.Button5 = New System.Windows.Forms.Button
+        Me.DefaultsButton = New System.Windows.Forms.Button
         Me.StoreAllBut = New System.Windows.Forms.Button
         Me.OnLineButton = New System.Windows.Forms.Button
         Me.DiscoverButton = New System.Windows.Forms.Button
@@ -201,29 +201,29 @@ Partial Class Manager
         Me.BandScopeButton = New System.Windows.Forms.Button
         Me.FactoryBox = New System.Windows.Forms.GroupBox
         Me.CarrierDetect = New System.Windows.Forms.RadioButton
-        Me.Button13 = New System.Windows.Forms.Button
+        Me.TXpreambleButton = New System.Windows.Forms.Button
         Me.ConfigFileText = New System.Windows.Forms.Label
-        Me.Button12 = New System.Windows.Forms.Button
+        Me.TechTableButton = New System.Windows.Forms.Button
         Me.FreqRangeText = New System.Windows.Forms.Label
         Me.Label7 = New System.Windows.Forms.Label
         Me.RadioTypeBox = New System.Windows.Forms.TextBox
-        Me.Button11 = New System.Windows.Forms.Button
-        Me.Button10 = New System.Windows.Forms.Button
+        Me.Minus100dBmButton = New System.Windows.Forms.Button
+        Me.Minus70dBmButton = New System.Windows.Forms.Button
         Me.Label40 = New System.Windows.Forms.Label
         Me.RSSIval = New System.Windows.Forms.TextBox
-        Me.Button9 = New System.Windows.Forms.Button
-        Me.Button8 = New System.Windows.Forms.Button
+        Me.PO100button = New System.Windows.Forms.Button
+        Me.PO10button = New System.Windows.Forms.Button
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.Label41 = New System.Windows.Forms.Label
         Me.PowerCalibration = New System.Windows.Forms.NumericUpDown
         Me.Label39 = New System.Windows.Forms.Label
         Me.CarrierDetectThreshold = New System.Windows.Forms.NumericUpDown
-        Me.Button7 = New System.Windows.Forms.Button
+        Me.SaveFactoryButton = New System.Windows.Forms.Button
         Me.Label38 = New System.Windows.Forms.Label
         Me.modulation = New System.Windows.Forms.NumericUpDown
         Me.Label37 = New System.Windows.Forms.Label
         Me.FreqOffset = New System.Windows.Forms.NumericUpDown
-        Me.Button6 = New System.Windows.Forms.Button
+        Me.ReadFactoryButton = New System.Windows.Forms.Button
         Me.LowBalance = New System.Windows.Forms.NumericUpDown
         Me.Label36 = New System.Windows.Forms.Label
         Me.Label35 = New System.Windows.Forms.Label
@@ -238,7 +238,7 @@ Partial Class Manager
         Me.Label12 = New System.Windows.Forms.Label
         Me.Label11 = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
-        Me.Button14 = New System.Windows.Forms.Button
+        Me.SendAllButton = New System.Windows.Forms.Button
         Me.UpperButton = New System.Windows.Forms.Button
         Me.RXfreq = New System.Windows.Forms.Label
         Me.MidButton = New System.Windows.Forms.Button
@@ -248,12 +248,12 @@ Partial Class Manager
         Me.UnkeyButton = New System.Windows.Forms.Button
         Me.TXsquarebutton = New System.Windows.Forms.Button
         Me.CWbutton = New System.Windows.Forms.Button
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.TXrandomButton = New System.Windows.Forms.Button
         Me.AdvancedLabel = New System.Windows.Forms.Label
         Me.RetrieveGroup = New System.Windows.Forms.GroupBox
-        Me.Button4 = New System.Windows.Forms.Button
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.GPSstatsButton = New System.Windows.Forms.Button
+        Me.EventCountersButton = New System.Windows.Forms.Button
+        Me.BasicStatsButton = New System.Windows.Forms.Button
         Me.TerminalWindow = New System.Windows.Forms.RichTextBox
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
         Me.ProgressBar2 = New System.Windows.Forms.ProgressBar
@@ -488,7 +488,7 @@ Partial Class Manager
         '
         Me.ButtonBox.Controls.Add(Me.ClearUpdates)
         Me.ButtonBox.Controls.Add(Me.RadioStatus)
-        Me.ButtonBox.Controls.Add(Me.Button5)
+        Me.ButtonBox.Controls.Add(Me.DefaultsButton)
         Me.ButtonBox.Controls.Add(Me.StoreAllBut)
         Me.ButtonBox.Controls.Add(Me.OnLineButton)
         Me.ButtonBox.Controls.Add(Me.DiscoverButton)
@@ -525,17 +525,17 @@ Partial Class Manager
         Me.RadioStatus.TabIndex = 9
         Me.RadioStatus.Text = "Label34"
         '
-        'Button5
+        'DefaultsButton
         '
-        Me.HelpProvider1.SetHelpKeyword(Me.Button5, "Defaults")
-        Me.HelpProvider1.SetHelpNavigator(Me.Button5, System.Windows.Forms.HelpNavigator.Index)
-        Me.Button5.Location = New System.Drawing.Point(325, 62)
-        Me.Button5.Name = "Button5"
-        Me.HelpProvider1.SetShowHelp(Me.Button5, True)
-        Me.Button5.Size = New System.Drawing.Size(83, 26)
-        Me.Button5.TabIndex = 8
-        Me.Button5.Text = "Defaults"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.HelpProvider1.SetHelpKeyword(Me.DefaultsButton, "Defaults")
+        Me.HelpProvider1.SetHelpNavigator(Me.DefaultsButton, System.Windows.Forms.HelpNavigator.Index)
+        Me.DefaultsButton.Location = New System.Drawing.Point(325, 62)
+        Me.DefaultsButton.Name = "DefaultsButton"
+        Me.HelpProvider1.SetShowHelp(Me.DefaultsButton, True)
+        Me.DefaultsButton.Size = New System.Drawing.Size(83, 26)
+        Me.DefaultsButton.TabIndex = 8
+        Me.DefaultsButton.Text = "Defaults"
+        Me.DefaultsButton.UseVisualStyleBackColor = True
         '
         'StoreAllBut
         '
@@ -2283,24 +2283,24 @@ Partial Class Manager
         'FactoryBox
         '
         Me.FactoryBox.Controls.Add(Me.CarrierDetect)
-        Me.FactoryBox.Controls.Add(Me.Button13)
+        Me.FactoryBox.Controls.Add(Me.TXpreambleButton)
         Me.FactoryBox.Controls.Add(Me.ConfigFileText)
-        Me.FactoryBox.Controls.Add(Me.Button12)
+        Me.FactoryBox.Controls.Add(Me.TechTableButton)
         Me.FactoryBox.Controls.Add(Me.FreqRangeText)
         Me.FactoryBox.Controls.Add(Me.Label7)
         Me.FactoryBox.Controls.Add(Me.RadioTypeBox)
-        Me.FactoryBox.Controls.Add(Me.Button11)
-        Me.FactoryBox.Controls.Add(Me.Button10)
+        Me.FactoryBox.Controls.Add(Me.Minus100dBmButton)
+        Me.FactoryBox.Controls.Add(Me.Minus70dBmButton)
         Me.FactoryBox.Controls.Add(Me.Label40)
         Me.FactoryBox.Controls.Add(Me.RSSIval)
-        Me.FactoryBox.Controls.Add(Me.Button9)
-        Me.FactoryBox.Controls.Add(Me.Button8)
+        Me.FactoryBox.Controls.Add(Me.PO100button)
+        Me.FactoryBox.Controls.Add(Me.PO10button)
         Me.FactoryBox.Controls.Add(Me.GroupBox2)
         Me.FactoryBox.Controls.Add(Me.GroupBox1)
         Me.FactoryBox.Controls.Add(Me.UnkeyButton)
         Me.FactoryBox.Controls.Add(Me.TXsquarebutton)
         Me.FactoryBox.Controls.Add(Me.CWbutton)
-        Me.FactoryBox.Controls.Add(Me.Button3)
+        Me.FactoryBox.Controls.Add(Me.TXrandomButton)
         Me.FactoryBox.Location = New System.Drawing.Point(219, 7)
         Me.FactoryBox.Name = "FactoryBox"
         Me.FactoryBox.Size = New System.Drawing.Size(557, 265)
@@ -2319,14 +2319,14 @@ Partial Class Manager
         Me.CarrierDetect.Text = "CD"
         Me.CarrierDetect.UseVisualStyleBackColor = True
         '
-        'Button13
+        'TXpreambleButton
         '
-        Me.Button13.Location = New System.Drawing.Point(273, 91)
-        Me.Button13.Name = "Button13"
-        Me.Button13.Size = New System.Drawing.Size(92, 23)
-        Me.Button13.TabIndex = 21
-        Me.Button13.Text = "TX Preamble"
-        Me.Button13.UseVisualStyleBackColor = True
+        Me.TXpreambleButton.Location = New System.Drawing.Point(273, 91)
+        Me.TXpreambleButton.Name = "TXpreambleButton"
+        Me.TXpreambleButton.Size = New System.Drawing.Size(92, 23)
+        Me.TXpreambleButton.TabIndex = 21
+        Me.TXpreambleButton.Text = "TX Preamble"
+        Me.TXpreambleButton.UseVisualStyleBackColor = True
         '
         'ConfigFileText
         '
@@ -2337,14 +2337,14 @@ Partial Class Manager
         Me.ConfigFileText.TabIndex = 20
         Me.ConfigFileText.Text = "Label9"
         '
-        'Button12
+        'TechTableButton
         '
-        Me.Button12.Location = New System.Drawing.Point(243, 231)
-        Me.Button12.Name = "Button12"
-        Me.Button12.Size = New System.Drawing.Size(115, 22)
-        Me.Button12.TabIndex = 19
-        Me.Button12.Text = "Tech Table"
-        Me.Button12.UseVisualStyleBackColor = True
+        Me.TechTableButton.Location = New System.Drawing.Point(243, 231)
+        Me.TechTableButton.Name = "TechTableButton"
+        Me.TechTableButton.Size = New System.Drawing.Size(115, 22)
+        Me.TechTableButton.TabIndex = 19
+        Me.TechTableButton.Text = "Tech Table"
+        Me.TechTableButton.UseVisualStyleBackColor = True
         '
         'FreqRangeText
         '
@@ -2373,23 +2373,23 @@ Partial Class Manager
         Me.RadioTypeBox.Size = New System.Drawing.Size(52, 21)
         Me.RadioTypeBox.TabIndex = 16
         '
-        'Button11
+        'Minus100dBmButton
         '
-        Me.Button11.Location = New System.Drawing.Point(104, 196)
-        Me.Button11.Name = "Button11"
-        Me.Button11.Size = New System.Drawing.Size(72, 21)
-        Me.Button11.TabIndex = 15
-        Me.Button11.Text = "-100dBm"
-        Me.Button11.UseVisualStyleBackColor = True
+        Me.Minus100dBmButton.Location = New System.Drawing.Point(104, 196)
+        Me.Minus100dBmButton.Name = "Minus100dBmButton"
+        Me.Minus100dBmButton.Size = New System.Drawing.Size(72, 21)
+        Me.Minus100dBmButton.TabIndex = 15
+        Me.Minus100dBmButton.Text = "-100dBm"
+        Me.Minus100dBmButton.UseVisualStyleBackColor = True
         '
-        'Button10
+        'Minus70dBmButton
         '
-        Me.Button10.Location = New System.Drawing.Point(104, 168)
-        Me.Button10.Name = "Button10"
-        Me.Button10.Size = New System.Drawing.Size(72, 24)
-        Me.Button10.TabIndex = 14
-        Me.Button10.Text = "-70dBm"
-        Me.Button10.UseVisualStyleBackColor = True
+        Me.Minus70dBmButton.Location = New System.Drawing.Point(104, 168)
+        Me.Minus70dBmButton.Name = "Minus70dBmButton"
+        Me.Minus70dBmButton.Size = New System.Drawing.Size(72, 24)
+        Me.Minus70dBmButton.TabIndex = 14
+        Me.Minus70dBmButton.Text = "-70dBm"
+        Me.Minus70dBmButton.UseVisualStyleBackColor = True
         '
         'Label40
         '
@@ -2408,23 +2408,23 @@ Partial Class Manager
         Me.RSSIval.Size = New System.Drawing.Size(52, 21)
         Me.RSSIval.TabIndex = 12
         '
-        'Button9
+        'PO100button
         '
-        Me.Button9.Location = New System.Drawing.Point(17, 196)
-        Me.Button9.Name = "Button9"
-        Me.Button9.Size = New System.Drawing.Size(72, 21)
-        Me.Button9.TabIndex = 11
-        Me.Button9.Text = "PO 100%"
-        Me.Button9.UseVisualStyleBackColor = True
+        Me.PO100button.Location = New System.Drawing.Point(17, 196)
+        Me.PO100button.Name = "PO100button"
+        Me.PO100button.Size = New System.Drawing.Size(72, 21)
+        Me.PO100button.TabIndex = 11
+        Me.PO100button.Text = "PO 100%"
+        Me.PO100button.UseVisualStyleBackColor = True
         '
-        'Button8
+        'PO10button
         '
-        Me.Button8.Location = New System.Drawing.Point(17, 168)
-        Me.Button8.Name = "Button8"
-        Me.Button8.Size = New System.Drawing.Size(72, 24)
-        Me.Button8.TabIndex = 10
-        Me.Button8.Text = "PO 10%"
-        Me.Button8.UseVisualStyleBackColor = True
+        Me.PO10button.Location = New System.Drawing.Point(17, 168)
+        Me.PO10button.Name = "PO10button"
+        Me.PO10button.Size = New System.Drawing.Size(72, 24)
+        Me.PO10button.TabIndex = 10
+        Me.PO10button.Text = "PO 10%"
+        Me.PO10button.UseVisualStyleBackColor = True
         '
         'GroupBox2
         '
@@ -2432,12 +2432,12 @@ Partial Class Manager
         Me.GroupBox2.Controls.Add(Me.PowerCalibration)
         Me.GroupBox2.Controls.Add(Me.Label39)
         Me.GroupBox2.Controls.Add(Me.CarrierDetectThreshold)
-        Me.GroupBox2.Controls.Add(Me.Button7)
+        Me.GroupBox2.Controls.Add(Me.SaveFactoryButton)
         Me.GroupBox2.Controls.Add(Me.Label38)
         Me.GroupBox2.Controls.Add(Me.modulation)
         Me.GroupBox2.Controls.Add(Me.Label37)
         Me.GroupBox2.Controls.Add(Me.FreqOffset)
-        Me.GroupBox2.Controls.Add(Me.Button6)
+        Me.GroupBox2.Controls.Add(Me.ReadFactoryButton)
         Me.GroupBox2.Controls.Add(Me.LowBalance)
         Me.GroupBox2.Controls.Add(Me.Label36)
         Me.GroupBox2.Controls.Add(Me.Label35)
@@ -2484,14 +2484,14 @@ Partial Class Manager
         Me.CarrierDetectThreshold.Size = New System.Drawing.Size(58, 21)
         Me.CarrierDetectThreshold.TabIndex = 21
         '
-        'Button7
+        'SaveFactoryButton
         '
-        Me.Button7.Location = New System.Drawing.Point(95, 187)
-        Me.Button7.Name = "Button7"
-        Me.Button7.Size = New System.Drawing.Size(65, 27)
-        Me.Button7.TabIndex = 20
-        Me.Button7.Text = "ATSV"
-        Me.Button7.UseVisualStyleBackColor = True
+        Me.SaveFactoryButton.Location = New System.Drawing.Point(95, 187)
+        Me.SaveFactoryButton.Name = "SaveFactoryButton"
+        Me.SaveFactoryButton.Size = New System.Drawing.Size(65, 27)
+        Me.SaveFactoryButton.TabIndex = 20
+        Me.SaveFactoryButton.Text = "ATSV"
+        Me.SaveFactoryButton.UseVisualStyleBackColor = True
         '
         'Label38
         '
@@ -2525,14 +2525,14 @@ Partial Class Manager
         Me.FreqOffset.Size = New System.Drawing.Size(58, 21)
         Me.FreqOffset.TabIndex = 16
         '
-        'Button6
+        'ReadFactoryButton
         '
-        Me.Button6.Location = New System.Drawing.Point(9, 188)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(74, 27)
-        Me.Button6.TabIndex = 15
-        Me.Button6.Text = "Read Settings"
-        Me.Button6.UseVisualStyleBackColor = True
+        Me.ReadFactoryButton.Location = New System.Drawing.Point(9, 188)
+        Me.ReadFactoryButton.Name = "ReadFactoryButton"
+        Me.ReadFactoryButton.Size = New System.Drawing.Size(74, 27)
+        Me.ReadFactoryButton.TabIndex = 15
+        Me.ReadFactoryButton.Text = "Read Settings"
+        Me.ReadFactoryButton.UseVisualStyleBackColor = True
         '
         'LowBalance
         '
@@ -2591,7 +2591,7 @@ Partial Class Manager
         Me.GroupBox1.Controls.Add(Me.Label12)
         Me.GroupBox1.Controls.Add(Me.Label11)
         Me.GroupBox1.Controls.Add(Me.Label10)
-        Me.GroupBox1.Controls.Add(Me.Button14)
+        Me.GroupBox1.Controls.Add(Me.SendAllButton)
         Me.GroupBox1.Controls.Add(Me.UpperButton)
         Me.GroupBox1.Controls.Add(Me.RXfreq)
         Me.GroupBox1.Controls.Add(Me.MidButton)
@@ -2674,14 +2674,14 @@ Partial Class Manager
         Me.Label10.TabIndex = 22
         Me.Label10.Text = "3"
         '
-        'Button14
+        'SendAllButton
         '
-        Me.Button14.Location = New System.Drawing.Point(12, 100)
-        Me.Button14.Name = "Button14"
-        Me.Button14.Size = New System.Drawing.Size(72, 26)
-        Me.Button14.TabIndex = 21
-        Me.Button14.Text = "Send All"
-        Me.Button14.UseVisualStyleBackColor = True
+        Me.SendAllButton.Location = New System.Drawing.Point(12, 100)
+        Me.SendAllButton.Name = "SendAllButton"
+        Me.SendAllButton.Size = New System.Drawing.Size(72, 26)
+        Me.SendAllButton.TabIndex = 21
+        Me.SendAllButton.Text = "Send All"
+        Me.SendAllButton.UseVisualStyleBackColor = True
         '
         'UpperButton
         '
@@ -2771,14 +2771,14 @@ Partial Class Manager
         Me.CWbutton.Text = "TX CW"
         Me.CWbutton.UseVisualStyleBackColor = True
         '
-        'Button3
+        'TXrandomButton
         '
-        Me.Button3.Location = New System.Drawing.Point(272, 15)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(92, 23)
-        Me.Button3.TabIndex = 0
-        Me.Button3.Text = "TX Random"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.TXrandomButton.Location = New System.Drawing.Point(272, 15)
+        Me.TXrandomButton.Name = "TXrandomButton"
+        Me.TXrandomButton.Size = New System.Drawing.Size(92, 23)
+        Me.TXrandomButton.TabIndex = 0
+        Me.TXrandomButton.Text = "TX Random"
+        Me.TXrandomButton.UseVisualStyleBackColor = True
         '
         'AdvancedLabel
         '
@@ -2792,9 +2792,9 @@ Partial Class Manager
         '
         'RetrieveGroup
         '
-        Me.RetrieveGroup.Controls.Add(Me.Button4)
-        Me.RetrieveGroup.Controls.Add(Me.Button2)
-        Me.RetrieveGroup.Controls.Add(Me.Button1)
+        Me.RetrieveGroup.Controls.Add(Me.GPSstatsButton)
+        Me.RetrieveGroup.Controls.Add(Me.EventCountersButton)
+        Me.RetrieveGroup.Controls.Add(Me.BasicStatsButton)
         Me.RetrieveGroup.Location = New System.Drawing.Point(13, 23)
         Me.RetrieveGroup.Name = "RetrieveGroup"
         Me.RetrieveGroup.Size = New System.Drawing.Size(199, 109)
@@ -2802,32 +2802,32 @@ Partial Class Manager
         Me.RetrieveGroup.TabStop = False
         Me.RetrieveGroup.Text = "Retrieve Information"
         '
-        'Button4
+        'GPSstatsButton
         '
-        Me.Button4.Location = New System.Drawing.Point(16, 78)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(141, 24)
-        Me.Button4.TabIndex = 2
-        Me.Button4.Text = "GPS Statistics"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.GPSstatsButton.Location = New System.Drawing.Point(16, 78)
+        Me.GPSstatsButton.Name = "GPSstatsButton"
+        Me.GPSstatsButton.Size = New System.Drawing.Size(141, 24)
+        Me.GPSstatsButton.TabIndex = 2
+        Me.GPSstatsButton.Text = "GPS Statistics"
+        Me.GPSstatsButton.UseVisualStyleBackColor = True
         '
-        'Button2
+        'EventCountersButton
         '
-        Me.Button2.Location = New System.Drawing.Point(16, 49)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(141, 25)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Event Counters"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.EventCountersButton.Location = New System.Drawing.Point(16, 49)
+        Me.EventCountersButton.Name = "EventCountersButton"
+        Me.EventCountersButton.Size = New System.Drawing.Size(141, 25)
+        Me.EventCountersButton.TabIndex = 1
+        Me.EventCountersButton.Text = "Event Counters"
+        Me.EventCountersButton.UseVisualStyleBackColor = True
         '
-        'Button1
+        'BasicStatsButton
         '
-        Me.Button1.Location = New System.Drawing.Point(16, 19)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(141, 27)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "Basic Statistics"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BasicStatsButton.Location = New System.Drawing.Point(16, 19)
+        Me.BasicStatsButton.Name = "BasicStatsButton"
+        Me.BasicStatsButton.Size = New System.Drawing.Size(141, 27)
+        Me.BasicStatsButton.TabIndex = 0
+        Me.BasicStatsButton.Text = "Basic Statistics"
+        Me.BasicStatsButton.UseVisualStyleBackColor = True
         '
         'TerminalWindow
         '

@@ -17,23 +17,23 @@ Partial Class Manager
     Friend WithEvents ExpertToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RXallButton As System.Windows.Forms.RadioButton
     Friend WithEvents RXmeButton As System.Windows.Forms.RadioButton
-    Friend WithEvents Button11 As System.Windows.Forms.Button
-    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents Minus100dBmButton As System.Windows.Forms.Button
+    Friend WithEvents Minus70dBmButton As System.Windows.Forms.Button
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents RadioTypeBox As System.Windows.Forms.TextBox
     Friend WithEvents LowButton As System.Windows.Forms.Button
     Friend WithEvents UpperButton As System.Windows.Forms.Button
     Friend WithEvents MidButton As System.Windows.Forms.Button
     Friend WithEvents FreqRangeText As System.Windows.Forms.Label
-    Friend WithEvents Button12 As System.Windows.Forms.Button
+    Friend WithEvents TechTableButton As System.Windows.Forms.Button
     Friend WithEvents ConfigFileText As System.Windows.Forms.Label
-    Friend WithEvents Button13 As System.Windows.Forms.Button
+    Friend WithEvents TXpreambleButton As System.Windows.Forms.Button
     Friend WithEvents PingGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents PingButton As System.Windows.Forms.Button
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents PingIDbox As System.Windows.Forms.MaskedTextBox
     Friend WithEvents PingResult As System.Windows.Forms.TextBox
-    Friend WithEvents Button14 As System.Windows.Forms.Button
+    Friend WithEvents SendAllButton As System.Windows.Forms.Button
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Ch5button As System.Windows.Forms.Button
     Friend WithEvents CH4button As System.Windows.Forms.Button

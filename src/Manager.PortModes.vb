@@ -472,7 +472,7 @@ Partial Public Class Manager
         Update2.Checked = True
     End Sub
 
-    Private Sub Button10_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+    Private Sub Minus70dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.Click
         ' Needs Shift held and a connected pipe. Nothing is queued while the transmitter is keyed.
         If My.Computer.Keyboard.ShiftKeyDown Then
             If MyCommPipe.Connected() Then
@@ -482,7 +482,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+    Private Sub Minus100dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.Click
         If My.Computer.Keyboard.ShiftKeyDown Then
             If MyCommPipe.Connected() Then
                 If RadioIsTransmitting Then Exit Sub
@@ -517,14 +517,14 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button10_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button10.DoubleClick
+    Private Sub Minus70dBmButton_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.DoubleClick
 
     End Sub
-    Private Sub Button11_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button11.DoubleClick
+    Private Sub Minus100dBmButton_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.DoubleClick
 
     End Sub
 
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+    Private Sub TechTableButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechTableButton.Click
         DefaultValues.Show()
 
 
@@ -560,7 +560,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+    Private Sub TXpreambleButton_Click(sender As Object, e As EventArgs) Handles TXpreambleButton.Click
         If MyCommPipe.Connected() Then
             PutInCommandQueue("ATTD", "8")
             ' Marks the radio as keyed, which blocks the Shift-click commands until it is cleared,
@@ -617,7 +617,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+    Private Sub SendAllButton_Click(sender As Object, e As EventArgs) Handles SendAllButton.Click
         'this is supposed to be a forced frequency group setting
         StoreFrequencies(True)
     End Sub

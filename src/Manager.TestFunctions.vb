@@ -189,7 +189,7 @@ Partial Public Class Manager
         End If
         Update9.Checked = True
     End Sub
-    Private Sub Button5_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+    Private Sub DefaultsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultsButton.Click
         Try
             ' Loads the defaults for the chosen model. The list entry is the object already
             ' edited, so the list is built again first. If the model is not found, the current
@@ -239,7 +239,7 @@ Partial Public Class Manager
     Private Sub Update9_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update9.CheckedChanged
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub EventCountersButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EventCountersButton.Click
         TerminalWindow.Clear()
         MyTerminal.Clear()
         FlushQueue()
@@ -247,13 +247,13 @@ Partial Public Class Manager
         ' shown.
         PutInCommandQueue("Stat 2", "")
     End Sub
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub GPSstatsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GPSstatsButton.Click
         TerminalWindow.Clear()
         MyTerminal.Clear()
         FlushQueue()
         PutInCommandQueue("Stat 1", "")
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BasicStatsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BasicStatsButton.Click
         TerminalWindow.Clear()
         MyTerminal.Clear()
         FlushQueue()
@@ -412,7 +412,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub TXrandomButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TXrandomButton.Click
         If MyCommPipe.Connected Then
             ' Starts a transmit test and marks the radio as transmitting until the Unkey button is
             ' pressed.
@@ -547,7 +547,7 @@ Partial Public Class Manager
     End Sub
 
 
-    Private Sub Button6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub ReadFactoryButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadFactoryButton.Click
         TerminalWindow.Text = ""
         MyTerminal.Clear()
         UpdateTestSettings()
@@ -642,7 +642,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+    Private Sub SaveFactoryButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFactoryButton.Click
         If (MyCommPipe.Connected()) Then
             PutInCommandQueue("ATSV", "")
             ChangesSaved = True
@@ -666,12 +666,12 @@ Partial Public Class Manager
         PowerCalibration.Enabled = False
         CarrierDetectThreshold.Enabled = False
     End Sub
-    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+    Private Sub PO10button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PO10button.Click
         If MyCommPipe.Connected Then
             PutInCommandQueue("ATPO", "10")
         End If
     End Sub
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+    Private Sub PO100button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PO100button.Click
         If MyCommPipe.Connected Then
             PutInCommandQueue("ATPO", "100")
         End If

@@ -15,16 +15,16 @@ Public Class FactoryTests
         OnUi(Sub()
                  m.Interaction.SelectedTab = m.InteractionTab
                  m.FactoryBox.Visible = True
-                 m.Button3.PerformClick()
+                 m.TXrandomButton.PerformClick()
                  m.CWbutton.PerformClick()
                  m.TXsquarebutton.PerformClick()
-                 m.Button13.PerformClick()
+                 m.TXpreambleButton.PerformClick()
              End Sub)
         Assert.Equal(Drawing.Color.Red, OnUi(Function() m.UnkeyButton.BackColor))
         OnUi(Sub()
                  m.UnkeyButton.PerformClick()
-                 m.Button8.PerformClick()
-                 m.Button9.PerformClick()
+                 m.PO10button.PerformClick()
+                 m.PO100button.PerformClick()
              End Sub)
         Idle()
         Assert.False(RadioIsTransmitting)
@@ -43,7 +43,7 @@ Public Class FactoryTests
         Idle()
 
         ' Send All writes every channel.
-        OnUi(Sub() m.Button14.PerformClick())
+        OnUi(Sub() m.SendAllButton.PerformClick())
         Idle()
         For ch = 1 To 6
             Assert.Equal(Val(OnUi(Function() m.FreqTree.Nodes(ch - 1).Nodes(0).Text)), Val(r.RX(ch)))
@@ -52,7 +52,7 @@ Public Class FactoryTests
         ' Read fills and enables the calibration boxes without writing back; an edit sends its value.
         n0 = r.Commands.Count
         r.Table("ATR8") = "-5"
-        OnUi(Sub() m.Button6.PerformClick())
+        OnUi(Sub() m.ReadFactoryButton.PerformClick())
         Idle()
         Assert.Equal(-5D, OnUi(Function() m.FreqOffset.Value))
         Assert.Equal({"ATRT", "ATR9", "ATRL", "ATRH", "AT$P", "ATR8", "ATR0", "ATRA", "ATRQ"}, Sent(r, n0))
@@ -75,7 +75,7 @@ Public Class FactoryTests
              End Sub)
         Idle()
         Assert.Equal(r.Level().ToString, OnUi(Function() m.RSSIval.Text))
-        OnUi(Sub() m.Button7.PerformClick())
+        OnUi(Sub() m.SaveFactoryButton.PerformClick())
         WaitFor(Function() ComState = ConnectionMachinestates.NoRadioOffline)
         Assert.Equal("ATSV", r.Commands.Last)
         Assert.False(r.InCommandMode)
@@ -93,7 +93,7 @@ Public Class FactoryTests
         OnUi(Sub()
                  m.Interaction.SelectedTab = m.InteractionTab
                  m.FactoryBox.Visible = True
-                 m.Button12.PerformClick()
+                 m.TechTableButton.PerformClick()
                  t.ValuesGrid.Rows.Add("ATR0", "9")
                  t.ValuesGrid.Rows.Add("CALVALUE")
                  click(0)

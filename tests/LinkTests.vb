@@ -145,7 +145,7 @@ Public Class LinkTests
     Public Sub StatButtonsShowTheReplyInTheTerminal()
         Dim r = ConnectOnInteractionTab()
         Dim m = MainWindow()
-        For Each b In {m.Button1, m.Button4, m.Button2}
+        For Each b In {m.BasicStatsButton, m.GPSstatsButton, m.EventCountersButton}
             OnUi(Sub() b.PerformClick())
             WaitFor(Function() m.TerminalWindow.Text.Contains("Commands=") And ComState = ConnectionMachinestates.DoSearchCMCommandModeFound)
         Next

@@ -116,7 +116,7 @@ Public Class SettingsTests
         WithRadio("RV-M7", {"ATPO=90", "ATMY=4321"},
                   Sub(r, m)
                       Run(m, m.ReadButton, "Radio Read")
-                      OnUi(Sub() m.Button5.PerformClick())
+                      OnUi(Sub() m.DefaultsButton.PerformClick())
                       Assert.Equal({"100", "1234"}, OnUi(Function() {m.PowerOutputSetting.Value.ToString, m.MyIDBox.Text}))
                       Assert.True(OnUi(Function() CurrentRadio.RFpowerSetting.Value = 100 And CurrentRadio.MyID.Value = "1234"))
                       Assert.DoesNotContain(True, Updates(m))
@@ -185,7 +185,7 @@ Public Class SettingsTests
                  Next
              End Sub)
         Assert.Equal({"True", "90", "1", "400.5", "470", "00FF", "3", "2", "True"}, OnUi(Function() {CurrentRadio.RepeterEnabled.Value.ToString, CurrentRadio.RFpowerSetting.Value.ToString, CurrentRadio.LEDmodes.Value, CurrentRadio.LowerBandFreq.Value, CurrentRadio.UpperBandFreq.Value, CurrentRadio.IDMask.Value, CurrentRadio.ComPorts(0).BaudRate.Value, CurrentRadio.SleepModes.Value, CurrentRadio.SingleHop.Value.ToString}))
-        OnUi(Sub() m.Button5.PerformClick())
+        OnUi(Sub() m.DefaultsButton.PerformClick())
     End Sub
 
     ''' <summary>
@@ -235,7 +235,7 @@ Public Class SettingsTests
         Try
             Dim got = OnUi(Function()
                                m.ModelNumBox.SelectedItem = "RV-M7-GX"
-                               m.Button5.PerformClick()
+                               m.DefaultsButton.PerformClick()
                                CurrentRadio.BusyChanLock.Value = ""
                                m.BuildFeatureTabs(CurrentRadio)
                                Dim s As New Setting("", 1, False, "One")
@@ -255,7 +255,7 @@ Public Class SettingsTests
             OnUi(Sub()
                      m.Controls.Remove(cb)
                      m.ModelNumBox.SelectedItem = "RV-M7"
-                     m.Button5.PerformClick()
+                     m.DefaultsButton.PerformClick()
                  End Sub)
         End Try
     End Sub
