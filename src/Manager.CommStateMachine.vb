@@ -791,12 +791,12 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem9.Click
+    Private Sub ExpertMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExpertMenuItem.Click
         ProgramOperation = viewMODES.EXPERT
         ChangeProgramMode()
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem8.Click
+    Private Sub BasicMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles BasicMenuItem.Click
         ProgramOperation = viewMODES.BASIC
         ChangeProgramMode()
         Label30.Visible = True
@@ -804,7 +804,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem10.Click
+    Private Sub MyIPMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MyIPMenuItem.Click
         'Checks and reports on the inteaface(s) resources
         Try
             Dim msg As String = ""

@@ -264,21 +264,21 @@ Partial Class Manager
         Me.BERTtimer = New System.Windows.Forms.Timer(Me.components)
         Me.QueueSize = New System.Windows.Forms.Label
         Me.MenuStrip2 = New System.Windows.Forms.MenuStrip
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
+        Me.FileMenu = New System.Windows.Forms.ToolStripMenuItem
+        Me.LoadSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.SaveSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.WMXMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.UpdateFirmwareMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem
+        Me.BasicMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExpertMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.MyIPMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem
+        Me.AboutMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.TimeLabel = New System.Windows.Forms.Label
         Me.RepeaterWarningBox = New System.Windows.Forms.TextBox
@@ -2899,7 +2899,7 @@ Partial Class Manager
         '
         'MenuStrip2
         '
-        Me.MenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem7, Me.ToolStripMenuItem11})
+        Me.MenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenu, Me.ToolStripMenuItem7, Me.ToolStripMenuItem11})
         Me.MenuStrip2.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip2.Name = "MenuStrip2"
         Me.MenuStrip2.Padding = New System.Windows.Forms.Padding(7, 2, 0, 2)
@@ -2907,71 +2907,71 @@ Partial Class Manager
         Me.MenuStrip2.TabIndex = 12
         Me.MenuStrip2.Text = "MenuStrip2"
         '
-        'ToolStripMenuItem1
+        'FileMenu
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.ToolStripMenuItem4, Me.ToolStripMenuItem5, Me.ToolStripMenuItem6})
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(37, 20)
-        Me.ToolStripMenuItem1.Text = "&File"
+        Me.FileMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoadSetupMenuItem, Me.SaveSetupMenuItem, Me.WMXMenuItem, Me.UpdateFirmwareMenuItem, Me.ExitMenuItem})
+        Me.FileMenu.Name = "FileMenu"
+        Me.FileMenu.Size = New System.Drawing.Size(37, 20)
+        Me.FileMenu.Text = "&File"
         '
-        'ToolStripMenuItem2
+        'LoadSetupMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem2.Text = "Load Radio Setup"
+        Me.LoadSetupMenuItem.Name = "LoadSetupMenuItem"
+        Me.LoadSetupMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.LoadSetupMenuItem.Text = "Load Radio Setup"
         '
-        'ToolStripMenuItem3
+        'SaveSetupMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem3.Text = "Save Radio Setup"
+        Me.SaveSetupMenuItem.Name = "SaveSetupMenuItem"
+        Me.SaveSetupMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.SaveSetupMenuItem.Text = "Save Radio Setup"
         '
-        'ToolStripMenuItem4
+        'WMXMenuItem
         '
-        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
-        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem4.Text = "WMX"
+        Me.WMXMenuItem.Name = "WMXMenuItem"
+        Me.WMXMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.WMXMenuItem.Text = "WMX"
         '
-        'ToolStripMenuItem5
+        'UpdateFirmwareMenuItem
         '
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem5.Text = "Update Firmware"
+        Me.UpdateFirmwareMenuItem.Name = "UpdateFirmwareMenuItem"
+        Me.UpdateFirmwareMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.UpdateFirmwareMenuItem.Text = "Update Firmware"
         '
-        'ToolStripMenuItem6
+        'ExitMenuItem
         '
-        Me.ToolStripMenuItem6.Name = "ToolStripMenuItem6"
-        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(166, 22)
-        Me.ToolStripMenuItem6.Text = "Exit"
+        Me.ExitMenuItem.Name = "ExitMenuItem"
+        Me.ExitMenuItem.Size = New System.Drawing.Size(166, 22)
+        Me.ExitMenuItem.Text = "Exit"
         '
         'ToolStripMenuItem7
         '
-        Me.ToolStripMenuItem7.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem8, Me.ToolStripMenuItem9, Me.ToolStripMenuItem10})
+        Me.ToolStripMenuItem7.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BasicMenuItem, Me.ExpertMenuItem, Me.MyIPMenuItem})
         Me.ToolStripMenuItem7.Name = "ToolStripMenuItem7"
         Me.ToolStripMenuItem7.Size = New System.Drawing.Size(44, 20)
         Me.ToolStripMenuItem7.Text = "View"
         '
-        'ToolStripMenuItem8
+        'BasicMenuItem
         '
-        Me.ToolStripMenuItem8.Name = "ToolStripMenuItem8"
-        Me.ToolStripMenuItem8.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem8.Text = "Basic"
+        Me.BasicMenuItem.Name = "BasicMenuItem"
+        Me.BasicMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.BasicMenuItem.Text = "Basic"
         '
-        'ToolStripMenuItem9
+        'ExpertMenuItem
         '
-        Me.ToolStripMenuItem9.Name = "ToolStripMenuItem9"
-        Me.ToolStripMenuItem9.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem9.Text = "Expert"
+        Me.ExpertMenuItem.Name = "ExpertMenuItem"
+        Me.ExpertMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.ExpertMenuItem.Text = "Expert"
         '
-        'ToolStripMenuItem10
+        'MyIPMenuItem
         '
-        Me.ToolStripMenuItem10.Name = "ToolStripMenuItem10"
-        Me.ToolStripMenuItem10.Size = New System.Drawing.Size(149, 22)
-        Me.ToolStripMenuItem10.Text = "My IP Address"
+        Me.MyIPMenuItem.Name = "MyIPMenuItem"
+        Me.MyIPMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.MyIPMenuItem.Text = "My IP Address"
         '
         'ToolStripMenuItem11
         '
-        Me.ToolStripMenuItem11.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripSeparator1, Me.ToolStripMenuItem14})
+        Me.ToolStripMenuItem11.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripSeparator1, Me.AboutMenuItem})
         Me.ToolStripMenuItem11.Name = "ToolStripMenuItem11"
         Me.ToolStripMenuItem11.Size = New System.Drawing.Size(44, 20)
         Me.ToolStripMenuItem11.Text = "&Help"
@@ -2993,11 +2993,11 @@ Partial Class Manager
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(119, 6)
         '
-        'ToolStripMenuItem14
+        'AboutMenuItem
         '
-        Me.ToolStripMenuItem14.Name = "ToolStripMenuItem14"
-        Me.ToolStripMenuItem14.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripMenuItem14.Text = "&About..."
+        Me.AboutMenuItem.Name = "AboutMenuItem"
+        Me.AboutMenuItem.Size = New System.Drawing.Size(122, 22)
+        Me.AboutMenuItem.Text = "&About..."
         '
         'TimeLabel
         '

@@ -428,7 +428,7 @@ Partial Public Class Manager
             End If
         End If
 
-        ToolStripMenuItem4.Visible = ProgramOperation = viewMODES.EXPERT
+        WMXMenuItem.Visible = ProgramOperation = viewMODES.EXPERT
         RepeatCaption.Visible = ProgramOperation = viewMODES.EXPERT
         ' In EXPERT view the grid is shown even with zero table entries. Outside EXPERT it is
         ' hidden even when entries exist.

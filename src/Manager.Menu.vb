@@ -10,7 +10,7 @@ Partial Public Class Manager
     ''' <summary>
     ''' Cancelling the dialog leaves the loaded setup and the file name label unchanged.
     ''' </summary>
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub LoadSetupMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadSetupMenuItem.Click
         OpenFileDialog1.AddExtension = True
         OpenFileDialog1.DefaultExt = "rdax"
         OpenFileDialog1.Title = "Load Radio Setup Information"
@@ -35,7 +35,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub SaveSetupMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveSetupMenuItem.Click
         Try
             SaveSetup(CurrentRadio)
 
@@ -155,14 +155,14 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
+    Private Sub WMXMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WMXMenuItem.Click
         WMX.Show()
     End Sub
 
     ''' <summary>
     ''' Choosing Retry on any of the warnings still opens the update form. Cancel keeps it shut.
     ''' </summary>
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click
+    Private Sub UpdateFirmwareMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateFirmwareMenuItem.Click
         Dim GoForm1 As Boolean = False
         Dim GoForm2 As Boolean = False
         Try
@@ -212,7 +212,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
+    Private Sub ExitMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitMenuItem.Click
         Try
             Me.Close()
         Catch ex As Exception
@@ -220,7 +220,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click
+    Private Sub AboutMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         AboutBox1.Show()
     End Sub
 
@@ -333,25 +333,25 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub FileMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileMenu.Click
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_DropDownOpened(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.DropDownOpened
+    Private Sub FileMenu_DropDownOpened(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenu.DropDownOpened
         Try
             ' The item is looked up by name; if it is not in this menu, nothing changes.
-            If ToolStripMenuItem1.DropDownItems("ToolStripMenuItem5") Is Nothing Then Exit Sub
+            If FileMenu.DropDownItems("UpdateFirmwareMenuItem") Is Nothing Then Exit Sub
             If ProgramOperation = viewMODES.EXPERT Then
-                ToolStripMenuItem1.DropDownItems("ToolStripMenuItem5").Visible = True
+                FileMenu.DropDownItems("UpdateFirmwareMenuItem").Visible = True
             Else
-                ToolStripMenuItem1.DropDownItems("ToolStripMenuItem5").Visible = True
+                FileMenu.DropDownItems("UpdateFirmwareMenuItem").Visible = True
             End If
             ' Enabled follows the connection each time the menu opens, in line with the connection
             ' check in the update handler.
             If MyCommPipe.Connected Then
-                ToolStripMenuItem1.DropDownItems("ToolStripMenuItem5").Enabled = True
+                FileMenu.DropDownItems("UpdateFirmwareMenuItem").Enabled = True
             Else
-                ToolStripMenuItem1.DropDownItems("ToolStripMenuItem5").Enabled = False
+                FileMenu.DropDownItems("UpdateFirmwareMenuItem").Enabled = False
             End If
 
         Catch ex As Exception

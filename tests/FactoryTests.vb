@@ -129,7 +129,7 @@ Public Class FactoryTests
     Public Sub HelpAboutShowsNameAndVersion()
         Dim m = MainWindow()
         Dim a = OnUi(Function() WindowsApplication1.My.MyProject.Forms.AboutBox1)
-        OnUi(Sub() m.ToolStripMenuItem14.PerformClick())
+        OnUi(Sub() m.AboutMenuItem.PerformClick())
         Assert.True(OnUi(Function() a.Visible))
         Assert.Equal("Radio Manager.  Version " & Application.ProductVersion, OnUi(Function() a.AboutText.Text))
         OnUi(Sub() a.OKButton.PerformClick())

@@ -184,7 +184,7 @@ Public Class SetupFileTests
     <Fact>
     Public Sub SaveRadioSetupTellsWhenTheFileIsNotWritten()
         Dim m = MainWindow()
-        m.BeginInvoke(New Action(Sub() m.ToolStripMenuItem3.PerformClick()))
+        m.BeginInvoke(New Action(Sub() m.SaveSetupMenuItem.PerformClick()))
         WaitFor(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Text = m.SaveFileDialog1.Title))
         OnUi(Sub()
                  Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m.SaveFileDialog1)

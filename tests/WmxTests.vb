@@ -22,7 +22,7 @@ Public Class WmxTests
         Dim w = OnUi(Function()
                          ViewBefore = ProgramOperation
                          m.ExpertToolStripMenuItem.PerformClick()
-                         m.ToolStripMenuItem4.PerformClick()
+                         m.WMXMenuItem.PerformClick()
                          Return WindowsApplication1.My.MyProject.Forms.WMX
                      End Function)
         WaitFor(Function() w.Visible And w.SendButton.Enabled)
@@ -64,7 +64,7 @@ Public Class WmxTests
         Dim m = MainWindow()
         Dim w = OpenWmx()
         OnUi(Sub() m.BasicToolStripMenuItem.PerformClick())
-        Assert.False(OnUi(Function() m.ToolStripMenuItem4.Available))
+        Assert.False(OnUi(Function() m.WMXMenuItem.Available))
         OnUi(Sub() m.ExpertToolStripMenuItem.PerformClick())
         OnUi(Sub()
                  w.TXcommandButton.Checked = True
