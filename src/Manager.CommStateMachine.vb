@@ -729,7 +729,6 @@ Partial Public Class Manager
     Private Sub FreqCMS_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim MyTree As TreeView = FreqTree
-            Dim ParentContextMenu As ContextMenuStrip = DirectCast(e.ClickedItem.GetCurrentParent(), ContextMenuStrip)
             Dim myString As String = e.ClickedItem.Text()
             ' Only node index 2 takes the clicked item; it becomes the first letter of the item
             ' text, upper-cased.
@@ -749,7 +748,6 @@ Partial Public Class Manager
     Private Sub Bandwidth_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim MyTree As TreeView = FreqTree
-            Dim ParentContextMenu As ContextMenuStrip = DirectCast(e.ClickedItem.GetCurrentParent(), ContextMenuStrip)
             Dim myString As String = e.ClickedItem.Text()
             ' Any selected node takes the first letter of the clicked item, upper-cased. As with a
             ' typed frequency, the channel is marked and Update1 ticked, so Store sends it.
@@ -809,8 +807,6 @@ Partial Public Class Manager
         Try
             Dim msg As String = ""
             Dim arry As ArrayList
-            arry = New ArrayList
-            ' The ArrayList created above is replaced by the list returned here.
             arry = TelnetClient.FindMyIPv4List()
             ' The message lists the interface count, then one address per line.
             msg = "Interface count:" & arry.Count.ToString & vbCrLf

@@ -242,7 +242,7 @@ Partial Public Class Manager
             ' directly.
             If MyCommPipe.Connected = False Then Exit Sub
             PutInCommandQueue("OFF", "")
-            CurrentOperation = 5
+            CurrentOperation = CurrentOperations.Disconnecting
             Exit Sub
         Catch ex As Exception
 
@@ -325,7 +325,7 @@ Partial Public Class Manager
         Try
 
             If Me.TCPServerIP.SelectedIndex >= 0 Then
-                MyCommPipe.ServerAddrHint = CType(TCPServerIP.SelectedItem, String)
+                MyCommPipe.ServerAddrHint = TCPServerIP.SelectedItem
             End If
 
         Catch ex As Exception

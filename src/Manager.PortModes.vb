@@ -144,7 +144,7 @@ Partial Public Class Manager
         TerminalWindow.Text = ""
         ' Requiring focus means values loaded into the control from code never queue an AT$P. Only
         ' a user edit in command mode does.
-        If PowerCalibration.Focused And PowerCalibration.Enabled And MyCommPipe.Connected And ConnectedInCommandMode And ComState = 11 Then
+        If PowerCalibration.Focused And PowerCalibration.Enabled And MyCommPipe.Connected And ConnectedInCommandMode And ComState = ConnectionMachinestates.DoSearchCMCommandModeFound Then
             'put in the queue
             PutInCommandQueue("AT$P", PowerCalibration.Value)
 

@@ -286,7 +286,7 @@ Partial Public Class Manager
                 TerminalWindow.Clear()
                 ComState = ConnectionMachinestates.StartConnection
                 FlushQueue()
-                CurrentOperation = 4
+                CurrentOperation = CurrentOperations.Connecting
 
             Else
 
