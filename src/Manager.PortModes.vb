@@ -9,7 +9,7 @@ Partial Public Class Manager
     Private Sub GPSmode_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles GPSmode.SelectedIndexChanged
         Update10.Checked = True
     End Sub
-    Private Sub DataMute_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataMuteCheck.CheckedChanged
+    Private Sub DataMuteCheck_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataMuteCheck.CheckedChanged
         Update6.Checked = True
     End Sub
     ''' <summary>
@@ -64,7 +64,7 @@ Partial Public Class Manager
         End Try
 
     End Function
-    Private Sub StopBitsBox_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
+    Private Sub StopBitsUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StopBitsUD.ValueChanged
 
         Update3.Checked = True
     End Sub
@@ -115,7 +115,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub NMEAinterval_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMEArateUD.ValueChanged
+    Private Sub NMEArateUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles NMEArateUD.ValueChanged
         Try
             ' With no radio loaded nothing is stored and Update5 stays as it was.
             If CurrentRadio Is Nothing Then Exit Sub
@@ -144,7 +144,7 @@ Partial Public Class Manager
         TerminalWindow.Text = ""
         ' Requiring focus means values loaded into the control from code never queue an AT$P. Only
         ' a user edit in command mode does.
-        If PowerCalibration.Focused And PowerCalibration.Enabled And MyCommPipe.Connected And ConnectedInCommandMode And ComState = 11 Then
+        If PowerCalibration.Focused And PowerCalibration.Enabled And MyCommPipe.Connected And ConnectedInCommandMode And ComState = ConnectionMachinestates.DoSearchCMCommandModeFound Then
             'put in the queue
             PutInCommandQueue("AT$P", PowerCalibration.Value)
 
@@ -159,7 +159,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ConfgureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfigureTCPIPConnectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
     End Sub
     Private Sub ComPortList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComPortList.SelectedIndexChanged
@@ -472,7 +472,7 @@ Partial Public Class Manager
         Update2.Checked = True
     End Sub
 
-    Private Sub Button10_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+    Private Sub Minus70dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.Click
         ' Needs Shift held and a connected pipe. Nothing is queued while the transmitter is keyed.
         If My.Computer.Keyboard.ShiftKeyDown Then
             If MyCommPipe.Connected() Then
@@ -482,7 +482,7 @@ Partial Public Class Manager
         End If
     End Sub
 
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+    Private Sub Minus100dBmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.Click
         If My.Computer.Keyboard.ShiftKeyDown Then
             If MyCommPipe.Connected() Then
                 If RadioIsTransmitting Then Exit Sub
@@ -517,14 +517,14 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button10_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button10.DoubleClick
+    Private Sub Minus70dBmButton_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Minus70dBmButton.DoubleClick
 
     End Sub
-    Private Sub Button11_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button11.DoubleClick
+    Private Sub Minus100dBmButton_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Minus100dBmButton.DoubleClick
 
     End Sub
 
-    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+    Private Sub TechTableButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechTableButton.Click
         DefaultValues.Show()
 
 
@@ -560,7 +560,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+    Private Sub TXpreambleButton_Click(sender As Object, e As EventArgs) Handles TXpreambleButton.Click
         If MyCommPipe.Connected() Then
             PutInCommandQueue("ATTD", "8")
             ' Marks the radio as keyed, which blocks the Shift-click commands until it is cleared,
@@ -617,7 +617,7 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+    Private Sub SendAllButton_Click(sender As Object, e As EventArgs) Handles SendAllButton.Click
         'this is supposed to be a forced frequency group setting
         StoreFrequencies(True)
     End Sub
@@ -634,11 +634,11 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles CH4button.Click
+    Private Sub CH4button_Click(sender As Object, e As EventArgs) Handles CH4button.Click
         TestChannel.Value = 4
     End Sub
 
-    Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Ch5button.Click
+    Private Sub Ch5button_Click(sender As Object, e As EventArgs) Handles Ch5button.Click
         TestChannel.Value = 5
     End Sub
 

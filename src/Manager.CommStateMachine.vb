@@ -170,7 +170,7 @@ Partial Public Class Manager
                 ' overrides the timeout state.
                 If NewComms.Response = RadioResponses.GotOK Then
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ComState = ConnectionMachinestates.SearchCMSearchCommandModeNoOK
                         ComTimer = 0.0
                     Catch ex As Exception
@@ -236,7 +236,7 @@ Partial Public Class Manager
 
                 If NewComms.Response = RadioResponses.GotOK Then ' See if we got the "OK" from the radio
                     Try
-                        ProcessRadioReponses()
+                        ProcessRadioResponses()
                         ClearMyComData()
                         ' These are the first commands queued once command mode is found.
                         ' DoSearchCMCommandModeFound sends them one per pass.
@@ -531,7 +531,7 @@ Partial Public Class Manager
                 End If
 
             Case ConnectionMachinestates.RadioCommandQueue1_GetOK
-                ProcessRadioReponses()
+                ProcessRadioResponses()
                 ComState = ConnectionMachinestates.DoSearchCMCommandModeFound
                 ' Resetting ComTimer here restarts the idle time used for the ATVR keep-alive.
                 ComTimer = 0.0
@@ -729,7 +729,6 @@ Partial Public Class Manager
     Private Sub FreqCMS_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim MyTree As TreeView = FreqTree
-            Dim ParentContextMenu As ContextMenuStrip = DirectCast(e.ClickedItem.GetCurrentParent(), ContextMenuStrip)
             Dim myString As String = e.ClickedItem.Text()
             ' Only node index 2 takes the clicked item; it becomes the first letter of the item
             ' text, upper-cased.
@@ -749,7 +748,6 @@ Partial Public Class Manager
     Private Sub Bandwidth_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs)
         Try
             Dim MyTree As TreeView = FreqTree
-            Dim ParentContextMenu As ContextMenuStrip = DirectCast(e.ClickedItem.GetCurrentParent(), ContextMenuStrip)
             Dim myString As String = e.ClickedItem.Text()
             ' Any selected node takes the first letter of the clicked item, upper-cased. As with a
             ' typed frequency, the channel is marked and Update1 ticked, so Store sends it.
@@ -791,12 +789,12 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem9.Click
+    Private Sub ExpertMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ExpertMenuItem.Click
         ProgramOperation = viewMODES.EXPERT
         ChangeProgramMode()
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem8.Click
+    Private Sub BasicMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles BasicMenuItem.Click
         ProgramOperation = viewMODES.BASIC
         ChangeProgramMode()
         Label30.Visible = True
@@ -804,13 +802,11 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub ToolStripMenuItem10_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem10.Click
+    Private Sub MyIPMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MyIPMenuItem.Click
         'Checks and reports on the inteaface(s) resources
         Try
             Dim msg As String = ""
             Dim arry As ArrayList
-            arry = New ArrayList
-            ' The ArrayList created above is replaced by the list returned here.
             arry = TelnetClient.FindMyIPv4List()
             ' The message lists the interface count, then one address per line.
             msg = "Interface count:" & arry.Count.ToString & vbCrLf
