@@ -18,7 +18,7 @@ Public Class TornetoModel
     Public ComPorts As List(Of SerialComPort)  ' holds multiple com ports.
     Public Features As List(Of Feature)  ' holds values that can not be linked directly to a UI object property.
     Public OTAbaud As FeatureSetting ' over the air data rate if radio supports variable data rate.
-    Public Repeater As RepeaterSetting  ' cls class has a repeater table with entries
+    Public Repeater As RepeaterSetting  ' holds the repeater table with its entries
     Public Channel As IntegerFeature
     Public Crypto As FeatureSetting
     Public SleepModes As FeatureSetting
