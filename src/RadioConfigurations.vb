@@ -336,7 +336,7 @@ Module RadioConfigurations
         radio.OTAbaud.Add("9", "2000 2L")
         radio.OTAbaud.Add("10", "14400 4L")
 
-        radio.GPSfeatures = New GPSparamters
+        radio.GPSfeatures = New GPSparameters
         ' Default key "2" is the "RavTrack PC/Base" entry added below. Entries are added after the
         ' default is set, and the key values are not contiguous.
         radio.GPSfeatures.GPSmodes = New FeatureSetting("GPS", "2", False)
@@ -746,7 +746,7 @@ Module RadioConfigurations
             radio.ComPorts.Add(port)
             bd = New BaudRateType
 
-            radio.GPSfeatures = New GPSparamters
+            radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.
             radio.GPSfeatures.GPSmodes = New FeatureSetting("GPS", "15", False)
             radio.GPSfeatures.GPSmodes.Expert = False
@@ -966,7 +966,7 @@ Module RadioConfigurations
             radio.ComPorts.Add(port)
             bd = New BaudRateType
 
-            radio.GPSfeatures = New GPSparamters
+            radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.
             radio.GPSfeatures.GPSmodes = New FeatureSetting("GPS", "15", False)
             radio.GPSfeatures.GPSmodes.Expert = False
@@ -1194,7 +1194,7 @@ Module RadioConfigurations
             radio.ComPorts.Add(port)
             bd = New BaudRateType
 
-            radio.GPSfeatures = New GPSparamters
+            radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.
             radio.GPSfeatures.GPSmodes = New FeatureSetting("GPS", "15", False)
             radio.GPSfeatures.GPSmodes.Expert = False

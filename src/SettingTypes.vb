@@ -765,7 +765,7 @@ Public Class DigitalBit
 
 End Class
 
-Public Class GPSparamters
+Public Class GPSparameters
     Public GPSmodes As FeatureSetting
     Public WPTprefix As Feature
     Public NMEAout As Feature
@@ -785,7 +785,7 @@ Public Class GPSparamters
     Friend TrigPol As Integer = 0
     Friend TrigEx As Integer = 0
 
-    Sub Copy(ByRef inf As GPSparamters)
+    Sub Copy(ByRef inf As GPSparameters)
         Dim bit As DigitalBit
         Dim bt As DigitalBit
         Dim i As Integer = 0

@@ -24,7 +24,7 @@ Public Class TornetoModel
     Public SleepModes As FeatureSetting
     Public LEDmodes As FeatureSetting
     Public CDthreshold As IntegerFeature
-    Public GPSfeatures As GPSparamters
+    Public GPSfeatures As GPSparameters
     Public TDMAsettings As TDMAparameters
     Public MyID As HexSetting
     Public TOID As HexSetting
