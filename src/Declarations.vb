@@ -151,8 +151,8 @@ Public Module Declarations
     Public Const maxSERIALRATES As Integer = 20
     Public Const maxOTARATES As Integer = 20
     Public Const maxTRIGBITS As Integer = 16
-    Public Const FileExtenstion As String = "rdax"
-    Public Const FileExtenstion_Old As String = "rdat"
+    Public Const FileExtension As String = "rdax"
+    Public Const FileExtension_Old As String = "rdat"
 
     Public Const MaxComPortTries As Integer = 3
     Public Const MAX_TERMINAL_CHARS As Integer = 10000 'The terminal windows can only contain this many chars
@@ -167,8 +167,8 @@ Public Module Declarations
     Public Const PASS_WAIT As Double = 0.5
     Public Const MAX_PASS_WAIT As Integer = 30
     Public Const ENTERED_PASS_WAIT As Double = 1.5
-    Public Const COMAND_WAIT As Double = 1.5
-    Public Const COMAND_WAIT_PING As Integer = 5
+    Public Const COMMAND_WAIT As Double = 1.5
+    Public Const COMMAND_WAIT_PING As Integer = 5
     Public Const maxQUEUE As Integer = maxCOMMANDLINES
     Public Const TX_TIME_MAX As Integer = 20
     Public Const TCPCLIENT_TXT As String = "TCP Client"
