@@ -833,7 +833,7 @@ Module Subs
 
         ' The CX < 200 bound stops the scan at slot 200. When slots 1 to 199 are all taken, the
         ' new entry is written into slot 200 whether or not that slot already holds one.
-        Do While CommandQueue(CX).EntryInQueue And CX < 200
+        Do While CommandQueue(CX).EntryInQueue And CX < maxQUEUE
             CX = CX + 1
 
         Loop
@@ -851,7 +851,7 @@ Module Subs
         Dim CX As Integer
 
 
-        For CX = 1 To 200
+        For CX = 1 To maxQUEUE
             CommandQueue(CX).EntryInQueue = False
             CommandQueue(CX).CommandToSend = ""
             CommandQueue(CX).ParameterToSend = ""
@@ -870,7 +870,7 @@ Module Subs
         Dim DX As Integer
         Dim CX As Integer
 
-        For DX = 1 To 199
+        For DX = 1 To maxQUEUE - 1
             CommandQueue(DX) = CommandQueue(DX + 1)
 
             ' CX ends as the highest occupied slot after the shift and becomes the displayed size.
@@ -878,10 +878,10 @@ Module Subs
             If CommandQueue(DX).EntryInQueue = True Then CX = DX
         Next
 
-        CommandQueue(200).EntryInQueue = False
-        CommandQueue(200).CommandToSend = ""
-        CommandQueue(200).ParameterToSend = ""
-        CommandQueue(200).Status = RadioResponses.NothingYet
+        CommandQueue(maxQUEUE).EntryInQueue = False
+        CommandQueue(maxQUEUE).CommandToSend = ""
+        CommandQueue(maxQUEUE).ParameterToSend = ""
+        CommandQueue(maxQUEUE).Status = RadioResponses.NothingYet
         Manager.QueueSize.Text = Str(CX)
     End Sub
 
@@ -902,7 +902,7 @@ Module Subs
         NewComms.Response = RadioResponses.NothingYet
         NewComms.GotPASSprompt = False
 
-        For CX = 0 To 200
+        For CX = 0 To maxCOMMANDLINES
             Lines(CX) = ""
         Next
 
@@ -922,7 +922,7 @@ Module Subs
 
         TotalLines = NewComms.TotalLines 'this is the number of lines in the repeater table
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 
@@ -971,7 +971,7 @@ Module Subs
         RPRstart = -1
         RPRend = -1
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 
@@ -1178,7 +1178,7 @@ Module Subs
 
         TotalLines = NewComms.TotalLines
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 

@@ -47,7 +47,7 @@ Public Class TornetoModel
     Friend MinBootRev As String = ""
     Friend IFprogrammable As Boolean = False
     Friend CommandBAND As String = "BAND"
-    Private MAXFRQ As Integer = 99
+    Private MAXFRQ As Integer = maxCHANNELS
     ''' <summary>
     ''' Only RepeterEnabled is created here, with command "ATXR". Every other setting object stays
     ''' Nothing until a model definition fills it in.
