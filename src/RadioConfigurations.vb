@@ -227,15 +227,13 @@ Module RadioConfigurations
         radio.Crypto.Add("1", "AES")
 
         radio.TDMAsettings = New TDMAparameters
-        ' CInt on a string converts at run time, so "100" becomes 100. A non-numeric string here
-        ' would throw InvalidCastException.
-        radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", CInt("100"), True, _
+        radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", 100, True, _
                                                   "TDMA Slot Time", 10, 1000)
-        radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", CInt("1"), True, _
+        radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", 1, True, _
                                                       "TDMA Slot Qty", 1, 99, "B22")
-        radio.TDMAsettings.EpochTime = New Feature("TDMATIME", CInt("10"), False, _
+        radio.TDMAsettings.EpochTime = New Feature("TDMATIME", 10, False, _
                                                        "TDMA Epoch Time", 1, 3659)
-        radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", CInt("1"), False, _
+        radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", 1, False, _
                                                     "My Slot Number", 1, 3659, "B23")
         radio.SingleHop = New BinaryFeature("ATHX", False, True, "Single Hop Repeat")
         radio.RepeaterDelay = New IntegerFeature("ATXT", 0, True, "Repeater Delay", 0, 1000)
@@ -643,10 +641,10 @@ Module RadioConfigurations
             radio.TDMAsettings = New TDMAparameters
             ' Defaults sit inside their ranges: slot time 100 in 10 to 9999, one slot, epoch 10,
             ' slot 1.
-            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", CInt("100"), True, "TDMA Slot Time", 10, 9999)
-            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", CInt("1"), True, "TDMA Slot Qty", 1, 9999)
-            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", CInt("10"), True, "TDMA Epoch Time", 1, 9999)
-            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", CInt("1"), False, "TDMA Slot Number", 1, 32000, "B23")
+            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", 100, True, "TDMA Slot Time", 10, 9999)
+            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", 1, True, "TDMA Slot Qty", 1, 9999)
+            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", 10, True, "TDMA Epoch Time", 1, 9999)
+            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", 1, False, "TDMA Slot Number", 1, 32000, "B23")
 
 
             radio.CommandIFBW = "ATBW"
@@ -873,10 +871,10 @@ Module RadioConfigurations
             radio.CommandModeTimeout = New IntegerFeature("ATCT", 60000, True, "Command mode Timeout", 100, 120000)
 
             radio.TDMAsettings = New TDMAparameters
-            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", CInt("100"), True, "TDMA Slot Time", 10, 9999)
-            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", CInt("1"), True, "TDMA Slot Qty", 1, 9999)
-            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", CInt("10"), True, "TDMA Epoch Time", 1, 9999)
-            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", CInt("1"), False, "TDMA Slot Number", 1, 32000, "B23")
+            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", 100, True, "TDMA Slot Time", 10, 9999)
+            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", 1, True, "TDMA Slot Qty", 1, 9999)
+            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", 10, True, "TDMA Epoch Time", 1, 9999)
+            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", 1, False, "TDMA Slot Number", 1, 32000, "B23")
 
             radio.CommandIFBW = "ATBW"
             radio.IFprogrammable = True
@@ -1093,13 +1091,13 @@ Module RadioConfigurations
             radio.CommandModeTimeout = New IntegerFeature("ATCT", 60000, True, "Command mode Timeout", 100, 120000)
 
             radio.TDMAsettings = New TDMAparameters
-            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", CInt("100"), True, _
+            radio.TDMAsettings.SlotTime = New Feature("SLOTTIME", 100, True, _
                                                       "TDMA Slot Time", 10, 9999)
-            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", CInt("1"), True, _
+            radio.TDMAsettings.SlotQuantity = New Feature("SLOTQTY", 1, True, _
                                                           "TDMA Slot Qty", 1, 9999)
-            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", CInt("10"), True, _
+            radio.TDMAsettings.EpochTime = New Feature("TDMATIME", 10, True, _
                                                        "TDMA Epoch Time", 1, 9999)
-            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", CInt("1"), _
+            radio.TDMAsettings.SlotNumber = New Feature("SLOTNUM", 1, _
                                                         False, "TDMA Slot Number", 1, 32000, "B23")
 
 

@@ -607,9 +607,9 @@ Public Class BinMaskedSetting
                     bl = sender.selecteditem
                     Dim ini As Integer = CLB.SelectedIndex
                     If CLB.GetItemCheckState(ini) = CheckState.Checked Then
-                        bl.Value = CBool("1")
+                        bl.Value = True
                     Else
-                        bl.Value = CBool("0")
+                        bl.Value = False
                     End If
                 End If
                 ComputeMask()
