@@ -25,7 +25,6 @@ Public Module INIsubs
 
 
     Public Sub SaveConfig(ByVal ConfigFile As String)
-        Dim R As Boolean = True
 
         Try
             ' File number 2 is shared with LoadConfig, which closes it first. Each line is written
@@ -110,12 +109,10 @@ Public Module INIsubs
     ' loads the startup settings
     Public Sub LoadConfig(ByVal ConfigFile As String)
         Dim AL As String = ""
-        Dim R As Boolean, i, q As Integer
+        Dim i, q As Integer
 
         ' Releases file number 2 in case an earlier open was left unclosed.
         FileClose(2)
-
-        R = True
 
         Try
             FileOpen(2, ConfigFile, OpenMode.Input)  ' open the .ini disk file
@@ -207,7 +204,7 @@ Public Module INIsubs
     End Function
 
     Public Function GetCSWord(ByVal s As String, ByVal Indx As Integer) As Object   ' extract a word from a comma delimited string
-        Dim I, X, CNT, A, B As Integer
+        Dim I, X, CNT, B As Integer
         Dim DL As String = ""
 
         s = Trim(s)

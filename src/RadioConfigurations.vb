@@ -697,7 +697,6 @@ Module RadioConfigurations
             radio.OTAbaud.Add("9", "2000 2L")
             radio.OTAbaud.Add("10", "14400 4L")
 
-            Dim bd As BaudRateType
             Dim port As New SerialComPort
             ' This port has no CTS threshold. Code that reads port settings must accept Nothing
             ' here, unlike the modem profiles.
@@ -742,7 +741,6 @@ Module RadioConfigurations
             port.BaudRate.Add("7", "115200")
             radio.ComPorts.Add(port)
             radio.ComPorts.Add(port)
-            bd = New BaudRateType
 
             radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.
@@ -920,7 +918,6 @@ Module RadioConfigurations
             radio.OTAbaud.Add("8", "9600 4L")
             radio.OTAbaud.Add("9", "2000 2L")
             radio.OTAbaud.Add("10", "14400 4L")
-            Dim bd As BaudRateType
             Dim port As New SerialComPort
             port.Descr = "Front panel serial port"
             port.StopBits = New IntegerFeature("ATNS", 1, False, "Num of Stop Bits", 1, 2)
@@ -962,7 +959,6 @@ Module RadioConfigurations
             port.BaudRate.Add("7", "115200")
             radio.ComPorts.Add(port)
             radio.ComPorts.Add(port)
-            bd = New BaudRateType
 
             radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.
@@ -1148,7 +1144,6 @@ Module RadioConfigurations
             radio.OTAbaud.Add("8", "9600 4L")
             radio.OTAbaud.Add("9", "2000 2L")
             radio.OTAbaud.Add("10", "14400 4L")
-            Dim bd As BaudRateType
             Dim port As New SerialComPort
             port.Descr = "Front panel serial port"
             port.StopBits = New IntegerFeature("ATNS", 1, False, "Num of Stop Bits", 1, 2)
@@ -1190,7 +1185,6 @@ Module RadioConfigurations
             port.BaudRate.Add("7", "115200")
             radio.ComPorts.Add(port)
             radio.ComPorts.Add(port)
-            bd = New BaudRateType
 
             radio.GPSfeatures = New GPSparameters
             ' Default key "15" is the entry labelled "Atlas SM" added below.

@@ -28,7 +28,6 @@ Public Class RepeaterSetting
         Try
             Dim rTL As New RepeaterTableLine(E1, E2, E3, E4)
             TableEntries.Add(rTL)
-            rTL = Nothing
         Catch ex As Exception
         End Try
     End Sub

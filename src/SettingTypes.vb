@@ -558,9 +558,6 @@ Public Class BinMaskedSetting
     End Sub
 
     Public Sub UpdateCLB()
-        Dim lv As Integer = 0
-        Dim C As Integer = 0
-        Dim T As String
         Dim a As BinaryFeature
         Dim BF As BinaryFeature
         Try
@@ -573,7 +570,6 @@ Public Class BinMaskedSetting
                             ' so features that share a description all drive the same row, and the
                             ' last one in BitList wins.
                             BF = CType(MyCheckListbox.Items(i), BinaryFeature)
-                            T = BF.Descr
                             If a.Descr = BF.Descr Then
                                 If a.Value Then
                                     MyCheckListbox.SetItemCheckState(i, System.Windows.Forms.CheckState.Checked)
@@ -597,7 +593,6 @@ Public Class BinMaskedSetting
     End Property
 
     Public Sub SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim c As Integer = 0
         Dim bl As BinaryFeature
         Try
             If TypeOf sender Is System.Windows.Forms.CheckedListBox Then

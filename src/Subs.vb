@@ -915,8 +915,6 @@ Module Subs
         Dim ID As Integer
         Dim Entry As String
         Dim ErrCX As Integer
-        Dim LineLen As Integer
-        Dim EntryStart As Integer
         Dim TotalLines As Integer
         Dim CX As Integer
 
@@ -927,7 +925,6 @@ Module Subs
         End If
 
         For CX = 1 To TotalLines
-            LineLen = Len(Lines(CX)) 'Length of line in LINES array
             Lines(CX) = UCase(Trim(Lines(CX)))
             ErrCX = InStr(Lines(CX), "ENTRY")
 
@@ -956,9 +953,7 @@ Module Subs
     ''' count.
     ''' </summary>
     Public Sub ParseRPRresponse(ByRef FromID As Integer, ByRef RPRtext As String)
-        Dim LineLen As Integer
         Dim CX As Integer
-        Dim Status As Integer
         Dim StopI As Integer
         Dim TotalLines As Integer
         Dim WorkingText As String
@@ -976,7 +971,6 @@ Module Subs
         End If
 
         For CX = 1 To TotalLines
-            LineLen = Len(Lines(CX)) 'Length of line in LINES array
             Lines(CX) = UCase(Trim(Lines(CX)))
 
 
@@ -1105,8 +1099,6 @@ Module Subs
                         Return True
                     End If
 
-                    Dim ID As Integer
-                    ID = 1
                     For Each RTL In CurrentRadio.Repeater.TableEntries
                         If RTL.FromID <> "0000" Then
                             Return True
@@ -1338,7 +1330,6 @@ Module Subs
 
     Public Function StringToDouble(ByRef s As String) As Double
         Dim rVal As Double
-        Dim rString As String
 
         rVal = 0.0#
 
@@ -1358,7 +1349,6 @@ Module Subs
     ''' </summary>
     Public Function StringToInt(ByRef s As String) As Integer
         Dim rVal As Integer
-        Dim rString As String
 
         rVal = 0
 
@@ -1411,21 +1401,15 @@ Module Subs
     ''' gives 44 (2C), then 300 \ 256 gives 1, so the result is "12C"; 200 gives "C8".
     ''' </summary>
     Public Function IntToHex(ByVal ival As Integer) As String
-        Dim BArr As Object
         Dim Hex1 As String
         Dim BW As Byte
         Dim temp As Integer
-        Dim Maxix As Integer
-        Dim ix As Integer
-        Dim power As Integer
-        Dim tempval As Integer
         Hex1 = ""
 
         If ival = 0 Then
             Return "0"
         End If
 
-        tempval = 0
         Try
             Do Until ival = 0
                 temp = ival Mod 256

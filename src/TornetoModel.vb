@@ -69,7 +69,6 @@ Public Class TornetoModel
         Dim i As Integer
         Dim ex As Exception
         Dim st As SerialComPort
-        Dim j As Integer
         Dim err1 As Exception
         Dim inf As Feature
         Dim xp As Feature
@@ -145,8 +144,7 @@ Public Class TornetoModel
         ' Only the first com port is merged, and other ports keep their values. rm.ComPorts must
         ' hold at least one entry, because Item(0) is read outside the Try.
         If Not rm.ComPorts Is Nothing And Not ComPorts Is Nothing Then
-            j = 0
-            st = rm.ComPorts.Item(j)
+            st = rm.ComPorts.Item(0)
             ' If an exception occurs partway, the fields copied before it stay copied and the rest
             ' are skipped.
             Try
