@@ -1256,7 +1256,7 @@ Module Subs
 
     End Function
 
-    Public Function IsTrue(ByVal V As Boolean) As Integer
+    Public Function BoolToInt(ByVal V As Boolean) As Integer
 
         If V = True Then
             Return 1

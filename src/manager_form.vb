@@ -195,7 +195,7 @@ Partial Public Class Manager
 
         PutInCommandQueue(CurrentRadio.ListenID)
 
-        Dim s As String = IsTrue(BCLcheck.Checked)
+        Dim s As String = BoolToInt(BCLcheck.Checked)
 
         PutInCommandQueue(CurrentRadio.BusyChanLock)
 
@@ -273,7 +273,7 @@ Partial Public Class Manager
         If CurrentRadio.GPSfeatures IsNot Nothing Then
 
             PutInCommandQueue(CurrentRadio.GPSfeatures.WPTprefix, WPLPrefix.Text)
-            Dim s As String = Str(IsTrue(CurrentRadio.GPSfeatures.NMEAout.Value))
+            Dim s As String = Str(BoolToInt(CurrentRadio.GPSfeatures.NMEAout.Value))
             PutInCommandQueue(CurrentRadio.GPSfeatures.NMEAout, s)
             PutInCommandQueue(CurrentRadio.GPSfeatures.NMEArate, NMEArateUD.Value.ToString)
             PutInCommandQueue(CurrentRadio.GPSfeatures.NMEAmask, CurrentRadio.GPSfeatures.NMEAmask.Value.ToString)
