@@ -63,21 +63,21 @@ Public Class DefaultValues
 
         Else
             param = dgr.Cells("Parameter").Value
-            Dim junk As String
+            Dim sendText As String
             Dim temp As Integer
             'Handle strings
             temp = InStr(param, "\r")
             If temp > 0 Then
-                junk = Microsoft.VisualBasic.Left(param, temp - 1) & Chr(13) & Mid(param, temp + 2)
+                sendText = Microsoft.VisualBasic.Left(param, temp - 1) & Chr(13) & Mid(param, temp + 2)
             Else
-                junk = param
+                sendText = param
             End If
-            temp = InStr(junk, "\n")
+            temp = InStr(sendText, "\n")
             If temp > 0 Then
-                junk = Microsoft.VisualBasic.Left(junk, temp - 1) & Chr(10) & Mid(junk, temp + 2)
+                sendText = Microsoft.VisualBasic.Left(sendText, temp - 1) & Chr(10) & Mid(sendText, temp + 2)
             End If
 
-            Manager.MyCommPipe.Write(junk)
+            Manager.MyCommPipe.Write(sendText)
             Manager.TerminalWindow.SelectionStart = Manager.TerminalWindow.Text.Length
         End If
     End Sub

@@ -24,9 +24,9 @@ Public Class RepeaterSetting
     ''' Argument order is from ID, from mask, to ID, to mask, which is the order the
     ''' RepeaterTableLine constructor takes.
     ''' </summary>
-    Public Sub AddEntry(ByVal E1 As String, ByVal E2 As String, ByVal E3 As String, ByVal E4 As String)
+    Public Sub AddEntry(ByVal fromId As String, ByVal fromMask As String, ByVal toId As String, ByVal toMask As String)
         Try
-            Dim rTL As New RepeaterTableLine(E1, E2, E3, E4)
+            Dim rTL As New RepeaterTableLine(fromId, fromMask, toId, toMask)
             TableEntries.Add(rTL)
         Catch ex As Exception
         End Try

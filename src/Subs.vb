@@ -1,6 +1,6 @@
 Module Subs
     Public Sub ReadAllSettings(ByVal TheModelNumber As Integer)
-        Dim DoNextString As Object
+        Dim NextSetting As Object
         Dim TheFrequency As Frequency
 
 
@@ -47,12 +47,12 @@ Module Subs
         ' TheList starts as Nothing. GetListOfCommands has to set it, or the For Each below
         ' throws.
         CurrentRadio.GetListOfCommands(TheList)
-        For Each DoNextString In TheList
-            If Not DoNextString Is Nothing Then
-                ' DoNextString is typed Object, so the overload is chosen at run time from the
+        For Each NextSetting In TheList
+            If Not NextSetting Is Nothing Then
+                ' NextSetting is typed Object, so the overload is chosen at run time from the
                 ' entry's actual type. Each setting type then applies its own version and expert
                 ' checks.
-                PutInCommandQueue(DoNextString, "")
+                PutInCommandQueue(NextSetting, "")
             End If
         Next
         ' The trigger masks are not in the command list. TRIGBITS goes first, because its reply
@@ -1164,7 +1164,7 @@ Module Subs
         Dim workstring As String
         Dim LineLen As Integer
         Dim ErrCX As Integer
-        Dim CMDchannelStart As Integer
+        Dim ChannelNum As Integer
         Dim Fvar As Frequency
         Dim CX As Integer
 
@@ -1181,10 +1181,10 @@ Module Subs
 
             If ErrCX > 0 Then 'can't use "FIND" due to "EEPROM FAIL" etc.
                 ' Val reads the two characters after "CH", so "CH05" and "CH5 " both give 5.
-                CMDchannelStart = (Val(Mid(Lines(CX), ErrCX + 2, 2))) 'get channel number
+                ChannelNum = (Val(Mid(Lines(CX), ErrCX + 2, 2))) 'get channel number
 
                 Fvar = Nothing
-                CurrentRadio.GetFrequency(CMDchannelStart, Fvar)
+                CurrentRadio.GetFrequency(ChannelNum, Fvar)
 
                 If Not Fvar Is Nothing Then
                     ErrCX = InStr(Lines(CX), "TX=")
@@ -1464,7 +1464,7 @@ Module Subs
     ''' features are offered until a firmware version is known. An exception returns False.
     ''' </summary>
     Public Function VersionIsAtLeast(ByVal MinVer As String) As Boolean
-        Dim box1str As String
+        Dim VersionText As String
 
         Try
 
@@ -1472,9 +1472,9 @@ Module Subs
                 Return True
             End If
 
-            box1str = Trim(UCase(Manager.VersionBox.Text))
+            VersionText = Trim(UCase(Manager.VersionBox.Text))
 
-            If box1str.Trim.Length = 0 Then
+            If VersionText.Trim.Length = 0 Then
                 Return True
             End If
 
@@ -1482,7 +1482,7 @@ Module Subs
                 Return True
             End If
 
-            Return VersionIsAtLeast(box1str, MinVer)
+            Return VersionIsAtLeast(VersionText, MinVer)
 
 
         Catch ex As Exception
@@ -1496,7 +1496,7 @@ Module Subs
     ''' </summary>
     Public Function VersionIsAtLeast(ByRef CheckedVer As String, ByRef MinVer As String) As Boolean
         Dim firm As Char
-        Dim tempint As Integer
+        Dim firmint As Integer
         Dim minfirm As Char
         Dim minint As Integer
 
@@ -1516,9 +1516,9 @@ Module Subs
 
             Try
                 ' Val stops at the first non-digit, so "B10A" counts as 10.
-                tempint = Val(Right(CheckedVer, Len(CheckedVer) - 1))
+                firmint = Val(Right(CheckedVer, Len(CheckedVer) - 1))
             Catch ex As Exception
-                tempint = 99
+                firmint = 99
                 firm = "Z"c
             End Try
 
@@ -1530,7 +1530,7 @@ Module Subs
 
             If firm > minfirm Then
                 VersionIsAtLeast = True
-            ElseIf firm = minfirm And tempint >= minint Then
+            ElseIf firm = minfirm And firmint >= minint Then
                 VersionIsAtLeast = True
             Else
                 VersionIsAtLeast = False
