@@ -11,7 +11,7 @@ Module MainSubs
 
 
     ' input:   a string that is the radio model number(exact had better match)
-    ' output:  The an object type of clsRadioModel type
+    ' output:  the TornetoModel with that model number, or else the first one
     Public Function GetRadioModel(ByRef modl As String) As TornetoModel
         Try
             For Each Km As TornetoModel In MyRadios

@@ -51,7 +51,7 @@ Public Class SetupFileTests
         r.SerialNumber.Value = "SN42"
         r.Channels(2).TXfreq = 151.25
         r.Repeater.TableEntries(1).FromID = "12AB"
-        ' A rebuild shows Repeater.Enabled on the check box bound to RepeterEnabled (one setting under two names, issue 4).
+        ' A rebuild shows Repeater.Enabled on the check box bound to RepeterEnabled (one setting under two names).
         r.Repeater.Enabled = r.RepeterEnabled.Value
         If r.GPSfeatures IsNot Nothing Then r.GPSfeatures.TrigBits(0).value = BITFUNCTION.EXCEPTION
     End Sub
