@@ -1270,39 +1270,32 @@ Module Subs
     ''' and the repeater tip is chosen by the mode at this call.
     ''' </summary>
     Public Sub LoadToolTips()
-        Dim ManF As Manager
-
-        ManF = Manager
-
         mytip = New System.Windows.Forms.ToolTip
         mytip.Active = True
-        mytip.SetToolTip(ManF.StatusTextTop, ErrorLog)
-        mytip.SetToolTip(ManF.OTABaudList, "Preferred Settings: " & vbCr & "Narrow Band: 4800 2L" & vbCr & "Wide Band: 9600 2L")
-        mytip.SetToolTip(ManF.SlotTimeBox, "All radios in your system should have the same SLOTTIME setting.")
-        mytip.SetToolTip(ManF.BCLcheck, "Busy Channel Lock-Out stops the transmitter from keying on a busy channel.")
-        mytip.SetToolTip(ManF.MyIDBox, "The ID of the radio you are configuring.")
-        mytip.SetToolTip(ManF.TOIDbox, "The ID of the other radio this one will send data to.")
-        mytip.SetToolTip(ManF.AddrMask, "The Address Mask. **** causes unit to ignore addresses and receive everything.")
-        mytip.SetToolTip(ManF.IOModeCombo, "The I/O type on the product. Not all versions support all I/O types.")
-        mytip.SetToolTip(ManF.PowerOutputSetting, "Power output setting.  Use a wattmeter to set the desired power level. 100=full power.")
-        mytip.SetToolTip(ManF.SerTimeout, "The no-activity time in milliseconds that will cause the transmitter to key and send data in the radio's buffer.")
-        mytip.SetToolTip(ManF.GPSmode, "The general operation mode for the -GX product.")
-        mytip.SetToolTip(ManF.GroupNum, "Group numbering only supported in firmware C10 and higher.")
-        mytip.SetToolTip(ManF.ChannelNumber, "The channel number of the frequency to use.")
-        mytip.SetToolTip(ManF.RXallButton, "Radio will receive all messages for any ID.")
-        mytip.SetToolTip(ManF.RXmeButton, "Radio will only receive messages sent with a TOID matching this unit's ID.")
-        mytip.SetToolTip(ManF.Serial1BaudList, "The Baud Rate of the RS-232 serial port. This must be configured AFTER the GPS mode is programmed if you want to change it from the default baudrate.")
-        mytip.SetToolTip(ManF.DiscoverButton, "Begin communications with your product.")
-        mytip.SetToolTip(ManF.ReadButton, "Upload into this computer, the configuration settings from your product.")
-        mytip.SetToolTip(ManF.StoreAllBut, "Automatically checks every UPDATE chckbox so all parameters may be stored to the radio.")
+        mytip.SetToolTip(Manager.StatusTextTop, ErrorLog)
+        mytip.SetToolTip(Manager.OTABaudList, "Preferred Settings: " & vbCr & "Narrow Band: 4800 2L" & vbCr & "Wide Band: 9600 2L")
+        mytip.SetToolTip(Manager.SlotTimeBox, "All radios in your system should have the same SLOTTIME setting.")
+        mytip.SetToolTip(Manager.BCLcheck, "Busy Channel Lock-Out stops the transmitter from keying on a busy channel.")
+        mytip.SetToolTip(Manager.MyIDBox, "The ID of the radio you are configuring.")
+        mytip.SetToolTip(Manager.TOIDbox, "The ID of the other radio this one will send data to.")
+        mytip.SetToolTip(Manager.AddrMask, "The Address Mask. **** causes unit to ignore addresses and receive everything.")
+        mytip.SetToolTip(Manager.IOModeCombo, "The I/O type on the product. Not all versions support all I/O types.")
+        mytip.SetToolTip(Manager.PowerOutputSetting, "Power output setting.  Use a wattmeter to set the desired power level. 100=full power.")
+        mytip.SetToolTip(Manager.SerTimeout, "The no-activity time in milliseconds that will cause the transmitter to key and send data in the radio's buffer.")
+        mytip.SetToolTip(Manager.GPSmode, "The general operation mode for the -GX product.")
+        mytip.SetToolTip(Manager.GroupNum, "Group numbering only supported in firmware C10 and higher.")
+        mytip.SetToolTip(Manager.ChannelNumber, "The channel number of the frequency to use.")
+        mytip.SetToolTip(Manager.RXallButton, "Radio will receive all messages for any ID.")
+        mytip.SetToolTip(Manager.RXmeButton, "Radio will only receive messages sent with a TOID matching this unit's ID.")
+        mytip.SetToolTip(Manager.Serial1BaudList, "The Baud Rate of the RS-232 serial port. This must be configured AFTER the GPS mode is programmed if you want to change it from the default baudrate.")
+        mytip.SetToolTip(Manager.DiscoverButton, "Begin communications with your product.")
+        mytip.SetToolTip(Manager.ReadButton, "Upload into this computer, the configuration settings from your product.")
+        mytip.SetToolTip(Manager.StoreAllBut, "Automatically checks every UPDATE chckbox so all parameters may be stored to the radio.")
         If ProgramOperation = viewMODES.BASIC Then
-            mytip.SetToolTip(ManF.RepeatEnable, "Enable this unit to be a repeater. It will re-broadcast everything it receives, regardless of ID.")
+            mytip.SetToolTip(Manager.RepeatEnable, "Enable this unit to be a repeater. It will re-broadcast everything it receives, regardless of ID.")
         Else
-            mytip.SetToolTip(ManF.RepeatEnable, "Enable this unit to be a repeater. Configure the IDs to repeat in the table below.")
+            mytip.SetToolTip(Manager.RepeatEnable, "Enable this unit to be a repeater. Configure the IDs to repeat in the table below.")
         End If
-
-
-        ManF = Nothing  'mem clean
     End Sub
 
     ''' <summary>
