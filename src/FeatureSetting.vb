@@ -110,8 +110,8 @@ Public Class FeatureSetting
             If (TypeOf sender Is CheckedListBox) Then
                 cm = sender
                 ' The clicked item's Value becomes "1" when checked and "0" otherwise.
-                If sender.SelectedIndex <> -1 Then
-                    i = sender.selecteditem
+                If cm.SelectedIndex <> -1 Then
+                    i = cm.SelectedItem
                     ind = cm.SelectedIndex
                     If cm.GetItemCheckState(ind) = CheckState.Checked Then
                         i.Value = "1"

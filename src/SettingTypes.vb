@@ -598,8 +598,8 @@ Public Class BinMaskedSetting
             If TypeOf sender Is System.Windows.Forms.CheckedListBox Then
                 Dim CLB As System.Windows.Forms.CheckedListBox = CType(sender, System.Windows.Forms.CheckedListBox)
                 ' With no selection no bit changes, but the mask is still rebuilt below.
-                If sender.SelectedIndex <> -1 Then
-                    bl = sender.selecteditem
+                If CLB.SelectedIndex <> -1 Then
+                    bl = CLB.SelectedItem
                     Dim ini As Integer = CLB.SelectedIndex
                     If CLB.GetItemCheckState(ini) = CheckState.Checked Then
                         bl.Value = True
