@@ -1,6 +1,6 @@
 Module Subs
     Public Sub ReadAllSettings(ByVal TheModelNumber As Integer)
-        Dim DoNextString As Object
+        Dim NextSetting As Object
         Dim TheFrequency As Frequency
 
 
@@ -47,12 +47,12 @@ Module Subs
         ' TheList starts as Nothing. GetListOfCommands has to set it, or the For Each below
         ' throws.
         CurrentRadio.GetListOfCommands(TheList)
-        For Each DoNextString In TheList
-            If Not DoNextString Is Nothing Then
-                ' DoNextString is typed Object, so the overload is chosen at run time from the
+        For Each NextSetting In TheList
+            If Not NextSetting Is Nothing Then
+                ' NextSetting is typed Object, so the overload is chosen at run time from the
                 ' entry's actual type. Each setting type then applies its own version and expert
                 ' checks.
-                PutInCommandQueue(DoNextString, "")
+                PutInCommandQueue(NextSetting, "")
             End If
         Next
         ' The trigger masks are not in the command list. TRIGBITS goes first, because its reply
@@ -833,7 +833,7 @@ Module Subs
 
         ' The CX < 200 bound stops the scan at slot 200. When slots 1 to 199 are all taken, the
         ' new entry is written into slot 200 whether or not that slot already holds one.
-        Do While CommandQueue(CX).EntryInQueue And CX < 200
+        Do While CommandQueue(CX).EntryInQueue And CX < maxQUEUE
             CX = CX + 1
 
         Loop
@@ -851,7 +851,7 @@ Module Subs
         Dim CX As Integer
 
 
-        For CX = 1 To 200
+        For CX = 1 To maxQUEUE
             CommandQueue(CX).EntryInQueue = False
             CommandQueue(CX).CommandToSend = ""
             CommandQueue(CX).ParameterToSend = ""
@@ -870,7 +870,7 @@ Module Subs
         Dim DX As Integer
         Dim CX As Integer
 
-        For DX = 1 To 199
+        For DX = 1 To maxQUEUE - 1
             CommandQueue(DX) = CommandQueue(DX + 1)
 
             ' CX ends as the highest occupied slot after the shift and becomes the displayed size.
@@ -878,10 +878,10 @@ Module Subs
             If CommandQueue(DX).EntryInQueue = True Then CX = DX
         Next
 
-        CommandQueue(200).EntryInQueue = False
-        CommandQueue(200).CommandToSend = ""
-        CommandQueue(200).ParameterToSend = ""
-        CommandQueue(200).Status = RadioResponses.NothingYet
+        CommandQueue(maxQUEUE).EntryInQueue = False
+        CommandQueue(maxQUEUE).CommandToSend = ""
+        CommandQueue(maxQUEUE).ParameterToSend = ""
+        CommandQueue(maxQUEUE).Status = RadioResponses.NothingYet
         Manager.QueueSize.Text = Str(CX)
     End Sub
 
@@ -902,7 +902,7 @@ Module Subs
         NewComms.Response = RadioResponses.NothingYet
         NewComms.GotPASSprompt = False
 
-        For CX = 0 To 200
+        For CX = 0 To maxCOMMANDLINES
             Lines(CX) = ""
         Next
 
@@ -915,19 +915,16 @@ Module Subs
         Dim ID As Integer
         Dim Entry As String
         Dim ErrCX As Integer
-        Dim LineLen As Integer
-        Dim EntryStart As Integer
         Dim TotalLines As Integer
         Dim CX As Integer
 
         TotalLines = NewComms.TotalLines 'this is the number of lines in the repeater table
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 
         For CX = 1 To TotalLines
-            LineLen = Len(Lines(CX)) 'Length of line in LINES array
             Lines(CX) = UCase(Trim(Lines(CX)))
             ErrCX = InStr(Lines(CX), "ENTRY")
 
@@ -956,9 +953,7 @@ Module Subs
     ''' count.
     ''' </summary>
     Public Sub ParseRPRresponse(ByRef FromID As Integer, ByRef RPRtext As String)
-        Dim LineLen As Integer
         Dim CX As Integer
-        Dim Status As Integer
         Dim StopI As Integer
         Dim TotalLines As Integer
         Dim WorkingText As String
@@ -971,12 +966,11 @@ Module Subs
         RPRstart = -1
         RPRend = -1
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 
         For CX = 1 To TotalLines
-            LineLen = Len(Lines(CX)) 'Length of line in LINES array
             Lines(CX) = UCase(Trim(Lines(CX)))
 
 
@@ -1105,8 +1099,6 @@ Module Subs
                         Return True
                     End If
 
-                    Dim ID As Integer
-                    ID = 1
                     For Each RTL In CurrentRadio.Repeater.TableEntries
                         If RTL.FromID <> "0000" Then
                             Return True
@@ -1172,13 +1164,13 @@ Module Subs
         Dim workstring As String
         Dim LineLen As Integer
         Dim ErrCX As Integer
-        Dim CMDchannelStart As Integer
+        Dim ChannelNum As Integer
         Dim Fvar As Frequency
         Dim CX As Integer
 
         TotalLines = NewComms.TotalLines
 
-        If TotalLines >= 200 Then
+        If TotalLines >= maxCOMMANDLINES Then
             Exit Sub
         End If
 
@@ -1189,10 +1181,10 @@ Module Subs
 
             If ErrCX > 0 Then 'can't use "FIND" due to "EEPROM FAIL" etc.
                 ' Val reads the two characters after "CH", so "CH05" and "CH5 " both give 5.
-                CMDchannelStart = (Val(Mid(Lines(CX), ErrCX + 2, 2))) 'get channel number
+                ChannelNum = (Val(Mid(Lines(CX), ErrCX + 2, 2))) 'get channel number
 
                 Fvar = Nothing
-                CurrentRadio.GetFrequency(CMDchannelStart, Fvar)
+                CurrentRadio.GetFrequency(ChannelNum, Fvar)
 
                 If Not Fvar Is Nothing Then
                     ErrCX = InStr(Lines(CX), "TX=")
@@ -1264,7 +1256,7 @@ Module Subs
 
     End Function
 
-    Public Function IsTrue(ByVal V As Boolean) As Integer
+    Public Function BoolToInt(ByVal V As Boolean) As Integer
 
         If V = True Then
             Return 1
@@ -1278,39 +1270,32 @@ Module Subs
     ''' and the repeater tip is chosen by the mode at this call.
     ''' </summary>
     Public Sub LoadToolTips()
-        Dim ManF As Manager
-
-        ManF = Manager
-
         mytip = New System.Windows.Forms.ToolTip
         mytip.Active = True
-        mytip.SetToolTip(ManF.StatusTextTop, ErrorLog)
-        mytip.SetToolTip(ManF.OTABaudList, "Preferred Settings: " & vbCr & "Narrow Band: 4800 2L" & vbCr & "Wide Band: 9600 2L")
-        mytip.SetToolTip(ManF.SlotTimeBox, "All radios in your system should have the same SLOTTIME setting.")
-        mytip.SetToolTip(ManF.BCLcheck, "Busy Channel Lock-Out stops the transmitter from keying on a busy channel.")
-        mytip.SetToolTip(ManF.MyIDBox, "The ID of the radio you are configuring.")
-        mytip.SetToolTip(ManF.TOIDbox, "The ID of the other radio this one will send data to.")
-        mytip.SetToolTip(ManF.AddrMask, "The Address Mask. **** causes unit to ignore addresses and receive everything.")
-        mytip.SetToolTip(ManF.IOModeCombo, "The I/O type on the product. Not all versions support all I/O types.")
-        mytip.SetToolTip(ManF.PowerOutputSetting, "Power output setting.  Use a wattmeter to set the desired power level. 100=full power.")
-        mytip.SetToolTip(ManF.SerTimeout, "The no-activity time in milliseconds that will cause the transmitter to key and send data in the radio's buffer.")
-        mytip.SetToolTip(ManF.GPSmode, "The general operation mode for the -GX product.")
-        mytip.SetToolTip(ManF.GroupNum, "Group numbering only supported in firmware C10 and higher.")
-        mytip.SetToolTip(ManF.ChannelNumber, "The channel number of the frequency to use.")
-        mytip.SetToolTip(ManF.RXallButton, "Radio will receive all messages for any ID.")
-        mytip.SetToolTip(ManF.RXmeButton, "Radio will only receive messages sent with a TOID matching this unit's ID.")
-        mytip.SetToolTip(ManF.Serial1BaudList, "The Baud Rate of the RS-232 serial port. This must be configured AFTER the GPS mode is programmed if you want to change it from the default baudrate.")
-        mytip.SetToolTip(ManF.DiscoverButton, "Begin communications with your product.")
-        mytip.SetToolTip(ManF.ReadButton, "Upload into this computer, the configuration settings from your product.")
-        mytip.SetToolTip(ManF.StoreAllBut, "Automatically checks every UPDATE chckbox so all parameters may be stored to the radio.")
+        mytip.SetToolTip(Manager.StatusTextTop, ErrorLog)
+        mytip.SetToolTip(Manager.OTABaudList, "Preferred Settings: " & vbCr & "Narrow Band: 4800 2L" & vbCr & "Wide Band: 9600 2L")
+        mytip.SetToolTip(Manager.SlotTimeBox, "All radios in your system should have the same SLOTTIME setting.")
+        mytip.SetToolTip(Manager.BCLcheck, "Busy Channel Lock-Out stops the transmitter from keying on a busy channel.")
+        mytip.SetToolTip(Manager.MyIDBox, "The ID of the radio you are configuring.")
+        mytip.SetToolTip(Manager.TOIDbox, "The ID of the other radio this one will send data to.")
+        mytip.SetToolTip(Manager.AddrMask, "The Address Mask. **** causes unit to ignore addresses and receive everything.")
+        mytip.SetToolTip(Manager.IOModeCombo, "The I/O type on the product. Not all versions support all I/O types.")
+        mytip.SetToolTip(Manager.PowerOutputSetting, "Power output setting.  Use a wattmeter to set the desired power level. 100=full power.")
+        mytip.SetToolTip(Manager.SerTimeout, "The no-activity time in milliseconds that will cause the transmitter to key and send data in the radio's buffer.")
+        mytip.SetToolTip(Manager.GPSmode, "The general operation mode for the -GX product.")
+        mytip.SetToolTip(Manager.GroupNum, "Group numbering only supported in firmware C10 and higher.")
+        mytip.SetToolTip(Manager.ChannelNumber, "The channel number of the frequency to use.")
+        mytip.SetToolTip(Manager.RXallButton, "Radio will receive all messages for any ID.")
+        mytip.SetToolTip(Manager.RXmeButton, "Radio will only receive messages sent with a TOID matching this unit's ID.")
+        mytip.SetToolTip(Manager.Serial1BaudList, "The Baud Rate of the RS-232 serial port. This must be configured AFTER the GPS mode is programmed if you want to change it from the default baudrate.")
+        mytip.SetToolTip(Manager.DiscoverButton, "Begin communications with your product.")
+        mytip.SetToolTip(Manager.ReadButton, "Upload into this computer, the configuration settings from your product.")
+        mytip.SetToolTip(Manager.StoreAllBut, "Automatically checks every UPDATE chckbox so all parameters may be stored to the radio.")
         If ProgramOperation = viewMODES.BASIC Then
-            mytip.SetToolTip(ManF.RepeatEnable, "Enable this unit to be a repeater. It will re-broadcast everything it receives, regardless of ID.")
+            mytip.SetToolTip(Manager.RepeatEnable, "Enable this unit to be a repeater. It will re-broadcast everything it receives, regardless of ID.")
         Else
-            mytip.SetToolTip(ManF.RepeatEnable, "Enable this unit to be a repeater. Configure the IDs to repeat in the table below.")
+            mytip.SetToolTip(Manager.RepeatEnable, "Enable this unit to be a repeater. Configure the IDs to repeat in the table below.")
         End If
-
-
-        ManF = Nothing  'mem clean
     End Sub
 
     ''' <summary>
@@ -1338,7 +1323,6 @@ Module Subs
 
     Public Function StringToDouble(ByRef s As String) As Double
         Dim rVal As Double
-        Dim rString As String
 
         rVal = 0.0#
 
@@ -1358,7 +1342,6 @@ Module Subs
     ''' </summary>
     Public Function StringToInt(ByRef s As String) As Integer
         Dim rVal As Integer
-        Dim rString As String
 
         rVal = 0
 
@@ -1411,21 +1394,15 @@ Module Subs
     ''' gives 44 (2C), then 300 \ 256 gives 1, so the result is "12C"; 200 gives "C8".
     ''' </summary>
     Public Function IntToHex(ByVal ival As Integer) As String
-        Dim BArr As Object
         Dim Hex1 As String
         Dim BW As Byte
         Dim temp As Integer
-        Dim Maxix As Integer
-        Dim ix As Integer
-        Dim power As Integer
-        Dim tempval As Integer
         Hex1 = ""
 
         If ival = 0 Then
             Return "0"
         End If
 
-        tempval = 0
         Try
             Do Until ival = 0
                 temp = ival Mod 256
@@ -1480,7 +1457,7 @@ Module Subs
     ''' features are offered until a firmware version is known. An exception returns False.
     ''' </summary>
     Public Function VersionIsAtLeast(ByVal MinVer As String) As Boolean
-        Dim box1str As String
+        Dim VersionText As String
 
         Try
 
@@ -1488,9 +1465,9 @@ Module Subs
                 Return True
             End If
 
-            box1str = Trim(UCase(Manager.VersionBox.Text))
+            VersionText = Trim(UCase(Manager.VersionBox.Text))
 
-            If box1str.Trim.Length = 0 Then
+            If VersionText.Trim.Length = 0 Then
                 Return True
             End If
 
@@ -1498,7 +1475,7 @@ Module Subs
                 Return True
             End If
 
-            Return VersionIsAtLeast(box1str, MinVer)
+            Return VersionIsAtLeast(VersionText, MinVer)
 
 
         Catch ex As Exception
@@ -1512,7 +1489,7 @@ Module Subs
     ''' </summary>
     Public Function VersionIsAtLeast(ByRef CheckedVer As String, ByRef MinVer As String) As Boolean
         Dim firm As Char
-        Dim tempint As Integer
+        Dim firmint As Integer
         Dim minfirm As Char
         Dim minint As Integer
 
@@ -1532,9 +1509,9 @@ Module Subs
 
             Try
                 ' Val stops at the first non-digit, so "B10A" counts as 10.
-                tempint = Val(Right(CheckedVer, Len(CheckedVer) - 1))
+                firmint = Val(Right(CheckedVer, Len(CheckedVer) - 1))
             Catch ex As Exception
-                tempint = 99
+                firmint = 99
                 firm = "Z"c
             End Try
 
@@ -1546,7 +1523,7 @@ Module Subs
 
             If firm > minfirm Then
                 VersionIsAtLeast = True
-            ElseIf firm = minfirm And tempint >= minint Then
+            ElseIf firm = minfirm And firmint >= minint Then
                 VersionIsAtLeast = True
             Else
                 VersionIsAtLeast = False

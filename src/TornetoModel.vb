@@ -18,13 +18,13 @@ Public Class TornetoModel
     Public ComPorts As List(Of SerialComPort)  ' holds multiple com ports.
     Public Features As List(Of Feature)  ' holds values that can not be linked directly to a UI object property.
     Public OTAbaud As FeatureSetting ' over the air data rate if radio supports variable data rate.
-    Public Repeater As RepeaterSetting  ' cls class has a repeater table with entries
+    Public Repeater As RepeaterSetting  ' holds the repeater table with its entries
     Public Channel As IntegerFeature
     Public Crypto As FeatureSetting
     Public SleepModes As FeatureSetting
     Public LEDmodes As FeatureSetting
     Public CDthreshold As IntegerFeature
-    Public GPSfeatures As GPSparamters
+    Public GPSfeatures As GPSparameters
     Public TDMAsettings As TDMAparameters
     Public MyID As HexSetting
     Public TOID As HexSetting
@@ -47,7 +47,7 @@ Public Class TornetoModel
     Friend MinBootRev As String = ""
     Friend IFprogrammable As Boolean = False
     Friend CommandBAND As String = "BAND"
-    Private MAXFRQ As Integer = 99
+    Private MAXFRQ As Integer = maxCHANNELS
     ''' <summary>
     ''' Only RepeterEnabled is created here, with command "ATXR". Every other setting object stays
     ''' Nothing until a model definition fills it in.
@@ -69,7 +69,6 @@ Public Class TornetoModel
         Dim i As Integer
         Dim ex As Exception
         Dim st As SerialComPort
-        Dim j As Integer
         Dim err1 As Exception
         Dim inf As Feature
         Dim xp As Feature
@@ -145,8 +144,7 @@ Public Class TornetoModel
         ' Only the first com port is merged, and other ports keep their values. rm.ComPorts must
         ' hold at least one entry, because Item(0) is read outside the Try.
         If Not rm.ComPorts Is Nothing And Not ComPorts Is Nothing Then
-            j = 0
-            st = rm.ComPorts.Item(j)
+            st = rm.ComPorts.Item(0)
             ' If an exception occurs partway, the fields copied before it stay copied and the rest
             ' are skipped.
             Try

@@ -558,9 +558,6 @@ Public Class BinMaskedSetting
     End Sub
 
     Public Sub UpdateCLB()
-        Dim lv As Integer = 0
-        Dim C As Integer = 0
-        Dim T As String
         Dim a As BinaryFeature
         Dim BF As BinaryFeature
         Try
@@ -573,7 +570,6 @@ Public Class BinMaskedSetting
                             ' so features that share a description all drive the same row, and the
                             ' last one in BitList wins.
                             BF = CType(MyCheckListbox.Items(i), BinaryFeature)
-                            T = BF.Descr
                             If a.Descr = BF.Descr Then
                                 If a.Value Then
                                     MyCheckListbox.SetItemCheckState(i, System.Windows.Forms.CheckState.Checked)
@@ -597,19 +593,18 @@ Public Class BinMaskedSetting
     End Property
 
     Public Sub SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim c As Integer = 0
         Dim bl As BinaryFeature
         Try
             If TypeOf sender Is System.Windows.Forms.CheckedListBox Then
                 Dim CLB As System.Windows.Forms.CheckedListBox = CType(sender, System.Windows.Forms.CheckedListBox)
                 ' With no selection no bit changes, but the mask is still rebuilt below.
-                If sender.SelectedIndex <> -1 Then
-                    bl = sender.selecteditem
+                If CLB.SelectedIndex <> -1 Then
+                    bl = CLB.SelectedItem
                     Dim ini As Integer = CLB.SelectedIndex
                     If CLB.GetItemCheckState(ini) = CheckState.Checked Then
-                        bl.Value = CBool("1")
+                        bl.Value = True
                     Else
-                        bl.Value = CBool("0")
+                        bl.Value = False
                     End If
                 End If
                 ComputeMask()
@@ -765,7 +760,7 @@ Public Class DigitalBit
 
 End Class
 
-Public Class GPSparamters
+Public Class GPSparameters
     Public GPSmodes As FeatureSetting
     Public WPTprefix As Feature
     Public NMEAout As Feature
@@ -785,7 +780,7 @@ Public Class GPSparamters
     Friend TrigPol As Integer = 0
     Friend TrigEx As Integer = 0
 
-    Sub Copy(ByRef inf As GPSparamters)
+    Sub Copy(ByRef inf As GPSparameters)
         Dim bit As DigitalBit
         Dim bt As DigitalBit
         Dim i As Integer = 0
