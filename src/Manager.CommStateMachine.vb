@@ -98,7 +98,7 @@ Partial Public Class Manager
                             MyCommPipe.Close()
                         End If
                     Case CommunicationPipe.CommunicationMethod.TCPserver
-                        OnLineButton.Text = "Stop Server"
+                        OnLineButton.Text = STOP_SERVER
                         StatusTextTop.Text = "Server listening on " & MyCommPipe.HostPort.ToString
                 End Select
 
@@ -160,9 +160,9 @@ Partial Public Class Manager
 
                 ' A COM port gets 1.5 s to answer "+++", while TCP links get 5.0 s. Either way a
                 ' timeout counts as one failed try in SearchCMGotPASSofTIMEOUTatCM.
-                If MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport And ComTimer > 1.5 Then
+                If MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport And ComTimer > PPP_WAIT Then
                     ComState = ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
-                ElseIf ComTimer > 5.0 Then
+                ElseIf ComTimer > PPPTCP_WAIT Then
                     ComState = ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
                 End If
 
@@ -180,7 +180,7 @@ Partial Public Class Manager
             Case ConnectionMachinestates.SearchCMSearchCommandModeNoOK
                 ' After the OK to "+++", a password prompt has 0.5 s to appear. Without one, no
                 ' password is assumed and the next state waits for the OK.
-                If ComTimer > 0.5 Then
+                If ComTimer > PASS_WAIT Then
                     ComState = ConnectionMachinestates.GotPASSofTIMEOUT
                 End If
 
@@ -213,7 +213,7 @@ Partial Public Class Manager
 
                 ' The user gets 30 s to enter the password, and after that it counts as a failed
                 ' try.
-                If ComTimer > 30.0 Then
+                If ComTimer > MAX_PASS_WAIT Then
                     ComState = ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
                     PassWordForm.Close()
                 End If
@@ -221,7 +221,7 @@ Partial Public Class Manager
             Case ConnectionMachinestates.GetATOKreplyFromCom
 
                 ' The radio has 1.5 s to accept the password with an OK.
-                If ComTimer > 1.5 Then
+                If ComTimer > ENTERED_PASS_WAIT Then
                     ComState = ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
                 End If
 
@@ -230,7 +230,7 @@ Partial Public Class Manager
                 End If
 
             Case ConnectionMachinestates.GotPASSofTIMEOUT
-                If ComTimer > 0.5 Then
+                If ComTimer > PASS_WAIT Then
                     ComState = ConnectionMachinestates.SearchCMGotPASSofTIMEOUTatCM
                 End If
 
@@ -444,7 +444,7 @@ Partial Public Class Manager
 
                 ' A queued command gets 1.5 s to answer. The reply checks below override the
                 ' timeout if a reply arrives in the same tick.
-                If ComTimer > 1.5 Then
+                If ComTimer > COMMAND_WAIT Then
                     ComState = ConnectionMachinestates.COM_ERROR
                 End If
 
@@ -468,7 +468,7 @@ Partial Public Class Manager
             Case ConnectionMachinestates.RadioCommandQueue1_PING
 
                 ' A ping gets 5 s before it counts as a communication error.
-                If ComTimer > 5.0 Then
+                If ComTimer > COMMAND_WAIT_PING Then
                     ComState = ConnectionMachinestates.COM_ERROR
                     If PingResult.Visible Then
                         PingResult.Text = "Can't Send"

@@ -12,7 +12,7 @@ Partial Public Class Manager
     ''' </summary>
     Private Sub LoadSetupMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadSetupMenuItem.Click
         OpenFileDialog1.AddExtension = True
-        OpenFileDialog1.DefaultExt = "rdax"
+        OpenFileDialog1.DefaultExt = FileExtension
         OpenFileDialog1.Title = "Load Radio Setup Information"
         OpenFileDialog1.FileName = ""  'clear out bad filename
         OpenFileDialog1.Filter = "Radio Congif (RDAT,RDAX)|*.rdat;*.rdax;*.RDAT;*.RDAX| All Files (*.*)|*.*"
@@ -54,7 +54,7 @@ Partial Public Class Manager
             UpdateRadioValues(rd)
             SaveFileDialog1.FileName = Trim(SerialBox.Text)
             SaveFileDialog1.AddExtension = True
-            SaveFileDialog1.DefaultExt = "rdax"
+            SaveFileDialog1.DefaultExt = FileExtension
             SaveFileDialog1.OverwritePrompt = True
             SaveFileDialog1.Title = "Save Radio Setup Information"
             SaveFileDialog1.Filter = "Radio config files (*.rdax)| *.rdax"

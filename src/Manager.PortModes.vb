@@ -168,7 +168,7 @@ Partial Public Class Manager
         ManagerIOport = ComPortList.SelectedItem
         ' The list mixes port names with the two TCP entries. Anything not matching these exact
         ' strings is treated as a COM port name.
-        If ComPortList.SelectedItem = "TCP Client" Then
+        If ComPortList.SelectedItem = TCPCLIENT_TXT Then
             'rename the text box and combo box 
             MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPclient)
             ' TelnetMode must run before the port is read. It creates TCPportNumBox if missing and
@@ -178,7 +178,7 @@ Partial Public Class Manager
             MyCommPipe.HostPort = TCPportNumBox.Value
 
 
-        ElseIf ComPortList.SelectedItem = "TCP Server" Then
+        ElseIf ComPortList.SelectedItem = TCPSERVER_TXT Then
             MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPserver)
             TCPServerMode()
             MyCommPipe.HostPort = TCPportNumBox.Value

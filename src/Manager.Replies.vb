@@ -491,7 +491,7 @@ Partial Public Class Manager
                     Case CommunicationPipe.CommunicationMethod.TCPserver
                         ' The button caption is the only record of whether the TCP server is
                         ' running. The compared text must match the caption exactly.
-                        If OnLineButton.Text = "Stop Server" Then
+                        If OnLineButton.Text = STOP_SERVER Then
                             ComState = ConnectionMachinestates.NoRadioOffline
                             MyCommPipe.Close()
                         Else

@@ -66,12 +66,12 @@ Partial Public Class Manager
             Me.HorizontalScroll.Visible = True
 
             Dim ImageList = New ImageList
-            ImageList.Images.Add("IMG_CH", My.Resources.ch)
-            ImageList.Images.Add("IMG_RX", My.Resources.rx)
-            ImageList.Images.Add("IMG_TX", My.Resources.tx)
-            ImageList.Images.Add("IMG_WIDE", My.Resources.wide)
-            ImageList.Images.Add("IMG_NARROW", My.Resources.narrow)
-            ImageList.Images.Add("IMG_BANDWIDTH", My.Resources.bandwidth)
+            ImageList.Images.Add(IMG_CH, My.Resources.ch)
+            ImageList.Images.Add(IMG_RX, My.Resources.rx)
+            ImageList.Images.Add(IMG_TX, My.Resources.tx)
+            ImageList.Images.Add(IMG_WIDE, My.Resources.wide)
+            ImageList.Images.Add(IMG_NARROW, My.Resources.narrow)
+            ImageList.Images.Add(IMG_BANDWIDTH, My.Resources.bandwidth)
 
             FreqTree.ImageList = ImageList
             AutoDetect.Checked = False
@@ -109,7 +109,7 @@ Partial Public Class Manager
             SetupFactoryObjects()
             NoFactorySettings()
 
-            LoadComPortBox(ComPortList, 24)
+            LoadComPortBox(ComPortList, maxCOMPORTS)
             'Set paths
             Try
                 LogFilePath = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\"

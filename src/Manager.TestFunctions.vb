@@ -50,7 +50,7 @@ Partial Public Class Manager
 
         SaveDialog1.FileName = Trim(SerialBox.Text)
         SaveDialog1.AddExtension = True
-        SaveDialog1.DefaultExt = "rdax"
+        SaveDialog1.DefaultExt = FileExtension
         SaveDialog1.OverwritePrompt = True
         SaveDialog1.Title = "Save Radio Setup Information"
         SaveDialog1.Filter = "Radio config files (*.rdax)| *.rdax"
@@ -317,12 +317,12 @@ Partial Public Class Manager
                     FreqTree.Nodes(ChanCount).Nodes.Add("RX")
                     FreqTree.Nodes(ChanCount).Nodes.Add("TX")
                     FreqTree.Nodes(ChanCount).Nodes(0).Text = CF.RXfreq.ToString
-                    FreqTree.Nodes(ChanCount).Nodes(0).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_RX")
-                    FreqTree.Nodes(ChanCount).Nodes(0).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_RX")
+                    FreqTree.Nodes(ChanCount).Nodes(0).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_RX)
+                    FreqTree.Nodes(ChanCount).Nodes(0).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_RX)
                     FreqTree.Nodes(ChanCount).Nodes(0).Checked = False
                     FreqTree.Nodes(ChanCount).Nodes(1).Text = CF.TXfreq.ToString
-                    FreqTree.Nodes(ChanCount).Nodes(1).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_TX")
-                    FreqTree.Nodes(ChanCount).Nodes(1).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_TX")
+                    FreqTree.Nodes(ChanCount).Nodes(1).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_TX)
+                    FreqTree.Nodes(ChanCount).Nodes(1).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_TX)
                     FreqTree.Nodes(ChanCount).Nodes(1).Checked = False
                     ' The bandwidth child node exists only for radios with a programmable IF, and
                     ' only in expert mode. Code that reads Nodes(2) must first check the child
@@ -340,8 +340,8 @@ Partial Public Class Manager
                                 e = "W"
                         End Select
                         FreqTree.Nodes(ChanCount).Nodes(2).Text = e
-                        FreqTree.Nodes(ChanCount).Nodes(2).ImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_BANDWIDTH")
-                        FreqTree.Nodes(ChanCount).Nodes(2).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey("IMG_BANDWIDTH")
+                        FreqTree.Nodes(ChanCount).Nodes(2).ImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_BANDWIDTH)
+                        FreqTree.Nodes(ChanCount).Nodes(2).SelectedImageIndex = FreqTree.ImageList.Images.IndexOfKey(IMG_BANDWIDTH)
                         FreqTree.Nodes(ChanCount).Nodes(2).Checked = False
                     End If
                     ' Leaves only the first channel expanded.
