@@ -118,11 +118,11 @@ Public Module Link
         Return r
     End Function
 
-    ''' <summary>Drops the link and waits until the window is off-line again.</summary>
+    ''' <summary>Drops the link and waits until the window shows it is off-line (the state is set one tick before it is shown).</summary>
     Public Sub Disconnect(r As RadioStub.Radio)
         Dim m = MainWindow()
         OnUi(Sub() If ComState <> ConnectionMachinestates.NoRadioOffline Then ComState = ConnectionMachinestates.DisconnectAttempt)
-        WaitFor(Function() ComState = ConnectionMachinestates.NoRadioOffline And Not m.MyCommPipe.Connected)
+        WaitFor(Function() ComState = ConnectionMachinestates.NoRadioOffline And Not m.MyCommPipe.Connected And m.RadioStatus.Text = "Radio: Off-Line")
         r.Close()
     End Sub
 End Module
