@@ -10,7 +10,7 @@ Partial Class Manager
     Friend WithEvents RemoteAccessLabel As System.Windows.Forms.CheckBox
     Friend WithEvents MaxPacket As System.Windows.Forms.NumericUpDown
     Friend WithEvents SerTimeoutLabel As System.Windows.Forms.Label
-    Friend WithEvents ProgressBar2 As System.Windows.Forms.ProgressBar
+    Friend WithEvents QueueProgressBar As System.Windows.Forms.ProgressBar
     Friend WithEvents CompileDate As System.Windows.Forms.Label
     Friend WithEvents TDMAsettings As System.Windows.Forms.GroupBox
     Friend WithEvents Label17 As System.Windows.Forms.Label
@@ -40,7 +40,7 @@ Partial Class Manager
     Friend WithEvents TrigBitLbl As System.Windows.Forms.Label
     Friend WithEvents NumDataBits As System.Windows.Forms.NumericUpDown
     Friend WithEvents COMbits As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents BitsOrPortLabel As System.Windows.Forms.Label
     Friend WithEvents SaveRadioSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SaveDialog1 As System.Windows.Forms.SaveFileDialog

@@ -50,7 +50,7 @@ Partial Public Class Manager
                 End Select
                 ComTimer = 0.0
                 ConnectedInCommandMode = False
-                Timer1.Interval = 200
+                StateMachineTimer.Interval = 200
 
                 ' Closing waits until what was written (such as EXIT) has gone out, and is skipped
                 ' if already closed, so re-entering this state each tick does no harm.
@@ -107,7 +107,7 @@ Partial Public Class Manager
                 DiscoverButton.Text = "Discover Radio"
                 ClearMyComData()
                 ConnectedInCommandMode = False
-                Timer1.Interval = 25
+                StateMachineTimer.Interval = 25
                 TerminalWindow.BackColor = Color.Khaki
                 If MyTerminal IsNot Nothing Then
                     MyTerminal.ConnectedLook(True)
@@ -137,7 +137,7 @@ Partial Public Class Manager
             Case ConnectionMachinestates.BeginSearchCommandMode
                 ClearMyComData()
                 NoFactorySettings()
-                Timer1.Interval = 50
+                StateMachineTimer.Interval = 50
                 StatusTextTop.Text = "Searching for Radio on " & MyCommPipe.InterfaceText
 
                 If MyCommPipe.Connected Then
@@ -324,9 +324,9 @@ Partial Public Class Manager
                 If Spectrum.Visible Then
                     ' While Spectrum is visible, the input is polled every 3 ms instead of every
                     ' 20 ms.
-                    Timer1.Interval = 3
+                    StateMachineTimer.Interval = 3
                 Else
-                    Timer1.Interval = 20
+                    StateMachineTimer.Interval = 20
                 End If
 
                 BandScopeButton.Enabled = True
@@ -357,14 +357,14 @@ Partial Public Class Manager
                     End If
                     RemovedFromQueue()
                     ComTimer = 0.0
-                    Timer1.Interval = 10
-                    ProgressBar2.Enabled = True
+                    StateMachineTimer.Interval = 10
+                    QueueProgressBar.Enabled = True
                     ' Maximum is raised before Value is set because a ProgressBar rejects a Value
                     ' above its Maximum. Val returns 0 for non-numeric text.
-                    If Val(QueueSize.Text) > ProgressBar2.Maximum Then
-                        ProgressBar2.Maximum = CInt(Val(QueueSize.Text))
+                    If Val(QueueSize.Text) > QueueProgressBar.Maximum Then
+                        QueueProgressBar.Maximum = CInt(Val(QueueSize.Text))
                     End If
-                    ProgressBar2.Value = CInt(Val(QueueSize.Text))
+                    QueueProgressBar.Value = CInt(Val(QueueSize.Text))
                 Else
 
                     AdvancedLabel.Text = "Ready."
@@ -381,8 +381,8 @@ Partial Public Class Manager
                     Select Case CurrentOperation
                         Case CurrentOperations.Reading
                             CurrentOperation = CurrentOperations.None
-                            ProgressBar2.Value = 0
-                            ProgressBar2.Enabled = False
+                            QueueProgressBar.Value = 0
+                            QueueProgressBar.Enabled = False
                             If Successful Then
                                 StatusTextTop.Text = "Radio Read was successful."
                             Else
@@ -394,27 +394,27 @@ Partial Public Class Manager
                                     StatusTextTop.Text = "Radio Read failed."
                                 End If
                             End If
-                            ProgressBar2.Maximum = 5
+                            QueueProgressBar.Maximum = 5
                             BuildFeatureTabs(CurrentRadio)
                             ClearUpdateChecks()
                         Case CurrentOperations.Writing
                             CurrentOperation = CurrentOperations.None
-                            ProgressBar2.Value = 0
-                            ProgressBar2.Enabled = False
+                            QueueProgressBar.Value = 0
+                            QueueProgressBar.Enabled = False
                             If Successful Then
                                 StatusTextTop.Text = "Radio write was successful."
                             Else
                                 StatusTextTop.Text = "Radio write failed."
                             End If
-                            ProgressBar2.Maximum = 5
+                            QueueProgressBar.Maximum = 5
                             ClearUpdateChecks()
                         ' After the write the radio is disconnected through DisconnectAttempt.
                         Case CurrentOperations.Writing_then_Resetting
                             ComState = ConnectionMachinestates.DisconnectAttempt
                             CurrentOperation = CurrentOperations.None
-                            ProgressBar2.Value = 0
-                            ProgressBar2.Enabled = False
-                            ProgressBar2.Maximum = 5
+                            QueueProgressBar.Value = 0
+                            QueueProgressBar.Enabled = False
+                            QueueProgressBar.Maximum = 5
                             If Successful Then
                                 StatusTextTop.Text = "Radio write was successful."
                             Else
@@ -424,9 +424,9 @@ Partial Public Class Manager
                         ' CurrentOperation is left as is here; NoRadioOffline sets it to None.
                         Case CurrentOperations.Disconnecting
                             ComState = ConnectionMachinestates.NoRadioOffline
-                            ProgressBar2.Value = 0
-                            ProgressBar2.Enabled = False
-                            ProgressBar2.Maximum = 5
+                            QueueProgressBar.Value = 0
+                            QueueProgressBar.Enabled = False
+                            QueueProgressBar.Maximum = 5
                         Case CurrentOperations.Connecting
                             CurrentOperation = CurrentOperations.None
                             StatusTextTop.Text = "Ready."
@@ -797,7 +797,7 @@ Partial Public Class Manager
     Private Sub BasicMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles BasicMenuItem.Click
         ProgramOperation = viewMODES.BASIC
         ChangeProgramMode()
-        Label30.Visible = True
+        BitsOrPortLabel.Visible = True
 
 
     End Sub

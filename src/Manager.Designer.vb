@@ -13,7 +13,7 @@ Partial Class Manager
         Dim TreeNode4 As System.Windows.Forms.TreeNode = New System.Windows.Forms.TreeNode("Channel 1", New System.Windows.Forms.TreeNode() {TreeNode1, TreeNode2, TreeNode3})
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.StateMachineTimer = New System.Windows.Forms.Timer(Me.components)
         Me.Communications = New System.Windows.Forms.GroupBox
         Me.ParityCombo = New System.Windows.Forms.ComboBox
         Me.StopUD = New System.Windows.Forms.NumericUpDown
@@ -21,11 +21,11 @@ Partial Class Manager
         Me.CTSindicator = New System.Windows.Forms.CheckBox
         Me.DSRindicator = New System.Windows.Forms.CheckBox
         Me.AutoDetect = New System.Windows.Forms.CheckBox
-        Me.Label30 = New System.Windows.Forms.Label
+        Me.BitsOrPortLabel = New System.Windows.Forms.Label
         Me.COMbits = New System.Windows.Forms.NumericUpDown
         Me.ComPortList = New System.Windows.Forms.ComboBox
         Me.COMBaudBox = New System.Windows.Forms.ComboBox
-        Me.Label5 = New System.Windows.Forms.Label
+        Me.BaudOrAddressLabel = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.ButtonBox = New System.Windows.Forms.GroupBox
         Me.ClearUpdates = New System.Windows.Forms.Button
@@ -256,7 +256,7 @@ Partial Class Manager
         Me.BasicStatsButton = New System.Windows.Forms.Button
         Me.TerminalWindow = New System.Windows.Forms.RichTextBox
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
-        Me.ProgressBar2 = New System.Windows.Forms.ProgressBar
+        Me.QueueProgressBar = New System.Windows.Forms.ProgressBar
         Me.StatusTextTop = New System.Windows.Forms.Label
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.SaveDialog1 = New System.Windows.Forms.SaveFileDialog
@@ -346,9 +346,9 @@ Partial Class Manager
         Me.MenuStrip2.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Timer1
+        'StateMachineTimer
         '
-        Me.Timer1.Interval = 10
+        Me.StateMachineTimer.Interval = 10
         '
         'Communications
         '
@@ -358,11 +358,11 @@ Partial Class Manager
         Me.Communications.Controls.Add(Me.CTSindicator)
         Me.Communications.Controls.Add(Me.DSRindicator)
         Me.Communications.Controls.Add(Me.AutoDetect)
-        Me.Communications.Controls.Add(Me.Label30)
+        Me.Communications.Controls.Add(Me.BitsOrPortLabel)
         Me.Communications.Controls.Add(Me.COMbits)
         Me.Communications.Controls.Add(Me.ComPortList)
         Me.Communications.Controls.Add(Me.COMBaudBox)
-        Me.Communications.Controls.Add(Me.Label5)
+        Me.Communications.Controls.Add(Me.BaudOrAddressLabel)
         Me.Communications.Controls.Add(Me.Label4)
         Me.HelpProvider1.SetHelpKeyword(Me.Communications, "COM Port")
         Me.HelpProvider1.SetHelpNavigator(Me.Communications, System.Windows.Forms.HelpNavigator.Index)
@@ -431,14 +431,14 @@ Partial Class Manager
         Me.AutoDetect.Text = "Auto Detect"
         Me.AutoDetect.UseVisualStyleBackColor = False
         '
-        'Label30
+        'BitsOrPortLabel
         '
-        Me.Label30.AutoSize = True
-        Me.Label30.Location = New System.Drawing.Point(297, 11)
-        Me.Label30.Name = "Label30"
-        Me.Label30.Size = New System.Drawing.Size(27, 15)
-        Me.Label30.TabIndex = 28
-        Me.Label30.Text = "Bits"
+        Me.BitsOrPortLabel.AutoSize = True
+        Me.BitsOrPortLabel.Location = New System.Drawing.Point(297, 11)
+        Me.BitsOrPortLabel.Name = "BitsOrPortLabel"
+        Me.BitsOrPortLabel.Size = New System.Drawing.Size(27, 15)
+        Me.BitsOrPortLabel.TabIndex = 28
+        Me.BitsOrPortLabel.Text = "Bits"
         '
         'COMbits
         '
@@ -466,14 +466,14 @@ Partial Class Manager
         Me.COMBaudBox.TabIndex = 9
         Me.COMBaudBox.TabStop = False
         '
-        'Label5
+        'BaudOrAddressLabel
         '
-        Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(194, 14)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(65, 15)
-        Me.Label5.TabIndex = 8
-        Me.Label5.Text = "Baud Rate"
+        Me.BaudOrAddressLabel.AutoSize = True
+        Me.BaudOrAddressLabel.Location = New System.Drawing.Point(194, 14)
+        Me.BaudOrAddressLabel.Name = "BaudOrAddressLabel"
+        Me.BaudOrAddressLabel.Size = New System.Drawing.Size(65, 15)
+        Me.BaudOrAddressLabel.TabIndex = 8
+        Me.BaudOrAddressLabel.Text = "Baud Rate"
         '
         'Label4
         '
@@ -2847,7 +2847,7 @@ Partial Class Manager
         'GroupBox4
         '
         Me.GroupBox4.BackColor = System.Drawing.SystemColors.Control
-        Me.GroupBox4.Controls.Add(Me.ProgressBar2)
+        Me.GroupBox4.Controls.Add(Me.QueueProgressBar)
         Me.GroupBox4.Controls.Add(Me.StatusTextTop)
         Me.HelpProvider1.SetHelpKeyword(Me.GroupBox4, "Radio Manager Status")
         Me.HelpProvider1.SetHelpNavigator(Me.GroupBox4, System.Windows.Forms.HelpNavigator.Index)
@@ -2860,12 +2860,12 @@ Partial Class Manager
         Me.GroupBox4.TabStop = False
         Me.GroupBox4.Text = "Radio Manager Status"
         '
-        'ProgressBar2
+        'QueueProgressBar
         '
-        Me.ProgressBar2.Location = New System.Drawing.Point(9, 36)
-        Me.ProgressBar2.Name = "ProgressBar2"
-        Me.ProgressBar2.Size = New System.Drawing.Size(296, 10)
-        Me.ProgressBar2.TabIndex = 4
+        Me.QueueProgressBar.Location = New System.Drawing.Point(9, 36)
+        Me.QueueProgressBar.Name = "QueueProgressBar"
+        Me.QueueProgressBar.Size = New System.Drawing.Size(296, 10)
+        Me.QueueProgressBar.TabIndex = 4
         '
         'StatusTextTop
         '

@@ -221,8 +221,8 @@ Partial Public Class Manager
         COMbits.Minimum = 5
         COMbits.Maximum = 8
         COMbits.Value = MyCommPipe.COMbits
-        Label5.Text = "Baud Rate"
-        Label30.Text = "Bits"
+        BaudOrAddressLabel.Text = "Baud Rate"
+        BitsOrPortLabel.Text = "Bits"
         AutoDetect.Visible = True
         DSRindicator.Visible = True
         CTSindicator.Visible = True
@@ -280,7 +280,7 @@ Partial Public Class Manager
             ' never subscribes it twice.
             RemoveHandler TCPportNumBox.ValueChanged, AddressOf HostPort_valuechanged
             COMbits.Visible = False
-            Label5.Text = "IP Address"
+            BaudOrAddressLabel.Text = "IP Address"
             AutoDetect.Visible = False
             DSRindicator.Visible = False
             CTSindicator.Visible = False
@@ -306,7 +306,7 @@ Partial Public Class Manager
             ' HostPortNumber must lie within 2..65500. Otherwise this throws and the rest of the
             ' setup is skipped by the catch.
             TCPportNumBox.Value = (HostPortNumber)
-            Label30.Text = "Port Num"
+            BitsOrPortLabel.Text = "Port Num"
             TCPportNumBox.TabIndex = 99
 
 
@@ -334,7 +334,7 @@ Partial Public Class Manager
         Try
             If TCPportNumBox Is Nothing Then TCPportNumBox = New NumericUpDown
             COMbits.Visible = False
-            Label5.Text = "My IP Addr."
+            BaudOrAddressLabel.Text = "My IP Addr."
             AutoDetect.Visible = False
             DSRindicator.Visible = False
             CTSindicator.Visible = False
@@ -357,7 +357,7 @@ Partial Public Class Manager
             TCPportNumBox.Minimum = 2
             TCPportNumBox.Maximum = 65500
             TCPportNumBox.Value = (HostPortNumber)
-            Label30.Text = "Port Num"
+            BitsOrPortLabel.Text = "Port Num"
             TCPportNumBox.TabIndex = 99
             AddHandler TCPportNumBox.ValueChanged, AddressOf HostPort_valuechanged
 
@@ -426,8 +426,8 @@ Partial Public Class Manager
         Try
             ProgramOperation = viewMODES.BASIC
             ChangeProgramMode()
-            ' Only basic mode re-shows Label30. Expert mode leaves it as it is.
-            Label30.Visible = True
+            ' Only basic mode re-shows BitsOrPortLabel. Expert mode leaves it as it is.
+            BitsOrPortLabel.Visible = True
         Catch ex As Exception
 
         End Try

@@ -1,7 +1,7 @@
 Partial Class Manager
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents StateMachineTimer As System.Windows.Forms.Timer
     Friend WithEvents Communications As System.Windows.Forms.GroupBox
     Friend WithEvents ButtonBox As System.Windows.Forms.GroupBox
     Friend WithEvents ReadButton As System.Windows.Forms.Button
@@ -17,7 +17,7 @@ Partial Class Manager
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents BaudOrAddressLabel As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents SerialBox As System.Windows.Forms.TextBox

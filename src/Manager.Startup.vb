@@ -171,10 +171,10 @@ Partial Public Class Manager
             If PositionCombo(COMBaudBox, MyCommPipe.COMbaud.ToString) < 0 Then
                 PositionCombo(COMBaudBox, "9600")
             End If
-            ' ComTimer counts seconds from this point. Timer1_Tick adds the interval to it on each
+            ' ComTimer counts seconds from this point. StateMachineTimer_Tick adds the interval to it on each
             ' tick.
             ComTimer = 0
-            Timer1.Start()
+            StateMachineTimer.Start()
 
             DiscoverButton.Focus()
 
@@ -234,11 +234,11 @@ Partial Public Class Manager
         SaveConfig(ManagerConfigFile)
     End Sub
 
-    Public Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Public Sub StateMachineTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StateMachineTimer.Tick
         Static TimerSequence As Integer = 0
 
         ' The interval is in milliseconds, so a 1000 ms interval adds 1 second per tick.
-        ComTimer += Timer1.Interval / 1000
+        ComTimer += StateMachineTimer.Interval / 1000
         ' The fields are not zero padded, so 9:05:03 shows as 9:5:3.
         TimeLabel.Text = Now.TimeOfDay.Hours.ToString & ":" & Now.TimeOfDay.Minutes.ToString & ":" & Now.TimeOfDay.Seconds.ToString
 
