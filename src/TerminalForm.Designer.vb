@@ -23,7 +23,7 @@ Partial Class TerminalForm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
-        Me.RichTextBox1 = New System.Windows.Forms.RichTextBox
+        Me.TerminalText = New System.Windows.Forms.RichTextBox
         Me.RXcrlfCB = New System.Windows.Forms.CheckBox
         Me.LocalEchoCB = New System.Windows.Forms.CheckBox
         Me.PPPbutton = New System.Windows.Forms.Button
@@ -45,7 +45,7 @@ Partial Class TerminalForm
         '
         'SplitContainer1.Panel1
         '
-        Me.SplitContainer1.Panel1.Controls.Add(Me.RichTextBox1)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.TerminalText)
         '
         'SplitContainer1.Panel2
         '
@@ -60,15 +60,15 @@ Partial Class TerminalForm
         Me.SplitContainer1.SplitterDistance = 273
         Me.SplitContainer1.TabIndex = 0
         '
-        'RichTextBox1
+        'TerminalText
         '
-        Me.RichTextBox1.BackColor = System.Drawing.Color.LightYellow
-        Me.RichTextBox1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.RichTextBox1.Location = New System.Drawing.Point(0, 0)
-        Me.RichTextBox1.Name = "RichTextBox1"
-        Me.RichTextBox1.Size = New System.Drawing.Size(516, 273)
-        Me.RichTextBox1.TabIndex = 0
-        Me.RichTextBox1.Text = ""
+        Me.TerminalText.BackColor = System.Drawing.Color.LightYellow
+        Me.TerminalText.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TerminalText.Location = New System.Drawing.Point(0, 0)
+        Me.TerminalText.Name = "TerminalText"
+        Me.TerminalText.Size = New System.Drawing.Size(516, 273)
+        Me.TerminalText.TabIndex = 0
+        Me.TerminalText.Text = ""
         '
         'RXcrlfCB
         '
@@ -163,7 +163,7 @@ Partial Class TerminalForm
 
     End Sub
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
+    Friend WithEvents TerminalText As System.Windows.Forms.RichTextBox
     Friend WithEvents Pause As System.Windows.Forms.Button
     Friend WithEvents ByteCountText As System.Windows.Forms.Label
     Friend WithEvents ClearButton As System.Windows.Forms.Button

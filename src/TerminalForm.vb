@@ -28,18 +28,18 @@ Public Class TerminalForm
         ' While paused, text is dropped and not counted.
         If Paused = True Then Exit Sub
         Try
-            l = RichTextBox1.Lines.Count
+            l = TerminalText.Lines.Count
 
-            RichTextBox1.Text = RichTextBox1.Text & t
+            TerminalText.Text = TerminalText.Text & t
 
             CharCount += t.Count
             LastWasCR = False
             UpdateByteCount()
-            If RichTextBox1.Text.Count > MAX_TEXT_COUNT Then
+            If TerminalText.Text.Count > MAX_TEXT_COUNT Then
                 ' Same trimming as the byte overload but with 1000 spare characters. At 2600
                 ' characters, 1100 are removed and 1500 remain.
-                i = RichTextBox1.Text.Count - MAX_TEXT_COUNT + 1000
-                RichTextBox1.Text = RichTextBox1.Text.Remove(0, i)
+                i = TerminalText.Text.Count - MAX_TEXT_COUNT + 1000
+                TerminalText.Text = TerminalText.Text.Remove(0, i)
             End If
         Catch ex As Exception
         End Try
@@ -56,7 +56,7 @@ Public Class TerminalForm
             CharCount += 1
             If ch = 8 Then 'backspace
             End If
-            L = RichTextBox1.GetFirstCharIndexOfCurrentLine()
+            L = TerminalText.GetFirstCharIndexOfCurrentLine()
             Dim A As String
             ' Hex mode shows each byte as two digits plus a space, e.g. 10 becomes "0A ". It skips
             ' the CR, LF and backspace handling and leaves LastWasCR unchanged.
@@ -64,7 +64,7 @@ Public Class TerminalForm
                 A = Hex(B)
                 If A.Length = 1 Then A = "0" & A
                 A = A & " "
-                RichTextBox1.AppendText(A)
+                TerminalText.AppendText(A)
                 GoTo done
             End If
             Select Case ch
@@ -75,39 +75,39 @@ Public Class TerminalForm
                         ch = ch
                     Else
                         A = Convert.ToChar(B)
-                        RichTextBox1.AppendText(A)
+                        TerminalText.AppendText(A)
                     End If
                     LastWasCR = False
                     GoTo done
                 Case &H8 'back-space
                     LastWasCR = False
-                    If RichTextBox1.Text.Count > 0 Then
-                        RichTextBox1.Text = RichTextBox1.Text.Remove(RichTextBox1.Text.Count - 1, 1)
+                    If TerminalText.Text.Count > 0 Then
+                        TerminalText.Text = TerminalText.Text.Remove(TerminalText.Text.Count - 1, 1)
                     End If
                     GoTo done
                 Case &HD 'CR
                     A = Convert.ToChar(B)
-                    RichTextBox1.AppendText(A)
+                    TerminalText.AppendText(A)
                     If RXcrlfCB.Checked = True Then
                         A = Chr(10)
-                        RichTextBox1.AppendText(A)
+                        TerminalText.AppendText(A)
                     End If
                     LastWasCR = True
                     GoTo done
                 Case Else
                     A = Convert.ToChar(B)
-                    RichTextBox1.AppendText(A)
+                    TerminalText.AppendText(A)
                     LastWasCR = False
             End Select
 done:
             UpdateByteCount()
 
-            If RichTextBox1.Text.Count > MAX_TEXT_COUNT Then
+            If TerminalText.Text.Count > MAX_TEXT_COUNT Then
                 ' Trims the oldest text once over the limit, leaving 200 spare characters so
                 ' trimming isn't repeated on every byte. With the limit of 2500 and 2600
                 ' characters, 300 are removed and 2300 remain.
-                ch = RichTextBox1.Text.Count - MAX_TEXT_COUNT + 200
-                RichTextBox1.Text = RichTextBox1.Text.Remove(0, ch)
+                ch = TerminalText.Text.Count - MAX_TEXT_COUNT + 200
+                TerminalText.Text = TerminalText.Text.Remove(0, ch)
             End If
         Catch ex As Exception
         End Try
@@ -117,15 +117,15 @@ done:
         ByteCountText.Text = "Bytes In:" & CharCount.ToString
     End Sub
     Sub Clear()
-        RichTextBox1.Clear()
+        TerminalText.Clear()
     End Sub
 
     Sub ConnectedLook(ByVal conn As Boolean)
         Try
             If conn = False Then
-                RichTextBox1.BackColor = Color.Gainsboro
+                TerminalText.BackColor = Color.Gainsboro
             Else
-                RichTextBox1.BackColor = Color.Khaki
+                TerminalText.BackColor = Color.Khaki
             End If
 
             If Paused Then
@@ -145,13 +145,13 @@ done:
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        RichTextBox1.Text = ""
+        TerminalText.Text = ""
 
     End Sub
 
-    Private Sub RichTextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles RichTextBox1.KeyPress
+    Private Sub TerminalText_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TerminalText.KeyPress
         If e.KeyChar = Chr(27) Then
-            RichTextBox1.Clear()
+            TerminalText.Clear()
         Else
             Manager.MyCommPipe.Write(e.KeyChar)
             ' Marks the key handled so the box never inserts it. Text appears only by echo or from
@@ -165,7 +165,7 @@ done:
         End If
     End Sub
 
-    Private Sub RichTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
+    Private Sub TerminalText_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TerminalText.TextChanged
     End Sub
 
     Private Sub Pause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Pause.Click
@@ -175,7 +175,7 @@ done:
     End Sub
 
     Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
-        RichTextBox1.Clear()
+        TerminalText.Clear()
     End Sub
 
     Private Sub PPPbutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PPPbutton.Click

@@ -118,7 +118,7 @@ Public Class LinkTests
         Assert.Equal("hi" & vbCrLf, Text.Encoding.ASCII.GetString(r.Received.ToArray))
         OnUi(Sub() Raise(m.TerminalWindow, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
         r.Send("hello" & vbCrLf & "there")
-        WaitFor(Function() m.TerminalWindow.Text = "hello" & vbCrLf & "there" And MyTerminal.RichTextBox1.Text.Contains("there"))
+        WaitFor(Function() m.TerminalWindow.Text = "hello" & vbCrLf & "there" And MyTerminal.TerminalText.Text.Contains("there"))
         Assert.True(OnUi(Function() MyTerminal.Visible))
         FreshTerminal()
         Disconnect(r)

@@ -143,11 +143,11 @@ Public Class WmxTests
                          MyTerminal.PPPbutton.PerformClick()
                          Return MyTerminal
                      End Function)
-        WaitFor(Function() t.Visible And r.InCommandMode And t.RichTextBox1.Text.Contains("OK"))
+        WaitFor(Function() t.Visible And r.InCommandMode And t.TerminalText.Text.Contains("OK"))
         Dim keys = Sub(s As String)
                        OnUi(Sub()
                                 For Each c In s
-                                    CallPrivate(t, "RichTextBox1_KeyPress", t.RichTextBox1, New KeyPressEventArgs(c))
+                                    CallPrivate(t, "TerminalText_KeyPress", t.TerminalText, New KeyPressEventArgs(c))
                                 Next
                             End Sub)
                    End Sub
@@ -157,19 +157,19 @@ Public Class WmxTests
                  t.ShowHexBox.Checked = True
              End Sub)
         keys("ATMY" & vbCr)
-        WaitFor(Function() t.RichTextBox1.Text.EndsWith("31 32 33 34 0D 0A 4F 4B 0D 0A "))
-        Assert.StartsWith("ATMY", OnUi(Function() t.RichTextBox1.Text))
+        WaitFor(Function() t.TerminalText.Text.EndsWith("31 32 33 34 0D 0A 4F 4B 0D 0A "))
+        Assert.StartsWith("ATMY", OnUi(Function() t.TerminalText.Text))
         Assert.Equal("ATMY", r.Commands.Last)
 
-        Dim shown = OnUi(Function() t.RichTextBox1.Text)
+        Dim shown = OnUi(Function() t.TerminalText.Text)
         OnUi(Sub() t.Pause.PerformClick())
         keys("ATVR" & vbCr)
         WaitFor(Function() m.TerminalWindow.Text.Contains("D45"))
-        Assert.Equal(shown, OnUi(Function() t.RichTextBox1.Text))
+        Assert.Equal(shown, OnUi(Function() t.TerminalText.Text))
         OnUi(Sub()
                  t.Pause.PerformClick()
                  t.ClearButton.PerformClick()
-                 Assert.Equal("", t.RichTextBox1.Text)
+                 Assert.Equal("", t.TerminalText.Text)
                  t.LocalEchoCB.Checked = False
                  t.ShowHexBox.Checked = False
              End Sub)
