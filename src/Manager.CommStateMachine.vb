@@ -257,7 +257,7 @@ Partial Public Class Manager
                 CommandModeTries += 1
 
                 ' Without AutoDetect, tries 1 and 2 retry and the third failure gives up.
-                If CommandModeTries < 3 Then
+                If CommandModeTries < MaxComPortTries Then
                     Cursor = Cursors.WaitCursor
                     ComState = ConnectionMachinestates.StartConnection
                     ' With AutoDetect on a COM port, CommandModeTries is reset on every failure
