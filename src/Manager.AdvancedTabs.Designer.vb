@@ -7,7 +7,7 @@ Partial Class Manager
     Friend WithEvents POlabel As System.Windows.Forms.Label
     Friend WithEvents PowerOutputSetting As System.Windows.Forms.NumericUpDown
     Friend WithEvents SerTimeout As System.Windows.Forms.NumericUpDown
-    Friend WithEvents RemoteAccessLabel As System.Windows.Forms.CheckBox
+    Friend WithEvents RemoteAccessCheck As System.Windows.Forms.CheckBox
     Friend WithEvents MaxPacket As System.Windows.Forms.NumericUpDown
     Friend WithEvents SerTimeoutLabel As System.Windows.Forms.Label
     Friend WithEvents QueueProgressBar As System.Windows.Forms.ProgressBar

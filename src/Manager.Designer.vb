@@ -128,7 +128,7 @@ Partial Class Manager
         Me.OTAlabel = New System.Windows.Forms.Label
         Me.MaxPacket = New System.Windows.Forms.NumericUpDown
         Me.MaxPacketLabel = New System.Windows.Forms.Label
-        Me.RemoteAccessLabel = New System.Windows.Forms.CheckBox
+        Me.RemoteAccessCheck = New System.Windows.Forms.CheckBox
         Me.Update4 = New System.Windows.Forms.CheckBox
         Me.POlabel = New System.Windows.Forms.Label
         Me.PowerOutputSetting = New System.Windows.Forms.NumericUpDown
@@ -1415,7 +1415,7 @@ Partial Class Manager
         Me.AdvancedGroup1.Controls.Add(Me.OTAlabel)
         Me.AdvancedGroup1.Controls.Add(Me.MaxPacket)
         Me.AdvancedGroup1.Controls.Add(Me.MaxPacketLabel)
-        Me.AdvancedGroup1.Controls.Add(Me.RemoteAccessLabel)
+        Me.AdvancedGroup1.Controls.Add(Me.RemoteAccessCheck)
         Me.AdvancedGroup1.Controls.Add(Me.Update4)
         Me.AdvancedGroup1.Controls.Add(Me.POlabel)
         Me.AdvancedGroup1.Controls.Add(Me.PowerOutputSetting)
@@ -1543,16 +1543,16 @@ Partial Class Manager
         Me.MaxPacketLabel.TabIndex = 36
         Me.MaxPacketLabel.Text = "Max Packet Size"
         '
-        'RemoteAccessLabel
+        'RemoteAccessCheck
         '
-        Me.RemoteAccessLabel.AutoSize = True
-        Me.RemoteAccessLabel.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.RemoteAccessLabel.Location = New System.Drawing.Point(343, 72)
-        Me.RemoteAccessLabel.Name = "RemoteAccessLabel"
-        Me.RemoteAccessLabel.Size = New System.Drawing.Size(153, 19)
-        Me.RemoteAccessLabel.TabIndex = 6
-        Me.RemoteAccessLabel.Text = "Remote Access Enable"
-        Me.RemoteAccessLabel.UseVisualStyleBackColor = True
+        Me.RemoteAccessCheck.AutoSize = True
+        Me.RemoteAccessCheck.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.RemoteAccessCheck.Location = New System.Drawing.Point(343, 72)
+        Me.RemoteAccessCheck.Name = "RemoteAccessCheck"
+        Me.RemoteAccessCheck.Size = New System.Drawing.Size(153, 19)
+        Me.RemoteAccessCheck.TabIndex = 6
+        Me.RemoteAccessCheck.Text = "Remote Access Enable"
+        Me.RemoteAccessCheck.UseVisualStyleBackColor = True
         '
         'Update4
         '

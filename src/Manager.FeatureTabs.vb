@@ -42,7 +42,7 @@ Partial Public Class Manager
 
         InitializeCheckboxFeature(BCLcheck, Rad.GetFeature("ATBC"), False)
         InitializeCheckboxFeature(HW_Flow_Control, Rad.GetFeature("ATCH"), False)
-        RemoteAccessLabel.Visible = InitializeCheckboxFeature(RemoteAccessLabel, Rad.GetFeature("ATRV"), True)
+        RemoteAccessCheck.Visible = InitializeCheckboxFeature(RemoteAccessCheck, Rad.GetFeature("ATRV"), True)
 
 
         InitializeCheckboxFeature(DataMuteCheck, Rad.GetFeature("DATAMUTE"), False)
@@ -54,7 +54,7 @@ Partial Public Class Manager
         ' This runs after the ATBC call above, so BusyChanLock decides the final state of
         ' BCLcheck.
         InitializeCheckboxFeature(BCLcheck, Rad.BusyChanLock, False)
-        InitializeCheckboxFeature(RemoteAccessLabel, Rad.RemoteAccess, True)
+        InitializeCheckboxFeature(RemoteAccessCheck, Rad.RemoteAccess, True)
 
 
         '####################################################################################################################################

@@ -22,7 +22,7 @@ Partial Public Class Manager
     Private Sub EchoCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Update4.Checked = True
     End Sub
-    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessLabel.CheckedChanged
+    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessCheck.CheckedChanged
         Update4.Checked = True
     End Sub
     Private Sub LEDsOFF_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
