@@ -13,7 +13,7 @@ Partial Class Manager
     Friend WithEvents QueueProgressBar As System.Windows.Forms.ProgressBar
     Friend WithEvents CompileDate As System.Windows.Forms.Label
     Friend WithEvents TDMAsettings As System.Windows.Forms.GroupBox
-    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents SlotTimeLabel As System.Windows.Forms.Label
     Friend WithEvents SlotTimeBox As System.Windows.Forms.NumericUpDown
     Friend WithEvents TDMAtimeLabel As System.Windows.Forms.Label
     Friend WithEvents FrameTime As System.Windows.Forms.NumericUpDown
@@ -29,11 +29,11 @@ Partial Class Manager
     Friend WithEvents Label23 As System.Windows.Forms.Label
     Friend WithEvents IdleRate As System.Windows.Forms.NumericUpDown
     Friend WithEvents Update8 As System.Windows.Forms.CheckBox
-    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TrigSpeedLabel As System.Windows.Forms.Label
     Friend WithEvents TrigSpeedUD As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TrigDXlabel As System.Windows.Forms.Label
     Friend WithEvents TrigDXbox As System.Windows.Forms.NumericUpDown
-    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents ProxTriggerLabel As System.Windows.Forms.Label
     Friend WithEvents ProxTrigger As System.Windows.Forms.NumericUpDown
     Friend WithEvents DigInBox As System.Windows.Forms.GroupBox
     Friend WithEvents In0List As System.Windows.Forms.CheckedListBox

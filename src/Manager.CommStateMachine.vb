@@ -785,7 +785,7 @@ Partial Public Class Manager
         End Try
     End Sub
 
-    Private Sub MenuStrip2_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuStrip2.ItemClicked
+    Private Sub MenuBar_ItemClicked(sender As System.Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenuBar.ItemClicked
 
     End Sub
 

@@ -70,7 +70,7 @@ Partial Class Manager
         Me.FreqTree = New System.Windows.Forms.TreeView
         Me.SerialPortGroup = New System.Windows.Forms.GroupBox
         Me.CTSthrLabel = New System.Windows.Forms.Label
-        Me.Label13 = New System.Windows.Forms.Label
+        Me.CTSthresholdLabel = New System.Windows.Forms.Label
         Me.CTSthresholdUD = New System.Windows.Forms.NumericUpDown
         Me.CharEcho = New System.Windows.Forms.CheckBox
         Me.StopBitsUD = New System.Windows.Forms.NumericUpDown
@@ -152,11 +152,11 @@ Partial Class Manager
         Me.Trig1CLB = New System.Windows.Forms.CheckedListBox
         Me.TrigBitLbl = New System.Windows.Forms.Label
         Me.In0List = New System.Windows.Forms.CheckedListBox
-        Me.Label26 = New System.Windows.Forms.Label
+        Me.ProxTriggerLabel = New System.Windows.Forms.Label
         Me.ProxTrigger = New System.Windows.Forms.NumericUpDown
-        Me.Label25 = New System.Windows.Forms.Label
+        Me.TrigSpeedLabel = New System.Windows.Forms.Label
         Me.TrigSpeedUD = New System.Windows.Forms.NumericUpDown
-        Me.Label24 = New System.Windows.Forms.Label
+        Me.TrigDXlabel = New System.Windows.Forms.Label
         Me.TrigDXbox = New System.Windows.Forms.NumericUpDown
         Me.Update8 = New System.Windows.Forms.CheckBox
         Me.TDMAsettings = New System.Windows.Forms.GroupBox
@@ -175,7 +175,7 @@ Partial Class Manager
         Me.TXrateUD = New System.Windows.Forms.NumericUpDown
         Me.TDMAtimeLabel = New System.Windows.Forms.Label
         Me.FrameTime = New System.Windows.Forms.NumericUpDown
-        Me.Label17 = New System.Windows.Forms.Label
+        Me.SlotTimeLabel = New System.Windows.Forms.Label
         Me.SlotTimeBox = New System.Windows.Forms.NumericUpDown
         Me.PLtab = New System.Windows.Forms.TabPage
         Me.PLGroupBox = New System.Windows.Forms.GroupBox
@@ -263,20 +263,20 @@ Partial Class Manager
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
         Me.BERTtimer = New System.Windows.Forms.Timer(Me.components)
         Me.QueueSize = New System.Windows.Forms.Label
-        Me.MenuStrip2 = New System.Windows.Forms.MenuStrip
+        Me.MenuBar = New System.Windows.Forms.MenuStrip
         Me.FileMenu = New System.Windows.Forms.ToolStripMenuItem
         Me.LoadSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveSetupMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.WMXMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.UpdateFirmwareMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ViewMenu = New System.Windows.Forms.ToolStripMenuItem
         Me.BasicMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ExpertMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MyIPMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem
+        Me.HelpMenu = New System.Windows.Forms.ToolStripMenuItem
+        Me.ContentsMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.IndexMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
         Me.AboutMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
@@ -343,7 +343,7 @@ Partial Class Manager
         CType(Me.TestChannel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.RetrieveGroup.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
-        Me.MenuStrip2.SuspendLayout()
+        Me.MenuBar.SuspendLayout()
         Me.SuspendLayout()
         '
         'StateMachineTimer
@@ -904,7 +904,7 @@ Partial Class Manager
         'SerialPortGroup
         '
         Me.SerialPortGroup.Controls.Add(Me.CTSthrLabel)
-        Me.SerialPortGroup.Controls.Add(Me.Label13)
+        Me.SerialPortGroup.Controls.Add(Me.CTSthresholdLabel)
         Me.SerialPortGroup.Controls.Add(Me.CTSthresholdUD)
         Me.SerialPortGroup.Controls.Add(Me.CharEcho)
         Me.SerialPortGroup.Controls.Add(Me.StopBitsUD)
@@ -938,15 +938,15 @@ Partial Class Manager
         Me.CTSthrLabel.TabIndex = 31
         Me.CTSthrLabel.Text = "(bytes)"
         '
-        'Label13
+        'CTSthresholdLabel
         '
-        Me.Label13.AutoSize = True
-        Me.Label13.Location = New System.Drawing.Point(75, 155)
-        Me.Label13.Name = "Label13"
-        Me.Label13.Size = New System.Drawing.Size(83, 13)
-        Me.Label13.TabIndex = 30
-        Me.Label13.Text = "CTS buffer level"
-        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.CTSthresholdLabel.AutoSize = True
+        Me.CTSthresholdLabel.Location = New System.Drawing.Point(75, 155)
+        Me.CTSthresholdLabel.Name = "CTSthresholdLabel"
+        Me.CTSthresholdLabel.Size = New System.Drawing.Size(83, 13)
+        Me.CTSthresholdLabel.TabIndex = 30
+        Me.CTSthresholdLabel.Text = "CTS buffer level"
+        Me.CTSthresholdLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'CTSthresholdUD
         '
@@ -1714,11 +1714,11 @@ Partial Class Manager
         'PositionGroup
         '
         Me.PositionGroup.Controls.Add(Me.DigInBox)
-        Me.PositionGroup.Controls.Add(Me.Label26)
+        Me.PositionGroup.Controls.Add(Me.ProxTriggerLabel)
         Me.PositionGroup.Controls.Add(Me.ProxTrigger)
-        Me.PositionGroup.Controls.Add(Me.Label25)
+        Me.PositionGroup.Controls.Add(Me.TrigSpeedLabel)
         Me.PositionGroup.Controls.Add(Me.TrigSpeedUD)
-        Me.PositionGroup.Controls.Add(Me.Label24)
+        Me.PositionGroup.Controls.Add(Me.TrigDXlabel)
         Me.PositionGroup.Controls.Add(Me.TrigDXbox)
         Me.PositionGroup.Controls.Add(Me.Update8)
         Me.PositionGroup.Location = New System.Drawing.Point(527, 9)
@@ -1802,15 +1802,15 @@ Partial Class Manager
         Me.In0List.TabIndex = 0
         Me.In0List.Tag = "0"
         '
-        'Label26
+        'ProxTriggerLabel
         '
-        Me.Label26.AutoSize = True
-        Me.Label26.Location = New System.Drawing.Point(15, 74)
-        Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(148, 15)
-        Me.Label26.TabIndex = 41
-        Me.Label26.Text = "Trigger Proximity (meters)"
-        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ProxTriggerLabel.AutoSize = True
+        Me.ProxTriggerLabel.Location = New System.Drawing.Point(15, 74)
+        Me.ProxTriggerLabel.Name = "ProxTriggerLabel"
+        Me.ProxTriggerLabel.Size = New System.Drawing.Size(148, 15)
+        Me.ProxTriggerLabel.TabIndex = 41
+        Me.ProxTriggerLabel.Text = "Trigger Proximity (meters)"
+        Me.ProxTriggerLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ProxTrigger
         '
@@ -1819,15 +1819,15 @@ Partial Class Manager
         Me.ProxTrigger.Size = New System.Drawing.Size(68, 21)
         Me.ProxTrigger.TabIndex = 40
         '
-        'Label25
+        'TrigSpeedLabel
         '
-        Me.Label25.AutoSize = True
-        Me.Label25.Location = New System.Drawing.Point(38, 46)
-        Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(123, 15)
-        Me.Label25.TabIndex = 39
-        Me.Label25.Text = "Trigger Speed (km/h)"
-        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.TrigSpeedLabel.AutoSize = True
+        Me.TrigSpeedLabel.Location = New System.Drawing.Point(38, 46)
+        Me.TrigSpeedLabel.Name = "TrigSpeedLabel"
+        Me.TrigSpeedLabel.Size = New System.Drawing.Size(123, 15)
+        Me.TrigSpeedLabel.TabIndex = 39
+        Me.TrigSpeedLabel.Text = "Trigger Speed (km/h)"
+        Me.TrigSpeedLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'TrigSpeedUD
         '
@@ -1836,15 +1836,15 @@ Partial Class Manager
         Me.TrigSpeedUD.Size = New System.Drawing.Size(68, 21)
         Me.TrigSpeedUD.TabIndex = 38
         '
-        'Label24
+        'TrigDXlabel
         '
-        Me.Label24.AutoSize = True
-        Me.Label24.Location = New System.Drawing.Point(16, 20)
-        Me.Label24.Name = "Label24"
-        Me.Label24.Size = New System.Drawing.Size(146, 15)
-        Me.Label24.TabIndex = 37
-        Me.Label24.Text = "Trigger Distance (meters)"
-        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.TrigDXlabel.AutoSize = True
+        Me.TrigDXlabel.Location = New System.Drawing.Point(16, 20)
+        Me.TrigDXlabel.Name = "TrigDXlabel"
+        Me.TrigDXlabel.Size = New System.Drawing.Size(146, 15)
+        Me.TrigDXlabel.TabIndex = 37
+        Me.TrigDXlabel.Text = "Trigger Distance (meters)"
+        Me.TrigDXlabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'TrigDXbox
         '
@@ -1881,7 +1881,7 @@ Partial Class Manager
         Me.TDMAsettings.Controls.Add(Me.TXrateUD)
         Me.TDMAsettings.Controls.Add(Me.TDMAtimeLabel)
         Me.TDMAsettings.Controls.Add(Me.FrameTime)
-        Me.TDMAsettings.Controls.Add(Me.Label17)
+        Me.TDMAsettings.Controls.Add(Me.SlotTimeLabel)
         Me.TDMAsettings.Controls.Add(Me.SlotTimeBox)
         Me.TDMAsettings.Location = New System.Drawing.Point(271, 9)
         Me.TDMAsettings.Name = "TDMAsettings"
@@ -2030,15 +2030,15 @@ Partial Class Manager
         Me.FrameTime.Size = New System.Drawing.Size(63, 21)
         Me.FrameTime.TabIndex = 30
         '
-        'Label17
+        'SlotTimeLabel
         '
-        Me.Label17.AutoSize = True
-        Me.Label17.Location = New System.Drawing.Point(83, 148)
-        Me.Label17.Name = "Label17"
-        Me.Label17.Size = New System.Drawing.Size(89, 15)
-        Me.Label17.TabIndex = 29
-        Me.Label17.Text = "Slot Time (mS)"
-        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.SlotTimeLabel.AutoSize = True
+        Me.SlotTimeLabel.Location = New System.Drawing.Point(83, 148)
+        Me.SlotTimeLabel.Name = "SlotTimeLabel"
+        Me.SlotTimeLabel.Size = New System.Drawing.Size(89, 15)
+        Me.SlotTimeLabel.TabIndex = 29
+        Me.SlotTimeLabel.Text = "Slot Time (mS)"
+        Me.SlotTimeLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'SlotTimeBox
         '
@@ -2897,15 +2897,15 @@ Partial Class Manager
         Me.QueueSize.TabIndex = 11
         Me.QueueSize.Text = "Label34"
         '
-        'MenuStrip2
+        'MenuBar
         '
-        Me.MenuStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenu, Me.ToolStripMenuItem7, Me.ToolStripMenuItem11})
-        Me.MenuStrip2.Location = New System.Drawing.Point(0, 0)
-        Me.MenuStrip2.Name = "MenuStrip2"
-        Me.MenuStrip2.Padding = New System.Windows.Forms.Padding(7, 2, 0, 2)
-        Me.MenuStrip2.Size = New System.Drawing.Size(817, 24)
-        Me.MenuStrip2.TabIndex = 12
-        Me.MenuStrip2.Text = "MenuStrip2"
+        Me.MenuBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenu, Me.ViewMenu, Me.HelpMenu})
+        Me.MenuBar.Location = New System.Drawing.Point(0, 0)
+        Me.MenuBar.Name = "MenuBar"
+        Me.MenuBar.Padding = New System.Windows.Forms.Padding(7, 2, 0, 2)
+        Me.MenuBar.Size = New System.Drawing.Size(817, 24)
+        Me.MenuBar.TabIndex = 12
+        Me.MenuBar.Text = "MenuBar"
         '
         'FileMenu
         '
@@ -2944,12 +2944,12 @@ Partial Class Manager
         Me.ExitMenuItem.Size = New System.Drawing.Size(166, 22)
         Me.ExitMenuItem.Text = "Exit"
         '
-        'ToolStripMenuItem7
+        'ViewMenu
         '
-        Me.ToolStripMenuItem7.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BasicMenuItem, Me.ExpertMenuItem, Me.MyIPMenuItem})
-        Me.ToolStripMenuItem7.Name = "ToolStripMenuItem7"
-        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(44, 20)
-        Me.ToolStripMenuItem7.Text = "View"
+        Me.ViewMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BasicMenuItem, Me.ExpertMenuItem, Me.MyIPMenuItem})
+        Me.ViewMenu.Name = "ViewMenu"
+        Me.ViewMenu.Size = New System.Drawing.Size(44, 20)
+        Me.ViewMenu.Text = "View"
         '
         'BasicMenuItem
         '
@@ -2969,24 +2969,24 @@ Partial Class Manager
         Me.MyIPMenuItem.Size = New System.Drawing.Size(149, 22)
         Me.MyIPMenuItem.Text = "My IP Address"
         '
-        'ToolStripMenuItem11
+        'HelpMenu
         '
-        Me.ToolStripMenuItem11.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripSeparator1, Me.AboutMenuItem})
-        Me.ToolStripMenuItem11.Name = "ToolStripMenuItem11"
-        Me.ToolStripMenuItem11.Size = New System.Drawing.Size(44, 20)
-        Me.ToolStripMenuItem11.Text = "&Help"
+        Me.HelpMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentsMenuItem, Me.IndexMenuItem, Me.ToolStripSeparator1, Me.AboutMenuItem})
+        Me.HelpMenu.Name = "HelpMenu"
+        Me.HelpMenu.Size = New System.Drawing.Size(44, 20)
+        Me.HelpMenu.Text = "&Help"
         '
-        'ToolStripMenuItem12
+        'ContentsMenuItem
         '
-        Me.ToolStripMenuItem12.Name = "ToolStripMenuItem12"
-        Me.ToolStripMenuItem12.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripMenuItem12.Text = "&Contents"
+        Me.ContentsMenuItem.Name = "ContentsMenuItem"
+        Me.ContentsMenuItem.Size = New System.Drawing.Size(122, 22)
+        Me.ContentsMenuItem.Text = "&Contents"
         '
-        'ToolStripMenuItem13
+        'IndexMenuItem
         '
-        Me.ToolStripMenuItem13.Name = "ToolStripMenuItem13"
-        Me.ToolStripMenuItem13.Size = New System.Drawing.Size(122, 22)
-        Me.ToolStripMenuItem13.Text = "&Index"
+        Me.IndexMenuItem.Name = "IndexMenuItem"
+        Me.IndexMenuItem.Size = New System.Drawing.Size(122, 22)
+        Me.IndexMenuItem.Text = "&Index"
         '
         'ToolStripSeparator1
         '
@@ -3028,7 +3028,7 @@ Partial Class Manager
         Me.AutoSize = True
         Me.ClientSize = New System.Drawing.Size(817, 573)
         Me.Controls.Add(Me.TimeLabel)
-        Me.Controls.Add(Me.MenuStrip2)
+        Me.Controls.Add(Me.MenuBar)
         Me.Controls.Add(Me.QueueSize)
         Me.Controls.Add(Me.GroupBox4)
         Me.Controls.Add(Me.TerminalWindow)
@@ -3126,8 +3126,8 @@ Partial Class Manager
         Me.RetrieveGroup.ResumeLayout(False)
         Me.GroupBox4.ResumeLayout(False)
         Me.GroupBox4.PerformLayout()
-        Me.MenuStrip2.ResumeLayout(False)
-        Me.MenuStrip2.PerformLayout()
+        Me.MenuBar.ResumeLayout(False)
+        Me.MenuBar.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

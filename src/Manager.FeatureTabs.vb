@@ -85,7 +85,7 @@ Partial Public Class Manager
                 CDoperationLabel.Visible = InitializeDropCombo(CDoperationCombo, Rad.ComPorts(0).CDOperation)
 
                 Shown = InitializeUpDnIntFeature(CTSthresholdUD, Rad.ComPorts(0).CTSthreshold)
-                Label13.Visible = Shown
+                CTSthresholdLabel.Visible = Shown
                 CTSthrLabel.Visible = Shown
 
                 IOModeLabel.Visible = InitializeDropCombo(IOModeCombo, Rad.ComPorts(0).IOmode)
@@ -299,11 +299,11 @@ Partial Public Class Manager
             InitializeUpDown(NMEArateUD, Rad.GPSfeatures.NMEArate)
             InitializeUpDown(TXrateUD, Rad.GPSfeatures.TXrate)
             InitializeUpDown(IdleRate, Rad.GPSfeatures.IDLErate)
-            Label26.Visible = InitializeUpDown(ProxTrigger, Rad.GPSfeatures.ProxTrigger)
+            ProxTriggerLabel.Visible = InitializeUpDown(ProxTrigger, Rad.GPSfeatures.ProxTrigger)
 
-            Label24.Visible = InitializeUpDown(TrigDXbox, Rad.GPSfeatures.TrigDx)
+            TrigDXlabel.Visible = InitializeUpDown(TrigDXbox, Rad.GPSfeatures.TrigDx)
 
-            Label25.Visible = InitializeUpDown(TrigSpeedUD, Rad.GPSfeatures.TrigSpeed)
+            TrigSpeedLabel.Visible = InitializeUpDown(TrigSpeedUD, Rad.GPSfeatures.TrigSpeed)
 
             'Initialize the list of names for each trigger variable
             In0List.Items.Clear()
@@ -382,7 +382,7 @@ Partial Public Class Manager
             TDMAsettings.Enabled = True
             ' Each label follows the return value of its initializer. When TDMAsettings is
             ' Nothing, the group is disabled, but labels and values keep their last state.
-            Label17.Visible = InitializeUpDown(SlotTimeBox, Rad.TDMAsettings.SlotTime)
+            SlotTimeLabel.Visible = InitializeUpDown(SlotTimeBox, Rad.TDMAsettings.SlotTime)
 
             TDMAtimeLabel.Visible = InitializeUpDown(FrameTime, Rad.TDMAsettings.EpochTime)
 

@@ -23,20 +23,20 @@ Partial Class Manager
     Friend WithEvents CDoperationLabel As System.Windows.Forms.Label
     Friend WithEvents RepeaterDelayUD As System.Windows.Forms.NumericUpDown
     Friend WithEvents RptDelayLabel As System.Windows.Forms.Label
-    Friend WithEvents MenuStrip2 As System.Windows.Forms.MenuStrip
+    Friend WithEvents MenuBar As System.Windows.Forms.MenuStrip
     Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LoadSetupMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveSetupMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents WMXMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents UpdateFirmwareMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BasicMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExpertMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MyIPMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContentsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndexMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
@@ -51,7 +51,7 @@ Partial Class Manager
     Friend WithEvents EncryptionLabel As System.Windows.Forms.Label
     Friend WithEvents EncryptionDD As System.Windows.Forms.ComboBox
     Friend WithEvents CTSthrLabel As System.Windows.Forms.Label
-    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents CTSthresholdLabel As System.Windows.Forms.Label
     Friend WithEvents CTSthresholdUD As System.Windows.Forms.NumericUpDown
     Friend WithEvents TimeLabel As System.Windows.Forms.Label
     Friend WithEvents RepeaterWarningBox As System.Windows.Forms.TextBox
